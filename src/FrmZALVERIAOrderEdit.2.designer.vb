@@ -1,0 +1,56 @@
+Partial Class FrmZALVERIAOrderEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grpItemLines As GroupBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents LblItemCnt As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents LblPieceCnt As Label
+    Friend WithEvents LblProblemItems As Label
+    Friend WithEvents BtnSaveAsTemplate As Button
+    Friend WithEvents BtnSend As Button
+    Friend WithEvents LblOrdTot As Label
+    Friend WithEvents lblCustomer As Label
+    Friend WithEvents grpLines As GroupBox
+    Friend WithEvents ChkSortDesc As CheckBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents CboSortLinesBy As ComboBox
+    Friend WithEvents Btn10Key As Button
+    Friend WithEvents BtnLineDel As Button
+    Friend WithEvents ChkShowAllCol As CheckBox
+    Friend WithEvents ChkAudio As CheckBox
+    Friend WithEvents BtnScannerClear As Button
+    Friend WithEvents BtnItemSearch As Button
+    Friend WithEvents BtnScannerDump As Button
+    Friend WithEvents DgLines As DataGridView
+    Friend WithEvents grpItemEntry As GroupBox
+    Friend WithEvents LblQty As Label
+    Friend WithEvents LblQOH As Label
+    Friend WithEvents LblRtlPakDesc As Label
+    Friend WithEvents LblItemDescription As Label
+    Friend WithEvents CboItemUnit As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents TxtEnteredData As TextBox
+    Friend WithEvents BtnExit As Button
+    Friend WithEvents BtnDelete As Button
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents ChkShowAll As CheckBox
+    Friend WithEvents TxtCustNo As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents CboCustomer As ComboBox
+    Friend WithEvents PicAutoSave As PictureBox
+    Friend WithEvents LblBattery As Label
+    Friend WithEvents LblMessage As Label
+    Friend WithEvents BtnCustSearch As Button
+    Friend WithEvents BtnHeader As Button
+    Friend WithEvents ChkExportOrder As CheckBox
+    Friend WithEvents CboOrderType As ComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents TxtRemoteOrderNo As TextBox
+    Friend WithEvents TxtItemNum As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents LblTotCtns As Label
+End Class

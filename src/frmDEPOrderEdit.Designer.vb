@@ -1,0 +1,57 @@
+Partial Class frmDEPOrderEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblCustomer As Label
+    Friend WithEvents btnDelete As Button
+    Friend WithEvents btnExit As Button
+    Friend WithEvents lblMessage As Label
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents txtCustNo As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents btnCustSearch As Button
+    Friend WithEvents cboCustomer As ComboBox
+    Friend WithEvents lblCitySt As Label
+    Friend WithEvents lblAddr1 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents lblPieceCnt As Label
+    Friend WithEvents lblItemCnt As Label
+    Friend WithEvents grpItemLines As GroupBox
+    Friend WithEvents chkAudio As CheckBox
+    Friend WithEvents btnScannerClear As Button
+    Friend WithEvents btnScannerDump As Button
+    Friend WithEvents grpLines As GroupBox
+    Friend WithEvents dgLines As DataGridView
+    Friend WithEvents grpItemEntry As GroupBox
+    Friend WithEvents chkQtyEntry As CheckBox
+    Friend WithEvents cboItemUnit As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents btnItemSearch As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents txtQty As TextBox
+    Friend WithEvents txtItemNo As TextBox
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents mnuLineGrid As ContextMenuStrip
+    Friend WithEvents EditToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lblItemDescription As Label
+    Friend WithEvents chkShowAllCol As CheckBox
+    Friend WithEvents lblProblemItems As Label
+    Friend WithEvents lblOrdTot As Label
+    Friend WithEvents picAutoSave As PictureBox
+    Friend WithEvents lblBattery As Label
+    Friend WithEvents btn10Key As Button
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents grpOrdHdr As GroupBox
+    Friend WithEvents dtpShipDate As DateTimePicker
+    Friend WithEvents lblDefReasonHdr As Label
+    Friend WithEvents cboDefReason As ComboBox
+    Friend WithEvents lblWarehouse As Label
+    Friend WithEvents cboWarehouse As ComboBox
+    Friend WithEvents lblUnit As Label
+    Friend WithEvents cboUnit As ComboBox
+    Friend WithEvents txtPO As TextBox
+End Class
