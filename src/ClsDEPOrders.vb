@@ -64,7 +64,7 @@ Public Class ClsDEPOrders
             mstrMessage = ""
             mstrOldFileName = pstrFilename
             Dim strPath As String = ObjSettings.StrLocalSavePath
-            Dim strPathFile As String = strPath & "\" & pstrFilename
+            Dim strPathFile As String = strPath & gstrPathSep & pstrFilename
 
             ' The folder is created even when the file turns out to be missing.
             If Not Directory.Exists(strPath) Then
@@ -98,7 +98,7 @@ Public Class ClsDEPOrders
             mstrMessage = ""
             mstrOldFileName = pstrFilename
             Dim strPath As String = ObjSettings.StrLocalExportPath
-            Dim strPathFile As String = strPath & "\" & pstrFilename
+            Dim strPathFile As String = strPath & gstrPathSep & pstrFilename
 
             If Not Directory.Exists(strPath) Then
                 Directory.CreateDirectory(strPath)
@@ -481,7 +481,7 @@ Public Class ClsDEPOrders
             Me.mstrNewFileName = Me.CreateNewOrderFilename()
 
             Dim strPath As String = ObjSettings.StrLocalExportPath
-            Dim strPathFile As String = strPath & "\" & Me.mstrNewFileName
+            Dim strPathFile As String = strPath & gstrPathSep & Me.mstrNewFileName
             Dim strOutput As String = ""
 
             If Not Directory.Exists(strPath) Then
@@ -509,8 +509,8 @@ Public Class ClsDEPOrders
                 ' The file name encodes order number and counts, so a changed order gets a new
                 ' name and the previous file is removed from the export folder.
                 If Me.mstrOldFileName <> StrNull Then
-                    If File.Exists(strPath & "\" & Me.mstrOldFileName) Then
-                        File.Delete(strPath & "\" & Me.mstrOldFileName)
+                    If File.Exists(strPath & gstrPathSep & Me.mstrOldFileName) Then
+                        File.Delete(strPath & gstrPathSep & Me.mstrOldFileName)
                     End If
                 End If
             End If
@@ -531,7 +531,7 @@ Public Class ClsDEPOrders
             Me.mstrNewFileName = pstrFilename
 
             Dim strPath As String = ObjSettings.StrLocalExportPath
-            Dim strPathFile As String = strPath & "\" & Me.mstrNewFileName
+            Dim strPathFile As String = strPath & gstrPathSep & Me.mstrNewFileName
             Dim strOutput As String = ""
 
             If Not Directory.Exists(strPath) Then
@@ -554,8 +554,8 @@ Public Class ClsDEPOrders
             'check passed filename, if different than newfilename, delete passed one
             If Me.mstrOldFileName <> Me.mstrNewFileName Then
                 If Me.mstrOldFileName <> StrNull Then
-                    If File.Exists(strPath & "\" & Me.mstrOldFileName) Then
-                        File.Delete(strPath & "\" & Me.mstrOldFileName)
+                    If File.Exists(strPath & gstrPathSep & Me.mstrOldFileName) Then
+                        File.Delete(strPath & gstrPathSep & Me.mstrOldFileName)
                     End If
                 End If
             End If
@@ -1384,7 +1384,7 @@ Public Class ClsDEPOrders
     Public Function WriteToFileCSV(ByVal pstrFile As String, ByVal dg As DataGridView) As Boolean
         Try
             Dim strPath As String = ObjSettings.StrOrderSheetPath
-            Dim strPathFile As String = strPath & "\" & mstrNewFileName
+            Dim strPathFile As String = strPath & gstrPathSep & mstrNewFileName
 
             If Not Directory.Exists(strPath) Then
                 Directory.CreateDirectory(strPath)

@@ -146,7 +146,7 @@ Public Class ClsDEPPrice
             Dim strFile As String = ObjSettings.StrPriceFilename
             Dim strTmp As String = ""
             Dim dteJunk As DateTime = DteNull
-            strTmp = ObjSettings.StrLocalImportPath & "\" & strFile
+            strTmp = ObjSettings.StrLocalImportPath & gstrPathSep & strFile
             Dim ObjInfo As New System.IO.FileInfo(strTmp)
 
             If ObjInfo.Exists Then

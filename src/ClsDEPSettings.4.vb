@@ -29,8 +29,6 @@ Partial Public Class ClsDEPSettings
     ''' <summary>
     ''' These names are the registry value names used to load and save mstrSheets and mstrVersions.
     ''' </summary>
-    Private mstrRegNmSheets As String
-    Private mstrRegNmVersions As String
 
 #End Region
 

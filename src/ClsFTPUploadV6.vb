@@ -347,7 +347,7 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrScanFile
-            pstrLocalFile = ObjSettings.StrLocalImportPath & "\" & pstrFile
+            pstrLocalFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
 
             intResult = pftp.GetFile(pstrRemoteFolder & pstrFile, pstrLocalFile)
 
@@ -374,7 +374,7 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrItemFile.ToUpper
-            pstrLocalFile = ObjSettings.StrLocalImportPath & "\" & pstrFile
+            pstrLocalFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
 
             intResult = pftp.GetFile(pstrRemoteFolder & pstrFile, pstrLocalFile)
 
@@ -400,7 +400,7 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrClassFile.ToUpper
-            pstrLocalFile = ObjSettings.StrLocalImportPath & "\" & pstrFile
+            pstrLocalFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
 
             intResult = pftp.GetFile(pstrRemoteFolder & pstrFile, pstrLocalFile)
 
@@ -435,13 +435,13 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrPriceFilename
-            pstrTargetFilename = ObjSettings.StrLocalImportPath & "\" & pstrFile
+            pstrTargetFilename = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
 
             ' Replace is case-sensitive, so "A.PRC" becomes "A.ZIP". A name without ".PRC" in
             ' upper case is left unchanged, and then the zip path and the target path are the
             ' same file.
             pstrZipFilename = pstrFile.Replace(".PRC", ".ZIP")
-            pstrZipFile = ObjSettings.StrLocalImportPath & "\" & pstrZipFilename
+            pstrZipFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrZipFilename
 
             ' The zip is tried first and is only downloaded here. Nothing in this method
             ' unpacks it, so it stays in the import folder as a zip.
@@ -489,10 +489,10 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrAltPriceFilename
-            pstrTargetFilename = ObjSettings.StrLocalImportPath & "\" & pstrFile
+            pstrTargetFilename = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
 
             pstrZipFilename = pstrFile.Replace(".PRC", ".ZIP")
-            pstrZipFile = ObjSettings.StrLocalImportPath & "\" & pstrZipFilename
+            pstrZipFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrZipFilename
 
             ' A blank alternate price name returns False without contacting the host. The
             ' caller therefore logs a download failure even though the file is not used.
@@ -580,11 +580,11 @@ Public Class ClsFTPUploadV6
             Dim pintSuccess As Integer = 0
             Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO.ToUpper & "/"
             Dim pstrFile As String = ObjSettings.StrDOOGFilename
-            Dim pstrLocalPathFile As String = ObjSettings.StrCALRODOROfficePath & "\" & pstrFile
+            Dim pstrLocalPathFile As String = ObjSettings.StrCALRODOROfficePath & gstrPathSep & pstrFile
             ' The order guide zip name is the PDF name with ".PDF" replaced by ".ZIP". This
             ' replacement is case-sensitive as well.
             Dim pstrZipFilename As String = ObjSettings.StrDOOGFilename.Replace(".PDF", ".ZIP")
-            Dim pstrZipPathFile As String = ObjSettings.StrCALRODOROfficePath & "\" & pstrZipFilename
+            Dim pstrZipPathFile As String = ObjSettings.StrCALRODOROfficePath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrRemoteFolder & pstrZipFilename, pstrZipPathFile)
@@ -670,7 +670,7 @@ NotZipped:
 
             Dim pintSuccess As Integer = 0
             Dim pstrZipFilename As String = ObjSettings.StrDOHotListFilename.Replace(".CSV", ".ZIP")
-            Dim pstrZipPathFile As String = pstrLocalPath & "\" & pstrZipFilename
+            Dim pstrZipPathFile As String = pstrLocalPath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrRemoteFolder & "/" & pstrZipFilename, pstrZipPathFile)
@@ -764,7 +764,7 @@ NotZipped:
             ' Unlike the other DO paths, this one is not upper-cased.
             Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO & "/" & ObjSettings.StrDOSRFilename.Replace(".DOR", "") & "/"
             Dim pstrZipFilename As String = ObjSettings.StrDOSRFilename.Replace(".DOR", ".ZIP")
-            Dim pstrZipPathFile As String = ObjSettings.StrDOSRPath & "\" & pstrZipFilename
+            Dim pstrZipPathFile As String = ObjSettings.StrDOSRPath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrRemoteFolder & pstrZipFilename, pstrZipPathFile)
@@ -844,7 +844,7 @@ NotZipped:
             Dim pintSuccess As Integer = 0
             Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO & "/" & ObjSettings.StrDOSRFilename.Replace(".DOR", "") & "/"
             Dim pstrZipFilename As String = ObjSettings.StrDOAltSRFilename.Replace(".DOR", ".ZIP")
-            Dim pstrZipPathFile As String = ObjSettings.StrDOAltSRPath & "\" & pstrZipFilename
+            Dim pstrZipPathFile As String = ObjSettings.StrDOAltSRPath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrRemoteFolder & pstrZipFilename, pstrZipPathFile)
@@ -932,7 +932,7 @@ NotZipped:
 
             Dim pintSuccess As Integer = 0
             Dim pstrZipFilename As String = ObjSettings.StrDOVoidsFilename.Replace(".CSV", ".ZIP")
-            Dim pstrZipPathFile As String = ObjSettings.StrCALRODOROfficePath & "\" & pstrZipFilename
+            Dim pstrZipPathFile As String = ObjSettings.StrCALRODOROfficePath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrZipFilename, pstrZipPathFile)
@@ -1005,16 +1005,16 @@ NotZipped:
             Select Case ObjSettings.IntModeIndex
                 Case 0
                     pstrRemoteFolder += "S" & pstrSRNum.Trim().ToUpper()
-                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & "\S" & pstrSRNum.Trim()
+                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & gstrPathSep & "S" & pstrSRNum.Trim()
                 Case 1
                     pstrRemoteFolder += "C" & ObjSettings.StrCustNo.Trim().ToUpper()
-                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & "\C" & ObjSettings.StrCustNo.Trim()
+                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & gstrPathSep & "C" & ObjSettings.StrCustNo.Trim()
                 Case 2
                     pstrRemoteFolder += "C" & ObjSettings.StrCustNo.Trim().ToUpper()
-                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & "\C" & ObjSettings.StrCustNo.Trim()
+                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & gstrPathSep & "C" & ObjSettings.StrCustNo.Trim()
                 Case Else
                     pstrRemoteFolder += "S" & pstrSRNum.Trim().ToUpper()
-                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & "\S" & pstrSRNum.Trim()
+                    pstrLocalPath = ObjSettings.StrCALRODOROfficePath & gstrPathSep & "S" & pstrSRNum.Trim()
             End Select
 
             Dim pblnResult As Boolean = DownloadDOCustomerHistory(pstrRemoteFolder, pstrLocalPath, mstrDOSRLog, Mftp)
@@ -1060,7 +1060,7 @@ NotZipped:
             End If
 
             pstrZipFilename = pstrRemoteFile.Replace(".DOR", ".ZIP")
-            pstrZipPathFile = pstrLocalPath & "\" & pstrZipFilename
+            pstrZipPathFile = pstrLocalPath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
                 pintSuccess = pftp.GetFile(pstrRemoteFolder & "/" & pstrZipFilename, pstrZipPathFile)
@@ -1116,7 +1116,7 @@ NotZipped:
             ' "42" gives "C000042.OSH". Longer numbers are not cut, so "1234567" gives
             ' "C1234567.OSH".
             pstrRemoteFilename = "C" + pstrCustomer.Trim().PadLeft(6, "0"c) + ".OSH"
-            pstrLocalPathFile = ObjSettings.StrCALRODOROfficePath & "\" & pstrRemoteFilename
+            pstrLocalPathFile = ObjSettings.StrCALRODOROfficePath & gstrPathSep & pstrRemoteFilename
 
             pintSuccess = pftp.GetFile(pstrRempteFolder & "/" & pstrRemoteFilename, pstrLocalPathFile)
 

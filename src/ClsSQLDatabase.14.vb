@@ -268,7 +268,7 @@ Partial Public Class ClsSQLDatabase
             ' C:\Office\HL123.CSV, removing the path, "\HL" and ".CSV" leaves "123". These
             ' replacements are case-sensitive, so a differently cased HL or CSV stays in the ID.
             strID = pstrPathFile.Replace(ObjSettings.StrCALRODOROfficePath, "")
-            strID = strID.Replace("\HL", "")
+            strID = strID.Replace(gstrPathSep & "HL", "")
             strID = strID.Replace(".CSV", "")
 
             ' Rows are appended. The table has no key, so loading the same file twice without

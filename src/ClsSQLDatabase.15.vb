@@ -94,7 +94,7 @@ Partial Public Class ClsSQLDatabase
 
     End Function
 
-    Public ReadOnly Property ObjFile(ByVal pstrFilename As String) As ClsSELTAVOFile
+    Default Public ReadOnly Property ObjFile(ByVal pstrFilename As String) As ClsSELTAVOFile
         Get
             ' Each read replaces mobjFile. The first matching row whose Fill succeeds is returned.
             ' With no match, a failed Fill, a Nothing table or a DBNull name, an empty ClsSELTAVOFile
@@ -187,7 +187,7 @@ Partial Public Class ClsSQLDatabase
 
             ' The marker file in the CALRODOR path blocks every delete. The caller gets False and logs
             ' "Could not delete file".
-            If File.Exists(ModDEPGlobals.ObjSettings.StrCALRODORPath & "\KeepFiles.txt") Then
+            If File.Exists(ModDEPGlobals.ObjSettings.StrCALRODORPath & gstrPathSep & "KeepFiles.txt") Then
                 AddToLog("This file should not be deleted: " & pstrPathFile)
                 Return False
             End If

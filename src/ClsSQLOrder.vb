@@ -1201,7 +1201,7 @@ Public Class ClsSQLOrder
             End If
             ' If writing fails, lstrOrders stays empty. Nothing is sent, MoveLocalRCVFile returns
             ' at once, and the function still returns True after showing the error message.
-            If SaveToRCVFile(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename) = False Then
+            If SaveToRCVFile(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) = False Then
                 lstrMsg &= "***Error Order: " & mintOrderID & " (" & StrError & ")" & vbCrLf
             Else
                 If lstrOrders.Trim.Length = 0 Then
@@ -1244,12 +1244,12 @@ Public Class ClsSQLOrder
                 lstrMsg &= "Creating Directory. "
                 Directory.CreateDirectory(ObjSettings.StrLocalExportPath)
             End If
-            If File.Exists(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename) Then
+            If File.Exists(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) Then
                 lstrMsg &= "File exists so delete it. "
-                File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename)
+                File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename)
             End If
             lstr = ""
-            File.WriteAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename, lstr)
+            File.WriteAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename, lstr)
             lstrMsg &= "Create an empty file. "
             Return True
         Catch ex As Exception

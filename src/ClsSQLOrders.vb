@@ -384,7 +384,7 @@ Public Class ClsSQLOrders
                     If objOrder.LoadOrder(mdt.Rows(intRow)("OrderID").ToString) Then
                         If objOrder.LoadLines Then
                             'Add to txt file
-                            If objOrder.SaveToRCVFile(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename) = False Then
+                            If objOrder.SaveToRCVFile(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) = False Then
                                 ' The failed row is unselected so it does not stay picked for the
                                 ' next attempt. Its ID is also kept out of strOrdersToSend, so its
                                 ' status is not changed.
@@ -444,13 +444,13 @@ Public Class ClsSQLOrders
 
             ' Any file left from an earlier run is removed so its orders are not carried into this
             ' one.
-            If File.Exists(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename) Then
+            If File.Exists(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) Then
                 mstrMessage += "File exists so delete it. "
-                File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename)
+                File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename)
             End If
 
             Dim strContents As String = ""
-            File.WriteAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename, strContents)
+            File.WriteAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename, strContents)
             mstrMessage += "Create an empty file. "
 
             Return True
@@ -475,13 +475,13 @@ Public Class ClsSQLOrders
                 Directory.CreateDirectory(ObjSettings.StrLocalSavePath)
             End If
 
-            If File.Exists(ObjSettings.StrLocalSavePath & "\" & ObjSettings.StrRCVFilename) Then
+            If File.Exists(ObjSettings.StrLocalSavePath & gstrPathSep & ObjSettings.StrRCVFilename) Then
                 mstrMessage += "File exists so delete it. "
-                File.Delete(ObjSettings.StrLocalSavePath & "\" & ObjSettings.StrRCVFilename)
+                File.Delete(ObjSettings.StrLocalSavePath & gstrPathSep & ObjSettings.StrRCVFilename)
             End If
 
             Dim strContents As String = ""
-            File.WriteAllText(ObjSettings.StrLocalSavePath & "\" & ObjSettings.StrRCVFilename, strContents)
+            File.WriteAllText(ObjSettings.StrLocalSavePath & gstrPathSep & ObjSettings.StrRCVFilename, strContents)
             mstrMessage += "Create an empty file. "
 
             Return True
@@ -582,7 +582,7 @@ Public Class ClsSQLOrders
                     If objOrder.LoadOrder(mdt.Rows(intRow)("OrderID").ToString) Then
                         If objOrder.LoadLines Then
                             'Add to txt file
-                            If objOrder.SaveToRCVFile(ObjSettings.StrLocalSavePath & "\" & ObjSettings.StrRCVFilename) = False Then
+                            If objOrder.SaveToRCVFile(ObjSettings.StrLocalSavePath & gstrPathSep & ObjSettings.StrRCVFilename) = False Then
                                 mdt.Rows(intRow)("Selected") = "0"
                                 strFail += "***Error Order: " & mdt.Rows(intRow)("OrderID").ToString & " (" & objOrder.StrError & ")" & vbNewLine
                             ElseIf strOrdersToSend.Trim.Length = 0 Then

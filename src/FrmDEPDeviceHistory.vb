@@ -47,7 +47,7 @@ Public Class FrmDEPDeviceHistory
 
             ' LoadGrid must run before any click handler, because they all cast dg.DataSource to a
             ' DataTable.
-            dg.DataSource = mobjDeviceHistory.LoadDetails(mintFilterBy, mstrFilterBy)
+            dg.DataSource = mobjDeviceHistory.DtHistory(mintFilterBy, mstrFilterBy, 0, "")
             dg.AutoResizeColumns()
 
             Try

@@ -60,7 +60,7 @@ Public Class FrmDEPItemSearch
                 Throw New Exception("Restrict the search by entering a partial description, item# or scancode.")
             End If
 
-            dg.DataSource = mobjItemSearch.Filtered(mstrFilterBy, mstrSortBy, mblnSortDesc)
+            dg.DataSource = mobjItemSearch.DtHistory(mstrFilterBy, mstrSortBy, mblnSortDesc)
 
             dg.AutoResizeColumns()
 

@@ -320,7 +320,7 @@ Public Class FrmDEPTelxonImport
             mstrNewFileName = CreateNewOrderFilename(pdr)
 
             Dim strPath As String = ObjSettings.StrLocalExportPath
-            Dim strFile As String = strPath & "\" & mstrNewFileName
+            Dim strFile As String = strPath & gstrPathSep & mstrNewFileName
             Dim strData As String = ""
 
             If Directory.Exists(strPath) = False Then

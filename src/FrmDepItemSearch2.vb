@@ -107,7 +107,7 @@ Public Class FrmDEPItemSearch2
             If mstrFilterBy.Trim = "" Then
                 Throw New Exception("Restrict the search by entering a partial description, item# or scancode.")
             End If
-            dg.DataSource = mobjItemSearch.ListAll(mstrFilterBy, mstrSortBy, mblnSortDesc)
+            dg.DataSource = mobjItemSearch.DtHistory(mstrFilterBy, mstrSortBy, mblnSortDesc)
             If dg.RowCount = 0 Then
                 ' Fallback when nothing matches: the same criteria are retried against each
                 ' scancode column. For example, "Item like 'ABC%' " becomes "(UPC1 like 'ABC%'  or
@@ -121,7 +121,7 @@ Public Class FrmDEPItemSearch2
                 mstrFilterBy &= " or " & lstrSearch
                 lstrSearch = lstrSearch.Replace("UPC3", "UPC4")
                 mstrFilterBy &= " or " & lstrSearch & " ) "
-                dg.DataSource = mobjItemSearch.ListAll(mstrFilterBy, "Item", mblnSortDesc)
+                dg.DataSource = mobjItemSearch.DtHistory(mstrFilterBy, "Item", mblnSortDesc)
             End If
             dg.AutoResizeColumns()
             If dg.RowCount = 0 Then Throw New Exception("No data found")
@@ -194,7 +194,7 @@ Public Class FrmDEPItemSearch2
     End Function
 
     ''' <summary>
-    ''' Builds the search expression passed to ListAll, joining criteria with AND. Values are
+    ''' Builds the search expression passed to DtHistory, joining criteria with AND. Values are
     ''' upper-cased and single quotes doubled. An empty result means no criteria were given.
     ''' </summary>
     Private Function StrFilter() As String

@@ -406,7 +406,7 @@ Partial Public Class FrmZALVERIAOrderEdit
         Catch ex As Exception
             mstrError = ex.Message
             ObjSettings.strDBCnnLog &= "***: " & mstrError & "." & vbNewLine
-            StrMessage(mstrError, 0)
+            Me.StrMessage(mstrError, 0)
             TxtEnteredData.Text = ""
             Return False
         End Try

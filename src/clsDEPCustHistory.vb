@@ -263,7 +263,7 @@ Public Class ClsDEPCustHistory
             ' "c001234.osh" keeps its letters even though GetFiles matches it.
             strFileCustNum = pstrPathFile
             strFileCustNum = strFileCustNum.Replace(ObjSettings.StrDOSRPath, "")
-            strFileCustNum = strFileCustNum.Replace("\C", "")
+            strFileCustNum = strFileCustNum.Replace(gstrPathSep & "C", "")
             strFileCustNum = strFileCustNum.Replace(".OSH", "")
 
             Using conMaster As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
@@ -454,7 +454,7 @@ Public Class ClsDEPCustHistory
 
             strFileCustNum = pstrPathFile
             strFileCustNum = strFileCustNum.Replace(ObjSettings.StrDOSRPath, "")
-            strFileCustNum = strFileCustNum.Replace("\C", "")
+            strFileCustNum = strFileCustNum.Replace(gstrPathSep & "C", "")
             strFileCustNum = strFileCustNum.Replace(".OSH", "")
 
             Using conMaster As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
@@ -645,7 +645,7 @@ Public Class ClsDEPCustHistory
 
             strFileCustNum = pstrPathFile
             strFileCustNum = strFileCustNum.Replace(ObjSettings.StrDOAltSRPath, "")
-            strFileCustNum = strFileCustNum.Replace("\C", "")
+            strFileCustNum = strFileCustNum.Replace(gstrPathSep & "C", "")
             strFileCustNum = strFileCustNum.Replace(".OSH", "")
 
             Using conMaster As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)

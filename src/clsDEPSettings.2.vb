@@ -97,27 +97,27 @@ Partial Public Class ClsDEPSettings
     ''' </summary>
     Public ReadOnly Property StrItemPathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrImportItemFile + StrImportItemFileExt
+            Return StrLocalImportPath + gstrPathSep + StrImportItemFile + StrImportItemFileExt
         End Get
     End Property
     Public ReadOnly Property StrClassPathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrImportClassFile + StrImportClassFileExt
+            Return StrLocalImportPath + gstrPathSep + StrImportClassFile + StrImportClassFileExt
         End Get
     End Property
     Public ReadOnly Property StrCustomerPathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrImportCustFile + StrImportCustFileExt
+            Return StrLocalImportPath + gstrPathSep + StrImportCustFile + StrImportCustFileExt
         End Get
     End Property
     Public ReadOnly Property StrScanPathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrImportScanFile + StrImportScanFileExt
+            Return StrLocalImportPath + gstrPathSep + StrImportScanFile + StrImportScanFileExt
         End Get
     End Property
     Public ReadOnly Property StrPricePathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrPriceFilename
+            Return StrLocalImportPath + gstrPathSep + StrPriceFilename
         End Get
     End Property
     ''' <summary>
@@ -125,13 +125,13 @@ Partial Public Class ClsDEPSettings
     ''' </summary>
     Public ReadOnly Property StrAltPricePathFile As String
         Get
-            Return StrLocalImportPath + "\" + StrAltPriceFilename
+            Return StrLocalImportPath + gstrPathSep + StrAltPriceFilename
         End Get
     End Property
     '   Test File
     Public ReadOnly Property StrTestPathFile As String
         Get
-            Return StrLocalExportPath + "\" + mstrTestFile
+            Return StrLocalExportPath + gstrPathSep + mstrTestFile
         End Get
     End Property
 
@@ -164,7 +164,7 @@ Partial Public Class ClsDEPSettings
     ''' </summary>
     Public ReadOnly Property StrDOOGPathFile As String
         Get
-            Return StrCALRODOROfficePath + "\" + StrDOOGFilename
+            Return StrCALRODOROfficePath + gstrPathSep + StrDOOGFilename
         End Get
     End Property
     Public ReadOnly Property StrDOHotListFilename As String
@@ -174,7 +174,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrDOHotListPathFile As String
         Get
-            Return StrCALRODOROfficePath + "\" + StrDOHotListFilename
+            Return StrCALRODOROfficePath + gstrPathSep + StrDOHotListFilename
         End Get
     End Property
     Public ReadOnly Property StrDOVoidsFilename As String
@@ -184,7 +184,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrDOVoidsPathFile As String
         Get
-            Return StrCALRODOROfficePath + "\" + StrDOVoidsFilename
+            Return StrCALRODOROfficePath + gstrPathSep + StrDOVoidsFilename
         End Get
     End Property
 #End Region
@@ -208,9 +208,9 @@ Partial Public Class ClsDEPSettings
         Get
             Select Case IntModeIndex
                 Case 0
-                    Return StrCALRODOROfficePath + "\S" + StrSlsmnNo.Trim()
+                    Return StrCALRODOROfficePath + gstrPathSep + "S" + StrSlsmnNo.Trim()
                 Case Else
-                    Return StrCALRODOROfficePath + "\C" + StrCustNo.Trim()
+                    Return StrCALRODOROfficePath + gstrPathSep + "C" + StrCustNo.Trim()
             End Select
         End Get
     End Property
@@ -233,7 +233,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrDOSRPathFilename As String
         Get
-            Return StrDOSRPath + "\" + StrDOSRFilename
+            Return StrDOSRPath + gstrPathSep + StrDOSRFilename
         End Get
     End Property
 
@@ -306,7 +306,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrRCVDataPathFile As String
         Get
-            Return mstrLocalExportPath + "\" + StrRCVDataFilename
+            Return mstrLocalExportPath + gstrPathSep + StrRCVDataFilename
         End Get
     End Property
 
@@ -373,7 +373,7 @@ Partial Public Class ClsDEPSettings
         Get
             Select Case IntModeIndex
                 Case 0
-                    Return StrCALRODOROfficePath + "\S" + StrAltSRNos.Trim
+                    Return StrCALRODOROfficePath + gstrPathSep + "S" + StrAltSRNos.Trim
                 Case Else
                     Return ""
             End Select
@@ -395,7 +395,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrDOAltSRPathFilename As String
         Get
-            Return StrDOAltSRPath + "\" + StrDOAltSRFilename
+            Return StrDOAltSRPath + gstrPathSep + StrDOAltSRFilename
         End Get
     End Property
 
@@ -422,7 +422,7 @@ Partial Public Class ClsDEPSettings
         Get
             ' The folder comes from the shared settings object in modDEPGlobals, not from this
             ' instance's paths.
-            Return modDEPGlobals.ObjSettings.StrCALRODORPath + "\" + StrRCVINIFilename
+            Return modDEPGlobals.ObjSettings.StrCALRODORPath + gstrPathSep + StrRCVINIFilename
         End Get
     End Property
 
@@ -442,7 +442,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrRCVDefaultINIPathFile As String
         Get
-            Return modDEPGlobals.ObjSettings.StrCALRODORPath + "\" + StrRCVDefaultINIFilename
+            Return modDEPGlobals.ObjSettings.StrCALRODORPath + gstrPathSep + StrRCVDefaultINIFilename
         End Get
     End Property
 

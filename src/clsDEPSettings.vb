@@ -415,7 +415,7 @@ Partial Public Class ClsDEPSettings
 	''' under "C:\CALRODOR". Setting StrCALRODORPath later changes only this field and leaves every derived
 	''' path where it was.
 	''' </summary>
-	Private mstrCALRODORPath As String = "C:\CALRODOR"
+	Private mstrCALRODORPath As String = If(gstrPathSep = "\", "C:\CALRODOR", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/CALRODOR")
 	Private mstrInstallPath As String = gstrInstallPath
 	''' <summary>
 	''' Reading StrCALRODORPath here works only because mstrCALRODORPath is declared, and so initialized, on
@@ -423,23 +423,23 @@ Partial Public Class ClsDEPSettings
 	''' would copy Nothing instead of "C:\CALRODOR".
 	''' </summary>
 	Private mstrINIPath as String = StrCALRODORPath		'folder for APP.ini when needed / default = StrCALRODORPath
-	Private mstrLabelSheetPath As String = mstrCALRODORPath & "\LabelSheets"
-	Private mstrLabelVersionsPath As String = mstrCALRODORPath & "\LabelVersions"
-	Private mstrLabelAutoBatchesPath As String = mstrCALRODORPath & "\LabelAutoBatches"
-	Private mstrLabelAutoBatchesSavePath As String = mstrCALRODORPath & "\LabelSaveBatches"
-	Private mstrLibraryPath As String = mstrCALRODORPath & "\Library"
-	Private mstrSettingsPath As String = mstrCALRODORPath & "\Settings"
-	Private mstrTempPath As String = mstrCALRODORPath & "\Temp"
-	Private mstrOrderSheetPath As String = mstrCALRODORPath & "\OrderSheets"			'orders to create pdf order sheet
-	Private mstrAudioPath As String = mstrCALRODORPath & "\Audio"
-	Private mstrLocalImportPath As String = mstrCALRODORPath & "\FilesToImport"			'os file path for files to import to CALRODOR Express
-	Private mstrLocalExportPath As String = mstrCALRODORPath & "\OrdersToExport"		'os file path for files to export / temp files for upload to the PC
-	Private mstrLocalSavePath As String = mstrCALRODORPath & "\SavedOrders"				'file path for saving orders
+	Private mstrLabelSheetPath As String = mstrCALRODORPath & gstrPathSep & "LabelSheets"
+	Private mstrLabelVersionsPath As String = mstrCALRODORPath & gstrPathSep & "LabelVersions"
+	Private mstrLabelAutoBatchesPath As String = mstrCALRODORPath & gstrPathSep & "LabelAutoBatches"
+	Private mstrLabelAutoBatchesSavePath As String = mstrCALRODORPath & gstrPathSep & "LabelSaveBatches"
+	Private mstrLibraryPath As String = mstrCALRODORPath & gstrPathSep & "Library"
+	Private mstrSettingsPath As String = mstrCALRODORPath & gstrPathSep & "Settings"
+	Private mstrTempPath As String = mstrCALRODORPath & gstrPathSep & "Temp"
+	Private mstrOrderSheetPath As String = mstrCALRODORPath & gstrPathSep & "OrderSheets"			'orders to create pdf order sheet
+	Private mstrAudioPath As String = mstrCALRODORPath & gstrPathSep & "Audio"
+	Private mstrLocalImportPath As String = mstrCALRODORPath & gstrPathSep & "FilesToImport"			'os file path for files to import to CALRODOR Express
+	Private mstrLocalExportPath As String = mstrCALRODORPath & gstrPathSep & "OrdersToExport"		'os file path for files to export / temp files for upload to the PC
+	Private mstrLocalSavePath As String = mstrCALRODORPath & gstrPathSep & "SavedOrders"				'file path for saving orders
 	''' <summary>
 	''' With the defaults this is the same folder as mstrTempPath, "C:\CALRODOR\Temp".
 	''' </summary>
-	Private mstrLocalTempPath As String = mstrCALRODORPath & "\Temp"					'file path for temp files
-	Private mstrRetailLabelsPath As String = mstrCALRODORPath & "\RetailLabels"		'retail inventory excel pdf  lab function label files
+	Private mstrLocalTempPath As String = mstrCALRODORPath & gstrPathSep & "Temp"					'file path for temp files
+	Private mstrRetailLabelsPath As String = mstrCALRODORPath & gstrPathSep & "RetailLabels"		'retail inventory excel pdf  lab function label files
 
 	Private mstrImportItemFile As String = "ITEMS"
 	Private mstrImportItemFileExt As String = ".DAT"
@@ -457,23 +457,23 @@ Partial Public Class ClsDEPSettings
 	''' Depends on mstrLocalExportPath being declared above. With the defaults this gives
 	''' "C:\CALRODOR\OrdersToExport\Test.DAT".
 	''' </summary>
-	Private mstrTestPathFile As String = mstrLocalExportPath & "\" & mstrTestFile	'file name and path to export for testing, connection only
+	Private mstrTestPathFile As String = mstrLocalExportPath & gstrPathSep & mstrTestFile	'file name and path to export for testing, connection only
 
-	Private mstrCALRODOROfficePath As String = mstrCALRODORPath & "\CALRODOROffice"
+	Private mstrCALRODOROfficePath As String = mstrCALRODORPath & gstrPathSep & "CALRODOROffice"
 
 	Private mstrDeviceFile As String = "Device.DAT"
 	''' <summary>
 	''' Same ordering rule as the test file. With the defaults this gives
 	''' "C:\CALRODOR\OrdersToExport\Device.DAT".
 	''' </summary>
-	Private mstrDevicePathFile As String = mstrLocalExportPath & "\" & mstrDeviceFile  'file name and path to export contains device settings
+	Private mstrDevicePathFile As String = mstrLocalExportPath & gstrPathSep & mstrDeviceFile  'file name and path to export contains device settings
 
 	Private mstrDBFilename As String = "DEData.db"
 	''' <summary>
 	''' The database file sits in the import folder, not the CALRODOR root. With the defaults this gives
 	''' "C:\CALRODOR\FilesToImport\DEData.db".
 	''' </summary>
-	Private mstrDBPathFile As String = mstrLocalImportPath & "\" & mstrDBFilename
+	Private mstrDBPathFile As String = mstrLocalImportPath & gstrPathSep & mstrDBFilename
 
 	'File / Version property variables
 	Private mblnNewVersion As Boolean = False
@@ -672,9 +672,9 @@ Partial Public Class ClsDEPSettings
 	''' Declared without As, so this and the next three load paths are Object fields holding
 	''' strings. Their defaults are fixed drive paths that do not follow StrCALRODORPath.
 	''' </summary>
-	Private mstrPathFileLoadText = "C:\CALRODOR\DEItems.txt"		'item file (yet to be tabulated) to process and save using a text file to a database.
-	Private mstrPathFileLoadCSV = "C:\CALRODOR\DEItems.csv"		'item file (yet to be tabulated) to process and save using a text file to a database.
-	Private mstrPathFileLoadOPL9728CSV = "C:\CALRODOR\DATA.TXT"		'item file (yet to be tabulated) FROM OPL9728 device to process and save using a text file to a database.
+	Private mstrPathFileLoadText = mstrCALRODORPath & gstrPathSep & "DEItems.txt"		'item file (yet to be tabulated) to process and save using a text file to a database.
+	Private mstrPathFileLoadCSV = mstrCALRODORPath & gstrPathSep & "DEItems.csv"		'item file (yet to be tabulated) to process and save using a text file to a database.
+	Private mstrPathFileLoadOPL9728CSV = mstrCALRODORPath & gstrPathSep & "DATA.TXT"		'item file (yet to be tabulated) FROM OPL9728 device to process and save using a text file to a database.
 	Private mstrPathFileLoadCS3070 = "I:\Scanned Barcodes\Barcodes.txt"		'item file (yet to be tabulated) to process and save using a text file to a database.
 	''' <summary>
 	''' An Object holding the text "True", not a Boolean. Code that reads it has to convert or
@@ -712,9 +712,9 @@ Partial Public Class ClsDEPSettings
     ''' </summary>
     Private gstrHKEY = "HKEY_CURRENT_USER\SOFTWARE\SELTAVO\NorleNo\"
 
-    Private mstrPDFOrder As String = mstrCALRODORPath & "\NorleNoOrder.pdf"
-	Private mstrPDFFilename As String = mstrCALRODORPath & "\NorleNoQtyScans.pdf"
-	Private mstrPDFLabel As String = mstrCALRODORPath & "\Item.pdf"
+    Private mstrPDFOrder As String = mstrCALRODORPath & gstrPathSep & "NorleNoOrder.pdf"
+	Private mstrPDFFilename As String = mstrCALRODORPath & gstrPathSep & "NorleNoQtyScans.pdf"
+	Private mstrPDFLabel As String = mstrCALRODORPath & gstrPathSep & "Item.pdf"
 	''' <summary>
 	''' Unlike the Obj properties, these two are created as soon as each settings object is built,
 	''' not on first use.

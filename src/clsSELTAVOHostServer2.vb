@@ -277,7 +277,7 @@ Public Class ClsSELTAVOHostServer2
                 Directory.CreateDirectory(ObjSettings.StrLocalExportPath)
             End If
 
-            If File.Exists(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename) Then
+            If File.Exists(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename) Then
                 mstrMessage = "Device Code test successful"
             Else
                 ' A successful download means the server already holds a device file under this
@@ -289,7 +289,7 @@ Public Class ClsSELTAVOHostServer2
                     Return False
                 End If
                 strFileText = ObjSettings.CreateDeviceRecord()
-                File.WriteAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename, strFileText)
+                File.WriteAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename, strFileText)
                 mstrMessage = "Device Code test successful"
             End If
 
@@ -334,7 +334,7 @@ Public Class ClsSELTAVOHostServer2
                 ' result is not checked. The local device file is deleted either way.
                 If DownloadDeviceFile() Then
                     WriteActivateMessageToDAT()
-                    File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename)
+                    File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename)
                 Else
                     Return False
                 End If
@@ -346,7 +346,7 @@ Public Class ClsSELTAVOHostServer2
                 ObjSettings.IntModeIndex = 1 ' catalog (no customer yet)
                 If DownloadDeviceFile() Then
                     WriteActivateMessageToDAT()
-                    File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename)
+                    File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename)
                     Return True
                 Else
                     Return False
@@ -356,7 +356,7 @@ Public Class ClsSELTAVOHostServer2
                 ObjSettings.IntModeIndex = 0 ' customer
                 If DownloadDeviceFile() Then
                     WriteActivateMessageToDAT()
-                    File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename)
+                    File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename)
                     Return True
                 Else
                     Return False
@@ -590,7 +590,7 @@ Public Class ClsSELTAVOHostServer2
             strOutLine &= "on " & Now() & vbCrLf
             strOutLine &= ".....by " & Application.LocalUserAppDataPath & vbCrLf
 
-            File.AppendAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename, strOutLine)
+            File.AppendAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename, strOutLine)
             If UploadDeviceFile() Then
             Else
                 ObjEvents.WriteToLog(343, "Test file could not be sent. " & mstrError, EventLogEntryType.Warning)
@@ -633,7 +633,7 @@ Public Class ClsSELTAVOHostServer2
             strOutLine &= "on " & Now() & vbCrLf
             strOutLine &= ".....by " & Application.LocalUserAppDataPath & vbCrLf
 
-            File.AppendAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVDataFilename, strOutLine)
+            File.AppendAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVDataFilename, strOutLine)
             If UploadDeviceFile() Then
             Else
                 ObjEvents.WriteToLog(343, "Orders could not be sent. " & mstrError, EventLogEntryType.Warning)
@@ -898,7 +898,7 @@ Public Class ClsSELTAVOHostServer2
             mstrMessage = ""
             mstrError = ""
 
-            strPathFILEITEMDAT = ObjSettings.StrLocalImportPath & "\" & ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
+            strPathFILEITEMDAT = ObjSettings.StrLocalImportPath & gstrPathSep & ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
             FILEITEMDAT = ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
 
             If MobjFTP.DownloadDATFiles(False, True, False, False, False, False) Then
@@ -945,7 +945,7 @@ Public Class ClsSELTAVOHostServer2
             mstrMessage = ""
             mstrError = ""
 
-            strPathFILEITEMDAT = ObjSettings.StrLocalImportPath & "\" & ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
+            strPathFILEITEMDAT = ObjSettings.StrLocalImportPath & gstrPathSep & ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
             FILEITEMDAT = ObjSettings.StrImportItemFile & ObjSettings.StrImportItemFileExt 'ITEMS.DAT
 
             mstrMessage = "Downloaded Item file. "
@@ -1090,7 +1090,7 @@ Public Class ClsSELTAVOHostServer2
             ' ".prc" name is left unchanged, so the zip path then equals the plain price file
             ' path.
             pstrZipFile = pstrZipFile.Replace(".PRC", ".ZIP") 'PRICES.PRC to PRICES.ZIP
-            pstrPathZipFile = ObjSettings.StrLocalImportPath & "\" & pstrZipFile
+            pstrPathZipFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrZipFile
 
             If MobjFTP.DownloadDATFiles(False, False, False, False, True, False) Then
 
@@ -1126,7 +1126,7 @@ Public Class ClsSELTAVOHostServer2
 
             ' only clear if in table, this solves a problem where you add a price file where there wasn't one before
             ' in the build process and need to clear.
-            If ObjSettings.ObjDatabase.DictFiles(ObjSettings.StrPriceFilename).IntLines > 0 Then
+            If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrPriceFilename).IntLines > 0 Then
                 ' Clear db tables
                 If ObjSettings.ObjPrice.ClearPrices() Then
                 Else
@@ -1175,7 +1175,7 @@ Public Class ClsSELTAVOHostServer2
 
             ' only clear if in table, this solves a problem where you add a price file where there wasn't one before
             ' in the build process and need to clear.
-            If ObjSettings.ObjDatabase.DictFiles(ObjSettings.StrPriceFilename).IntLines > 0 Then
+            If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrPriceFilename).IntLines > 0 Then
                 ' Clear db tables
                 If ObjSettings.ObjPrice.ClearPrices() Then
                 Else
@@ -1228,7 +1228,7 @@ Public Class ClsSELTAVOHostServer2
             blnZipped = 1
             pstrZipFile = ObjSettings.StrAltPriceFilename
             pstrZipFile = pstrZipFile.Replace(".PRC", ".ZIP") 'PRICES.PRC to PRICES.ZIP
-            pstrPathZipFile = ObjSettings.StrLocalImportPath & "\" & pstrZipFile
+            pstrPathZipFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrZipFile
 
             If blnZipped Then
 
@@ -1416,14 +1416,14 @@ Public Class ClsSELTAVOHostServer2
 
             ' Clear db tables
             If ObjSettings.IntModeIndex = 0 Then
-                If ObjSettings.ObjDatabase.DictFiles(ObjSettings.StrDOSRFilename).IntLines > 0 Then
+                If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrDOSRFilename).IntLines > 0 Then
                     If ObjSettings.ObjCustHistory.ClearCustHistory() Then
                     Else
                         mstrHostLog &= "Could not clear CustHistory table. " & vbCrLf
                     End If
                 End If
             ElseIf ObjSettings.IntModeIndex = 1 Then
-                If ObjSettings.ObjDatabase.DictFiles(ObjSettings.StrDOSRFilename).IntLines > 0 Then
+                If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrDOSRFilename).IntLines > 0 Then
                     If ObjSettings.ObjCustHistory.ClearCustHistory() Then
                     Else
                         mstrHostLog &= "Could not clear CustHistory table. " & vbCrLf
@@ -1567,15 +1567,15 @@ Public Class ClsSELTAVOHostServer2
                 Directory.CreateDirectory(ObjSettings.StrLocalExportPath)
             End If
 
-            If File.Exists(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename) Then
+            If File.Exists(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) Then
                 mstrMessage &= "File exists so delete it. "
-                File.Delete(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename)
+                File.Delete(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename)
             End If
 
             ' The RCV file is always written with zero bytes. Any earlier copy was deleted just
             ' above.
             strFileText = ""
-            File.WriteAllText(ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename, strFileText)
+            File.WriteAllText(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename, strFileText)
             mstrMessage &= "Create an empty file. "
 
             Return True
@@ -1591,7 +1591,7 @@ Public Class ClsSELTAVOHostServer2
             mstrMessage = ""
             mstrError = ""
 
-            Dim strLocalPathFile As String = ObjSettings.StrLocalExportPath & "\" & ObjSettings.StrRCVFilename
+            Dim strLocalPathFile As String = ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename
             Dim strLocalFile As String = ObjSettings.StrRCVFilename
 
             ' One retry with identical arguments. If only the retry succeeds, mstrMessage keeps
@@ -1640,7 +1640,7 @@ Public Class ClsSELTAVOHostServer2
                 Dim aryFi As FileInfo() = di.GetFiles("S*.ORD")
                 Dim fi As FileInfo
                 For Each fi In aryFi
-                    strDestinationFile = ObjSettings.StrLocalSavePath & "\" & fi.Name
+                    strDestinationFile = ObjSettings.StrLocalSavePath & gstrPathSep & fi.Name
                     ' FileInfo.MoveTo throws if the destination exists, so an older saved copy
                     ' with the same name is deleted first. Example: S1.ORD replaces the S1.ORD in
                     ' the save folder.

@@ -658,7 +658,7 @@ Partial Public Class frmDEPOrderEdit
                     End If
                 Else
                     ' Every other file is opened by its shell association from the office folder.
-                    System.Diagnostics.Process.Start(ObjSettings.StrCALRODOROfficePath & "\" & strFile)
+                    System.Diagnostics.Process.Start(ObjSettings.StrCALRODOROfficePath & gstrPathSep & strFile)
                 End If
             Catch exc As System.ComponentModel.Win32Exception
                 MessageBox.Show(exc.Message)

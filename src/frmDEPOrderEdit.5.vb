@@ -435,7 +435,7 @@ Partial Public Class frmDEPOrderEdit
         Catch ex As Exception
             mstrError = ex.Message
             ObjSettings.strDBCnnLog &= ("***: " & mstrError & "." & vbNewLine)
-            StrMessage(mstrError, 0)
+            Me.StrMessage(mstrError, 0)
             GetItemDetailsForOrder = False
 
         End Try

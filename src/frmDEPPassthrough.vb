@@ -80,7 +80,7 @@ Public Class FrmDEPPassthrough
             mlngCommPort = Val(ObjSettings.StrColDevPort)
 
             'get customer record
-            lblCustomer.Text = ObjSettings.ObjDatabase.DtCusts(1)(1) & "-" & ObjSettings.ObjDatabase.DtCusts(1)(2)
+            lblCustomer.Text = ObjSettings.ObjDatabase.DtCusts.Rows(1)(1) & "-" & ObjSettings.ObjDatabase.DtCusts.Rows(1)(2)
             Return True
         Catch ex As Exception
             mstrError = ex.Message

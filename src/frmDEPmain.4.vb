@@ -742,7 +742,6 @@ Partial Public Class frmDEPmain
         Return blnRtn
     End Function
 
-    Private WithEvents FtpV2 As ClsWinSCPvb
 
 #End Region
 

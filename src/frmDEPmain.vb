@@ -52,6 +52,5 @@ Partial Public Class frmDEPmain
     Friend WithEvents RdoSelectAll As RadioButton
     Friend WithEvents DymoPrinterToolStripMenuItem As ToolStripMenuItem
 
-    Private mstrFTPLicense As String
 
 End Class

@@ -18,14 +18,18 @@ Module modDEPGlobals
     ''' gdateNull is separate from DteNull (1/1/1900). Check a date against the marker that was used
     ''' to set it.
     ''' </summary>
-    Public gdateNull As Date = "1/1/2000"
-    Private gdateToExpire As Date = "9/30/2050"
+    Public gdateNull As Date = #1/1/2000#
+    Private gdateToExpire As Date = #9/30/2050#
     ''' <summary>
     ''' Sentinels that mark missing values. DblNull is -0.01 so that a real zero stays distinct from
     ''' missing.
     ''' </summary>
     Private gstrNull As String = ":NULL:"
-    Private gdteNull As Date = "1/1/1900"
+    ''' <summary>
+    ''' Joins folder and file names: "\" on Windows, "/" where that is the separator.
+    ''' </summary>
+    Public gstrPathSep As String = IO.Path.DirectorySeparatorChar
+    Private gdteNull As Date = #1/1/1900#
     Private gdblNull As Double = -0.01
     Private gblnOrderTypesChanged As Boolean = True
     Private mstrScanTypes As String = "Opticon USB,Text File,CSV File,Symbol CS1504,SELTAVO Text File,Telxon,Opticon OPL9728,Motorola CS3070,BlueTooth Scanner"
@@ -40,6 +44,41 @@ Module modDEPGlobals
         inteCS3070 = 7
         inteBTScanner = 8
         inteCount = 9
+    End Enum
+    Public Enum gScanType
+        Telxon = EnumScanType.inteTelxon
+        Ticker = EnumScanType.inteCount
+    End Enum
+    Public Enum enumScannerTypes
+        Opticon_1D = EnumScanType.inteOpticon2001
+        Text_File = EnumScanType.inteTextFile
+        ASCII_CSV_File = EnumScanType.inteCSVFile
+        Opticon_9728_X_2D_SG = EnumScanType.inteOPL9728
+        Opticon_T6_1D = EnumScanType.inteCS3070
+    End Enum
+    Public Enum EnumOrderType
+        DE = 2
+        DI = 4
+    End Enum
+    Public Enum ENUM_ORDER_TYPE
+        DO_NEW = 3
+    End Enum
+    Public Enum ENUM_FILTER_BY
+        ALL_PRODUCTS = 0
+        CATEGORY = 1
+        SALES_CLASS = 2
+        PRODUCT_CLASS = 3
+        PRODUCT_HEADING = 4
+    End Enum
+    Public Enum POSErrorEnum
+        ErrorState = 0
+        CriticalErrorState = 1
+    End Enum
+    Public Enum enumMessageTypes
+        Error_Message = 1
+    End Enum
+    Public Enum eidtColumnList
+        intRecordNum = EnumIDTColumns.inteColTopic
     End Enum
     Public strFDTColumns As String = "Filename,Created,Modified,Lines"
     Public strFDTColumn() As String = strFDTColumns.Split(",")

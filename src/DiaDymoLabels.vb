@@ -1,0 +1,3 @@
+Public Class DiaDymoLabels
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class DiaZALVERIAProductCatalog
+    Inherits System.Windows.Forms.Form
+End Class

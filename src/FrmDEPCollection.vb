@@ -1,0 +1,3 @@
+Public Class FrmDEPCollection
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmDEPHistory
+    Inherits System.Windows.Forms.Form
+End Class

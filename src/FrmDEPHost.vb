@@ -1,0 +1,3 @@
+Public Class FrmDEPHost
+    Inherits System.Windows.Forms.Form
+End Class

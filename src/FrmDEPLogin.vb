@@ -1,0 +1,3 @@
+Public Class FrmDEPLogin
+    Inherits System.Windows.Forms.Form
+End Class

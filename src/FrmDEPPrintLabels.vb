@@ -1,0 +1,6 @@
+Public Class FrmDEPPrintLabels
+    Inherits System.Windows.Forms.Form
+    Public Sub Dialog_Load()
+        Me.ShowDialog()
+    End Sub
+End Class

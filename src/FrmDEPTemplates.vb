@@ -1,0 +1,3 @@
+Public Class FrmDEPTemplates
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class diaDEPLabels
+    Inherits System.Windows.Forms.Form
+End Class

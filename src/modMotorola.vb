@@ -1,0 +1,8 @@
+Module modMotorola
+    Public Function GetBarcodes() As ClsSELTAVOBarcodes
+        Return New ClsSELTAVOBarcodes
+    End Function
+    Public Function ClearScanner() As Boolean
+        Return False
+    End Function
+End Module
