@@ -1,5 +1,6 @@
 Imports PdfSharp
 Imports PdfSharp.Drawing
+Imports PdfSharp.Fonts
 Imports PdfSharp.Pdf
 
 ''' <summary>
@@ -16,6 +17,14 @@ Public Class ClsPDFSharp
     Private mobjPen As XPen = XPens.Black
     Private mblnFooterPageOf As Boolean = False
     Private msngMargin As Single = 36
+
+    Shared Sub New()
+        ' Off Windows, PdfSharp cannot read fonts through GDI: the fonts come from the system's
+        ' font files instead.
+        If gstrPathSep <> "\" AndAlso GlobalFontSettings.FontResolver Is Nothing Then
+            GlobalFontSettings.FontResolver = New ClsFileFontResolver()
+        End If
+    End Sub
 
     Public Sub New()
         mobjDoc = New PdfDocument()
@@ -113,4 +122,20 @@ Public Class ClsPDFSharp
     Public Sub PrintBox(ByVal psngX As Single, ByVal psngY As Single, ByVal psngWidth As Single, ByVal psngHeight As Single)
         mobjGfx.DrawRectangle(mobjPen, psngX, psngY, psngWidth, psngHeight)
     End Sub
+End Class
+
+''' <summary>
+''' Gives PdfSharp every font family as DejaVu Sans (regular or bold) from the system's font files.
+''' </summary>
+Friend Class ClsFileFontResolver
+    Implements IFontResolver
+    Private Const mstrFontPath As String = "/usr/share/fonts/truetype/dejavu/"
+
+    Public Function ResolveTypeface(familyName As String, isBold As Boolean, isItalic As Boolean) As FontResolverInfo Implements IFontResolver.ResolveTypeface
+        Return New FontResolverInfo(If(isBold, "DejaVuSans-Bold", "DejaVuSans"))
+    End Function
+
+    Public Function GetFont(faceName As String) As Byte() Implements IFontResolver.GetFont
+        Return System.IO.File.ReadAllBytes(mstrFontPath & faceName & ".ttf")
+    End Function
 End Class
