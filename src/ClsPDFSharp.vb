@@ -115,6 +115,13 @@ Public Class ClsPDFSharp
         If pobjImage IsNot Nothing Then mobjGfx.DrawImage(pobjImage, psngX, psngY)
     End Sub
 
+    ''' <summary>
+    ''' Draws the bar code with its anchor at the point given, in the current brush.
+    ''' </summary>
+    Public Sub PrintBarCode(ByVal pobjBarCode As BarCodes.BarCode, ByVal psngX As Single, ByVal psngY As Single)
+        mobjGfx.DrawBarCode(pobjBarCode, mobjBrush, New XPoint(psngX, psngY))
+    End Sub
+
     Public Sub PrintLine(ByVal psngX1 As Single, ByVal psngY1 As Single, ByVal psngX2 As Single, ByVal psngY2 As Single)
         mobjGfx.DrawLine(mobjPen, psngX1, psngY1, psngX2, psngY2)
     End Sub

@@ -156,13 +156,13 @@ Partial Class FrmDEPTelxonImport
         Me.dgOrdLines.Margin = New System.Windows.Forms.Padding(6)
         Me.dgOrdLines.Name = "dgOrdLines"
         Me.dgOrdLines.ReadOnly = True
-        Me.dgOrdLines.Size = New System.Drawing.Size(716, 308)
+        Me.dgOrdLines.Size = New System.Drawing.Size(716, 259)
         Me.dgOrdLines.TabIndex = 1
         '
         'OK_Button
         '
         Me.OK_Button.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.OK_Button.Location = New System.Drawing.Point(805, 323)
+        Me.OK_Button.Location = New System.Drawing.Point(604, 428)
         Me.OK_Button.Margin = New System.Windows.Forms.Padding(6)
         Me.OK_Button.Name = "OK_Button"
         Me.OK_Button.Size = New System.Drawing.Size(123, 37)

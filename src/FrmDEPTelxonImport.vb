@@ -37,7 +37,7 @@ Public Class FrmDEPTelxonImport
     ''' <summary>
     ''' Errors from control setup go to the label, so the port check below still runs.
     ''' </summary>
-    Private Sub FrmDEPTelxonImport_Load(sender As Object, e As EventArgs)
+    Private Sub FrmDEPTelxonImport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Dim objControls As New ClsSELTAVOControls(Me)
             InitTabletEvents()
@@ -123,8 +123,8 @@ Public Class FrmDEPTelxonImport
 
                 If intHashIndex >= 0 And intExclaimationIndex >= 0 Then
                     lbxCommMessages.Items.Add("")
-                    lbxCommMessages.Items.Add(strLine.Substring(intHashIndex, intExclaimationIndex))
-                    ProcessOrders(strLine.Substring(intHashIndex, intExclaimationIndex))
+                    lbxCommMessages.Items.Add(strLine.Substring(intHashIndex, intExclaimationIndex - intHashIndex))
+                    ProcessOrders(strLine.Substring(intHashIndex, intExclaimationIndex - intHashIndex))
                 Else
                     lbxCommMessages.Items.Add(strLine)
                 End If
@@ -135,23 +135,26 @@ Public Class FrmDEPTelxonImport
     End Sub
     Private Sub ProcessOrders(ByVal pstrLine As String)
         Try
-            'Order Header and Detail
-            Dim dtOrdHdr As New DataTable
-            dtOrdHdr.Columns.Add("Index")
-            dtOrdHdr.Columns.Add("Salesrep")
-            dtOrdHdr.Columns.Add("Customer")
-            dtOrdHdr.Columns.Add("Route")
-            dtOrdHdr.Columns.Add("Message")
-            dgOrdHdr.DataSource = dtOrdHdr
+            'Order Header and Detail; the orders of earlier segments stay in the tables
+            Dim dtOrdHdr As DataTable = TryCast(dgOrdHdr.DataSource, DataTable)
+            Dim dtOrdLines As DataTable = TryCast(dgOrdLines.DataSource, DataTable)
+            If dtOrdHdr Is Nothing Then
+                dtOrdHdr = New DataTable
+                dtOrdHdr.Columns.Add("Index")
+                dtOrdHdr.Columns.Add("Salesrep")
+                dtOrdHdr.Columns.Add("Customer")
+                dtOrdHdr.Columns.Add("Route")
+                dtOrdHdr.Columns.Add("Message")
+                dgOrdHdr.DataSource = dtOrdHdr
 
-            Dim dtOrdLines As New DataTable
-            dtOrdLines.Columns.Add("Index")
-            dtOrdLines.Columns.Add("LineIndex")
-            dtOrdLines.Columns.Add("Item")
-            dtOrdLines.Columns.Add("Quantity")
+                dtOrdLines = New DataTable
+                dtOrdLines.Columns.Add("Index")
+                dtOrdLines.Columns.Add("LineIndex")
+                dtOrdLines.Columns.Add("Item")
+                dtOrdLines.Columns.Add("Quantity")
+            End If
 
-
-            Dim intIndex As Integer = 1
+            Dim intIndex As Integer = dtOrdHdr.Rows.Count + 1
             Dim intIndexLine As Integer = 1
 
             Dim charArray() As Char = pstrLine.ToCharArray
@@ -309,6 +312,7 @@ Public Class FrmDEPTelxonImport
                 Dim dr As DataGridViewRow = dgOrdHdr.Rows(i)
                 SaveOrder(dr)
             Next
+            ObjSettings.SaveDACordSettings()
 
             DialogResult = Windows.Forms.DialogResult.OK
             Close()
@@ -353,9 +357,10 @@ Public Class FrmDEPTelxonImport
         End Try
     End Function
     ''' <summary>
-    ''' Builds H, customer (6), next order number (6), "O", "999", "99999" and ".ORD". Customer 345
-    ''' with IntLastOrderNumber 41 gives "H000345000042O99999999.ORD". Values longer than their
-    ''' width are kept whole, since PadLeft never shortens.
+    ''' Builds H, customer (6), next order number (6), "O", "999", "99999" and ".ORD", and advances
+    ''' IntLastOrderNumber. Customer 345 with IntLastOrderNumber 41 gives
+    ''' "H000345000042O99999999.ORD". Values longer than their width are kept whole, since PadLeft
+    ''' never shortens.
     ''' </summary>
     Private Function CreateNewOrderFilename(ByVal pdr As DataGridViewRow) As String
         Dim strTemp As String = ""
@@ -385,7 +390,8 @@ Public Class FrmDEPTelxonImport
             End If
 
             'Order Nbr.
-            strTemp = CStr(ObjSettings.IntLastOrderNumber + 1)
+            ObjSettings.IntLastOrderNumber += 1
+            strTemp = CStr(ObjSettings.IntLastOrderNumber)
 
             'Pad with zeros to 6 positions
             If strTemp.Trim.Length = 6 Then
@@ -567,7 +573,7 @@ Public Class FrmDEPTelxonImport
                     'Field 3 13 A Item/SKU; left justified; blank fill;
                     'if less than 6 digits zero-fill on the left end
                     If strTemp.Trim.Length > 13 Then
-                        strDetail += strTemp.Trim.Substring(1, 13)
+                        strDetail += strTemp.Trim.Substring(0, 13)
                     ElseIf strTemp.Trim.Length < 6 Then
                         strDetail += strTemp.PadLeft(6, "0"c)
                         strDetail += "       "

@@ -320,11 +320,8 @@ Partial Public Class FrmZALVERIAOrderEdit
     Private Function ReceiveDataViaText() As Boolean
         Try
             Dim lngReceive As Long = -1
-            ' The load path is fixed here, while ClearDataViaText deletes the file named in
-            ' StrPathFileLoadText. Load and clear act on the same file only when that setting is
-            ' this exact path.
-            Dim strFilePath As String = "C:\CALRODOR"
-            Dim strFileName As String = "DEItems.txt"
+            Dim strFilePath As String = IO.Path.GetDirectoryName(modDEPGlobals.ObjSettings.StrPathFileLoadText)
+            Dim strFileName As String = IO.Path.GetFileName(modDEPGlobals.ObjSettings.StrPathFileLoadText)
             StrMessage("", 0)
             mclsBarCodes = modTextFile.GetBarcodesViaText(strFilePath, strFileName, lngReceive)
             Select Case lngReceive
@@ -357,11 +354,8 @@ Partial Public Class FrmZALVERIAOrderEdit
     Private Function ReceiveDataViaCSV() As Boolean
         Try
             Dim lngReceive As Long = -1
-            ' The load path is fixed here, while ClearDataViaCSV deletes the file named in
-            ' StrPathFileLoadCSV. Load and clear act on the same file only when that setting is
-            ' this exact path.
-            Dim strFilePath As String = "C:\CALRODOR"
-            Dim strFileName As String = "DEItems.csv"
+            Dim strFilePath As String = IO.Path.GetDirectoryName(modDEPGlobals.ObjSettings.StrPathFileLoadCSV)
+            Dim strFileName As String = IO.Path.GetFileName(modDEPGlobals.ObjSettings.StrPathFileLoadCSV)
             StrMessage("", 0)
             mclsBarCodes = modTextFile.GetBarcodesViaCSV(strFilePath, strFileName, lngReceive)
             Select Case lngReceive

@@ -13,7 +13,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             Dim strScanCode As String = ""
             Dim strSymbol As String = ""
             Dim strSkiped As String = ""
-            Dim objScanItem As New ClsSQLItem
+            Dim objScanItem As ClsSQLItem = Nothing
             Dim objScanner As New ClsSQLScanner
             Dim intQty As Integer = 0
             Dim blnReplaceQty As Boolean = True
@@ -54,12 +54,13 @@ Partial Public Class FrmZALVERIAOrderEdit
 
                 ElseIf strScanCode.Substring(0, 1) = "U" Then
                     'this row contains item unit
-                    strSkiped += mclsBarCodes.barCodes.Item(i).barcode & "  " & mclsBarCodes.barCodes.Item(i).readableSymbology & "  Unit Changed for " & objScanItem.StrItemNum & "  " & objScanItem.StrItem
+                    strSkiped += mclsBarCodes.barCodes.Item(i).barcode & "  " & mclsBarCodes.barCodes.Item(i).readableSymbology & "  Unit Changed for " & objScanItem?.StrItemNum & "  " & objScanItem?.StrItem
 
                 Else
                     'add and look for next match
 
                     'locate item via logic
+                    objScanItem = New ClsSQLItem
                     objScanItem.FindViaCALRODORLogic(strScanCode, strSymbol)
 
                     ' The scan is stored with its 1-based position i in the barcode list.

@@ -163,22 +163,26 @@ Public Class ClsDEPOrder
 
     Public Function SaveOrder(ByRef pobjItems As ClsDEPSelItems) As Boolean
         Try
-            ' Header fields are copied into the shared ObjSelOrder before it saves. CInt throws on
-            ' a non-numeric order number, which ends here with False and the error also placed in
-            ' mstrMessage.
+            ' Header fields are copied into a new shared ObjSelOrder, which saves as a new order
+            ' with the items as its lines. A failure ends here with False and the error also
+            ' placed in mstrMessage.
+            ObjSettings.ObjSelOrder = New ClsSQLOrder
             ObjSettings.ObjSelOrder.IntType = 0
-            ObjSettings.ObjSelOrder.IntOrderID = CInt(Me.mstrOrderNumber)
             ObjSettings.ObjSelOrder.StrCustNum = Me.mstrCustNumber
             ObjSettings.ObjSelOrder.StrSlsrep = Me.mstrSlsmnNo
             ObjSettings.ObjSelOrder.StrMessage = Me.mstrMessage
             ObjSettings.ObjSelOrder.StrRoute = Me.mstrRoute
-            ' The outcome of ObjSelOrder.SaveOrder only reaches the log; True is returned whenever
-            ' no exception occurs.
             If ObjSettings.ObjSelOrder.SaveOrder Then
                 Me.AddToLog("saved order")
             Else
                 Me.AddToLog("couldn't save order")
+                Throw New Exception(ObjSettings.ObjSelOrder.StrError)
             End If
+            For intCnt As Integer = 0 To pobjItems.IntCount - 1
+                With pobjItems.Item(intCnt)
+                    If Not ObjSettings.ObjSelOrder.ObjLines.AddItem(.StrItemNum, Val(.StrQty), .StrUnit) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+                End With
+            Next
 
             Return True
         Catch ex As Exception

@@ -761,7 +761,7 @@ Public Class ClsSQLScanner
                                     mintBarcodeLineID -= 1
                                     mblnFirstScan = False
                                 End If
-                                If mstrBarcode.Trim > 0 And mintBarcodeLineID > 0 Then
+                                If mstrBarcode.Trim.Length > 0 And mintBarcodeLineID > 0 Then
                                     If objSettings.ObjSelOrder.ObjLines.AddItem(mstrBarcode, mintBarcodeLineID, CStr(mintDefUnitNum)) = False Then
                                         Throw New Exception(objSettings.ObjSelOrder.ObjLines.StrError)
                                     End If

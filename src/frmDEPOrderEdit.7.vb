@@ -248,8 +248,8 @@ Partial Public Class frmDEPOrderEdit
 
     Private Function ReceiveDataViaText() As Boolean
         Dim lngError As Long
-        Dim strPath As String = "C:\CALRODOR"
-        Dim strFile As String = "DEItems.txt"
+        Dim strPath As String = IO.Path.GetDirectoryName(ObjSettings.StrPathFileLoadText)
+        Dim strFile As String = IO.Path.GetFileName(ObjSettings.StrPathFileLoadText)
         Try
             lngError = -1
 
@@ -284,8 +284,8 @@ Partial Public Class frmDEPOrderEdit
 
     Private Function ReceiveDataViaCSV() As Boolean
         Dim lngError As Long
-        Dim strPath As String = "C:\CALRODOR"
-        Dim strFile As String = "DEItems.csv"
+        Dim strPath As String = IO.Path.GetDirectoryName(ObjSettings.StrPathFileLoadCSV)
+        Dim strFile As String = IO.Path.GetFileName(ObjSettings.StrPathFileLoadCSV)
         Try
             lngError = -1
 
@@ -484,7 +484,7 @@ Partial Public Class frmDEPOrderEdit
             Dim strScanCode As String = ""
             Dim strReadSymb As String = ""
             Dim strMissItem As String = ""
-            Dim objITM As ClsSQLItem = New ClsSQLItem
+            Dim objITM As ClsSQLItem = Nothing
             Dim objScan As ClsSQLScanner = New ClsSQLScanner
             Dim intQty As Integer = 0
             Dim blnReplaceQty As Boolean = True
@@ -523,8 +523,9 @@ Partial Public Class frmDEPOrderEdit
 
                 ElseIf strScanCode.Substring(0, 1) = "U" Then
                     ' unit code
-                    strMissItem = strMissItem + (mclsBarCodes.barCodes.Item(intRow).barcode & "  " & mclsBarCodes.barCodes.Item(intRow).readableSymbology & "  Unit Changed for " & objITM.StrItemNum & "  " & objITM.StrItem)
+                    strMissItem = strMissItem + (mclsBarCodes.barCodes.Item(intRow).barcode & "  " & mclsBarCodes.barCodes.Item(intRow).readableSymbology & "  Unit Changed for " & objITM?.StrItemNum & "  " & objITM?.StrItem)
                 Else
+                    objITM = New ClsSQLItem
                     objITM.FindViaCALRODORLogic(strScanCode, strReadSymb)
                     If Not objScan.AddScanWithItem(intRow, strScanCode, strReadSymb, objITM.StrItemNum) Then
                         strMissItem = strMissItem + "Invalid UPC: " + strScanCode + vbCrLf

@@ -80,7 +80,9 @@ Public Class FrmDEPPassthrough
             mlngCommPort = Val(ObjSettings.StrColDevPort)
 
             'get customer record
-            lblCustomer.Text = ObjSettings.ObjDatabase.DtCusts.Rows(1)(1) & "-" & ObjSettings.ObjDatabase.DtCusts.Rows(1)(2)
+            Dim objCustomer As New ClsSQLCustomer
+            objCustomer.LoadCustomer(Val(ObjSettings.StrCustNo))
+            lblCustomer.Text = objCustomer.StrNum & "-" & objCustomer.StrCustomer
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -268,7 +270,7 @@ Public Class FrmDEPPassthrough
                 lblItemCnt.Text = mobjSelItems.IntCount
                 Dim intPieces As Integer = 0
 
-                For intCnt As Integer = 1 To mobjSelItems.IntCount
+                For intCnt As Integer = 0 To mobjSelItems.IntCount - 1
                     'cleanup unknown items
                     If mobjSelItems.Item(intCnt).StrItemDesc = StrNull Then mobjSelItems.Item(intCnt).StrItemDesc = "Item Not In File"
                     If mobjSelItems.Item(intCnt).StrUnit = StrNull Then mobjSelItems.Item(intCnt).StrUnit = "0"
@@ -293,9 +295,8 @@ Public Class FrmDEPPassthrough
     Private Function ReceiveDataViaText() As Boolean
         'purpose; to receive the data from a text file
         Dim lngRCode As Long = -1
-        ' The text source is fixed to this folder and file rather than taken from settings.
-        Dim strPath As String = "C:\CALRODOR"
-        Dim strFile As String = "DEItems.txt"
+        Dim strPath As String = Path.GetDirectoryName(ObjSettings.StrPathFileLoadText)
+        Dim strFile As String = Path.GetFileName(ObjSettings.StrPathFileLoadText)
 
         Try
             'initialize UI 
@@ -321,7 +322,7 @@ Public Class FrmDEPPassthrough
                     lblItemCnt.Text = mobjSelItems.IntCount
                     Dim intPieces As Integer = 0
 
-                    For intCnt As Integer = 1 To mobjSelItems.IntCount
+                    For intCnt As Integer = 0 To mobjSelItems.IntCount - 1
                         'cleanup unknown items
                         If mobjSelItems.Item(intCnt).StrItemDesc = StrNull Then mobjSelItems.Item(intCnt).StrItemDesc = "Item Not In File"
                         If mobjSelItems.Item(intCnt).StrUnit = StrNull Then mobjSelItems.Item(intCnt).StrUnit = "0"
@@ -352,10 +353,9 @@ Public Class FrmDEPPassthrough
     Private Function ReceiveDataViaCSV() As Boolean
         'purpose; to receive the data from a CSV file
         Dim lngRCode As Long = -1
-        ' The CSV source is fixed in the same way as the text file, and uses the same return
-        ' codes.
-        Dim strPath As String = "C:\CALRODOR"
-        Dim strFile As String = "DEItems.csv"
+        ' The CSV source uses the same return codes as the text file.
+        Dim strPath As String = Path.GetDirectoryName(ObjSettings.StrPathFileLoadCSV)
+        Dim strFile As String = Path.GetFileName(ObjSettings.StrPathFileLoadCSV)
 
         Try
             'initialize UI 
@@ -379,7 +379,7 @@ Public Class FrmDEPPassthrough
                     lblItemCnt.Text = mobjSelItems.IntCount
                     Dim intPieces As Integer = 0
 
-                    For intCnt As Integer = 1 To mobjSelItems.IntCount
+                    For intCnt As Integer = 0 To mobjSelItems.IntCount - 1
                         'cleanup unknown items
                         If mobjSelItems.Item(intCnt).StrItemDesc = StrNull Then mobjSelItems.Item(intCnt).StrItemDesc = "Item Not In File"
                         If mobjSelItems.Item(intCnt).StrUnit = StrNull Then mobjSelItems.Item(intCnt).StrUnit = "0"
@@ -480,7 +480,7 @@ Public Class FrmDEPPassthrough
                 ' Unit "0" is passed so the search is not narrowed by unit.
                 If FindItemInSelItems(strPFXLook, "0", objSelItem) Then ' accounts for 0 being passed
                     blnFoundItem = True
-                    For intCnt2 As Integer = 1 To mobjSelItems.IntCount
+                    For intCnt2 As Integer = 0 To mobjSelItems.IntCount - 1
                         'if the ssk=codes match
                         If mobjSelItems.Item(intCnt2).StrItemNum = objSelItem.StrItemNum Then
                             'if the (unit) ssk=match then
@@ -491,16 +491,16 @@ Public Class FrmDEPPassthrough
                                     ' adds numerically, so "3" += 2 stores "5". Outside a Q run
                                     ' this adds 1 per scan for other symbologies and 0 for a plain
                                     ' Code 39 item code.
-                                    mobjSelItems.Item(intCnt2).StrQty += intTempQty
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") += intTempQty
                                 ElseIf Val(mobjSelItems.Item(intCnt2).StrQty) > 0 Then
                                     ' The minus one replaces the single count the item scan
                                     ' already added. A scan that gave "1" followed by Q5 ends at 1
                                     ' + 4 = 5, not 6.
-                                    mobjSelItems.Item(intCnt2).StrQty += intTempQty - 1
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") += intTempQty - 1
                                 Else
                                     ' A line still at zero, as after a Code 39 item scan, takes
                                     ' the Q value directly.
-                                    mobjSelItems.Item(intCnt2).StrQty = intTempQty
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") = intTempQty
                                 End If
                                 Exit For
                             ElseIf mobjSelItems.Item(intCnt2).StrUnit = "0" Then
@@ -508,11 +508,11 @@ Public Class FrmDEPPassthrough
                                 If Not blnFoundQ Then
                                     ' A row whose unit is "0" takes the quantity whatever unit the
                                     ' scan resolved to.
-                                    mobjSelItems.Item(intCnt2).StrQty += intTempQty
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") += intTempQty
                                 ElseIf Val(mobjSelItems.Item(intCnt2).StrQty) > 0 Then
-                                    mobjSelItems.Item(intCnt2).StrQty += intTempQty - 1
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") += intTempQty - 1
                                 Else
-                                    mobjSelItems.Item(intCnt2).StrQty = intTempQty
+                                    mobjSelItems.DtItems.Rows(intCnt2)("Qty") = intTempQty
                                 End If
                                 Exit For
                             End If
@@ -530,7 +530,7 @@ Public Class FrmDEPPassthrough
             lblItemCnt.Text = mobjSelItems.IntCount
             Dim intPieces As Integer = 0
 
-            For intCnt3 As Integer = 1 To mobjSelItems.IntCount
+            For intCnt3 As Integer = 0 To mobjSelItems.IntCount - 1
                 'cleanup unknown items
                 If mobjSelItems.Item(intCnt3).StrItemDesc = StrNull Then mobjSelItems.Item(intCnt3).StrItemDesc = "Item Not In File"
                 If mobjSelItems.Item(intCnt3).StrUnit = StrNull Then mobjSelItems.Item(intCnt3).StrUnit = "0"
@@ -580,10 +580,24 @@ Public Class FrmDEPPassthrough
         End Try
     End Function
     Private Function FindItemInSelItems(pstrBarcode As String, pstrUnit As String, ByRef pobjItem As ClsDEPSelItem) As Boolean
+        'purpose: Find the item of the barcode (or item number) in selitems, adding it with no
+        'quantity when it is not there yet. An item not in the items file is taken only when the
+        'settings add such items.
         Try
             Dim objSelI As New ClsDEPSelItem
+            Dim objITM As New ClsSQLItem
 
-            Return False
+            If objITM.FindViaCALRODORLogic(pstrBarcode).StartsWith("New Item") AndAlso Not ObjSettings.BlnAddItemsNotInFile Then Return False
+            mobjSelItems.LoadItems()
+            For intCnt As Integer = 0 To mobjSelItems.IntCount - 1
+                objSelI = mobjSelItems.Item(intCnt)
+                If objSelI.StrItemNum = objITM.StrItemNum AndAlso objSelI.StrUnit = pstrUnit Then
+                    pobjItem = objSelI
+                    Return True
+                End If
+            Next
+            pobjItem = mobjSelItems.AddNew(objITM.StrItemNum, pstrUnit, "0")
+            Return True
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -644,7 +658,7 @@ Public Class FrmDEPPassthrough
                                                     }
 
             'save order
-            If Not objOrder.SaveOrder(mobjSelItems) Then Throw New Exception(ObjSettings.StrError)
+            If Not objOrder.SaveOrder(mobjSelItems) Then Throw New Exception(objOrder.StrError)
             StrMessage("Saved order number " & lblSeqNo.Text & ". ")
             ObjSettings.IntLastOrderNumber = CInt(lblSeqNo.Text)
             ObjSettings.SaveSettings()
@@ -661,10 +675,9 @@ Public Class FrmDEPPassthrough
         'purpose; to send the codes (order,item,qty) (pda to PC)
 
         Try
-            ' ExportOrders sends every open order, not only the one just saved.
             StrMessage("")
-            'use existing routine to export any open orders
-            If Not ObjSettings.ObjHostServer.ExportOrders Then Throw New Exception(ObjSettings.StrError)
+            'send the order just saved
+            If Not ObjSettings.ObjSelOrder.SendCurrentOrder Then Throw New Exception(ObjSettings.ObjSelOrder.StrError)
 
             'increment the receive code
             ObjSettings.StrRCVCode = Val(ObjSettings.StrRCVCode) + 1
