@@ -25,7 +25,7 @@ Public Class ClsPDFQtyScanSheet
             objPDF.PrintDocmentInfo()
             objPDF.ObjFont = New XFont("Arial", 14, XFontStyle.Bold)
             objPDF.PrintText("Quantity Scan Sheet", objPDF.SngPageLeftMargin, 36, objPDF.SngPageWidthAdj - objPDF.SngPageLeftMargin, 24, "C")
-            objPDF.ObjFont = New XFont("Arial", 9)
+            objPDF.ObjFont = New XFont("Arial", 9, XFontStyle.Regular, New XPdfFontOptions(PdfSharp.Pdf.PdfFontEncoding.WinAnsi))
             For intQty As Integer = 1 To mintColumns * mintRows
                 Dim strCode As String = pstrPrefix & intQty
                 Dim sngX As Single = objPDF.SngPageLeftMargin + ((intQty - 1) Mod mintColumns) * sngColWidth
