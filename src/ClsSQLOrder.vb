@@ -970,9 +970,8 @@ Public Class ClsSQLOrder
 
 
     ''' <summary>
-    ''' Builds the export file in two appends, the header and then the detail lines. The header is
-    ''' written before the lines are checked, so an order with no lines still leaves its header in
-    ''' the file while this returns False.
+    ''' Builds the export file from the header and then the detail lines. The lines are checked
+    ''' first, so an order with no lines writes nothing and this returns False.
     ''' </summary>
     Public Function SaveToRCVFile(ByVal pstrRCVFilename As String) As Boolean
         Try
@@ -983,15 +982,13 @@ Public Class ClsSQLOrder
             If Directory.Exists(lstrLocalExportPath) = False Then
                 Directory.CreateDirectory(lstrLocalExportPath)
             End If
-            lstrRecord = CreateHeaderRecord()
-            ' AppendAllText creates the file if it does not exist, and otherwise adds to the end
-            ' of it.
-            File.AppendAllText(pstrRCVFilename, lstrRecord)
             lstrRecord = ObjLines.CreateDetailRecord(mintType)
             If lstrRecord.Trim.Length = 0 Then
                 Throw New Exception("No lines found on order")
             End If
-            File.AppendAllText(pstrRCVFilename, lstrRecord)
+            ' AppendAllText creates the file if it does not exist, and otherwise adds to the end
+            ' of it.
+            File.AppendAllText(pstrRCVFilename, CreateHeaderRecord() & lstrRecord)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -1200,7 +1197,7 @@ Public Class ClsSQLOrder
                 Throw New Exception("Could not create local RCV file. " & mstrError)
             End If
             ' If writing fails, lstrOrders stays empty. Nothing is sent, MoveLocalRCVFile returns
-            ' at once, and the function still returns True after showing the error message.
+            ' at once, and the function returns False after showing the error message.
             If SaveToRCVFile(ObjSettings.StrLocalExportPath & gstrPathSep & ObjSettings.StrRCVFilename) = False Then
                 lstrMsg &= "***Error Order: " & mintOrderID & " (" & StrError & ")" & vbCrLf
             Else
@@ -1212,7 +1209,7 @@ Public Class ClsSQLOrder
             End If
             If lstrOrders.Trim.Length > 0 Then
                 If ObjSettings.ObjHostServer.SendLocalRCVFile() = False Then
-                    Throw New Exception("Could not send file. " & mstrError)
+                    Throw New Exception("Could not send file. " & ObjSettings.ObjHostServer.StrError)
                 End If
             End If
             ' At this point the file has already gone to the host. A failure here leaves the order
@@ -1223,6 +1220,7 @@ Public Class ClsSQLOrder
             End If
             If lstrMsg.Trim.Length > 0 Then
                 MsgBox(lstrMsg)
+                Return False
             End If
             Return True
         Catch ex As Exception

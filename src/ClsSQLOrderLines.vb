@@ -952,7 +952,7 @@ Public Class ClsSQLOrderLines
             ElseIf strError.Length < 13 Then
                 strError = strError.PadRight(13, " ")
             ElseIf strError.Length <> 13 Then
-                strError = strError.Substring(1, pintLen)
+                strError = strError.Substring(0, pintLen)
             End If
             ValidateItem = strError
         Catch ex As Exception
@@ -1068,8 +1068,8 @@ Public Class ClsSQLOrderLines
 
     ''' <summary>
     ''' Formats a price as three whole digits followed by two cent digits, five wide. For example,
-    ''' "12.5" gives main 12, cents length 4 - 1 - 2 = 1, cents 5, and the result is "012" + "50" =
-    ''' "01250". A value with no decimal point and exactly five characters is taken as already split
+    ''' "12.5" gives main 12, cents length 4 - 1 - 2 = 1, cents "5" padded to "50", and the result is
+    ''' "012" + "50" = "01250"; "2.05" gives "00205". A value with no decimal point and exactly five characters is taken as already split
     ''' 3 + 2.
     ''' </summary>
     Private Function ValidatePrice(ByRef pstrValue As String, ByVal pintLen As Integer, ByVal pstrItem As String) As String
@@ -1090,7 +1090,7 @@ Public Class ClsSQLOrderLines
                 If intDecimalPos >= 0 Then
                     intMain = Val(pstrValue.Substring(0, intDecimalPos))
                     intLenCents = pstrValue.Length - 1 - intMain.ToString.Length
-                    intCents = Val(pstrValue.Substring(intDecimalPos + 1, intLenCents))
+                    intCents = Val(pstrValue.Substring(intDecimalPos + 1, intLenCents).PadRight(2, "0"))
                 ElseIf pstrValue.Length = 5 Then
                     intMain = Val(pstrValue.Substring(0, 3))
                     intCents = Val(pstrValue.Substring(3, 2))
@@ -1101,7 +1101,7 @@ Public Class ClsSQLOrderLines
                     intMain = Val(pstrValue.Substring(0, 3))
                     intCents = Val(pstrValue.Substring(3, pstrValue.Length))
                 End If
-                strError = intMain.ToString.PadLeft(3, "0") + intCents.ToString.PadRight(2, "0")
+                strError = intMain.ToString.PadLeft(3, "0") + intCents.ToString.PadLeft(2, "0")
             End If
             Dim intError As Integer = Val(strError)
             ' A result with more than three whole digits does not fit, so it is cut to the first

@@ -409,7 +409,7 @@ Public Class ClsSQLOrders
             If strOrdersToSend.Trim.Length > 0 Then
                 ' No upload happens when nothing was written, such as when every selected order
                 ' failed.
-                If ObjSettings.ObjHostServer.SendLocalRCVFile = False Then Throw New Exception("Could not send file. " & mstrError)
+                If ObjSettings.ObjHostServer.SendLocalRCVFile = False Then Throw New Exception("Could not send file. " & ObjSettings.ObjHostServer.StrError)
             End If
             'move file to history
             If MoveLocalRCVFile(strOrdersToSend) = False Then Throw New Exception("Sent but could not save to history. " & mstrError)

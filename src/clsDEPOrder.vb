@@ -911,7 +911,7 @@ Public Class ClsDEPOrder
                 If lintDecPoint >= 0 Then
                     lintDollars = Val(pstrValue.Substring(0, lintDecPoint))
                     intDecLen = pstrValue.Length - 1 - lintDollars.ToString.Length
-                    lintCents = Val(pstrValue.Substring(lintDecPoint + 1, intDecLen))
+                    lintCents = Val(pstrValue.Substring(lintDecPoint + 1, intDecLen).PadRight(2, "0"))
                 Else
                     If pstrValue.Length = 5 Then
                         lintDollars = Val(pstrValue.Substring(0, 3))
@@ -925,7 +925,7 @@ Public Class ClsDEPOrder
                     End If
                 End If
 
-                lstrValue = lintDollars.ToString.PadLeft(3, "0") + lintCents.ToString.PadRight(2, "0")
+                lstrValue = lintDollars.ToString.PadLeft(3, "0") + lintCents.ToString.PadLeft(2, "0")
 
             End If
 
