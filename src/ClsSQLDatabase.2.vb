@@ -21,12 +21,13 @@ Partial Public Class ClsSQLDatabase
                 sqlConn.Open()
                 '===============================================
                 sqlcmd = sqlConn.CreateCommand
-                ' This drop has no inner Try. If the index is missing, the outer Catch returns
-                ' False before either index is created. The second index below tolerates being
-                ' absent.
-                sqlcmd.CommandText = "DROP INDEX [IDX_ORDERLINES_OrderID_ItemNum_Unit] "
-                sqlcmd.ExecuteNonQuery()
-                AddToLog("Dropped Index: 'IDX_ORDERLINES_OrderID_ItemNum_Unit'")
+                Try
+                    sqlcmd.CommandText = "DROP INDEX [IDX_ORDERLINES_OrderID_ItemNum_Unit] "
+                    sqlcmd.ExecuteNonQuery()
+                    AddToLog("Dropped Index: 'IDX_ORDERLINES_OrderID_ItemNum_Unit'")
+                Catch ex As Exception
+                    AddToLog("***Index: 'IDX_ORDERLINES_OrderID_ItemNum_Unit' " & ex.Message)
+                End Try
                 ''---
 
                 sqlcmd.CommandText = "CREATE INDEX [IDX_ORDERLINES_OrderID_ItemNum_Unit] ON [ORDERLINES] ( "

@@ -234,6 +234,7 @@ Partial Public Class frmDEPmain
     Private Sub DgOrders_Enter(sender As Object, e As EventArgs) Handles dgOrders.Enter
         Try
             StrMessage("", 0)
+            If dgOrders.Rows.Count = 0 Then Exit Sub
             If Not SelectOrder() Then Throw New Exception(mstrError)
         Catch ex As Exception
             mstrError = ex.Message

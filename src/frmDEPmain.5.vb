@@ -526,6 +526,7 @@ ResetCursor:
     ' Checkbox for sending
     Private Sub RdoSelectAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoSelectAll.CheckedChanged
 
+        If Not RdoSelectAll.Checked Then Exit Sub
         Try
             Dim strOrderNos As String
 
@@ -553,11 +554,9 @@ ResetCursor:
             MsgBox(ex.Message)
         End Try
     End Sub
-    ''' <summary>
-    ''' The handler does not test Checked, so it runs whenever this button is checked or unchecked.
-    ''' </summary>
     Private Sub RdoClearAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoClearAll.CheckedChanged
 
+        If Not RdoClearAll.Checked Then Exit Sub
         Try
             Dim strOrderNos As String
 
