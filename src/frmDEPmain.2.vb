@@ -202,12 +202,13 @@ Partial Public Class frmDEPmain
             dgOrders.Columns("Type").Visible = False
 
             ' The Send checkbox mirrors the "Selected" value: "1" shows as checked, anything else
-            ' as unchecked. Hold and send handlers compare the cell with the string "true".
+            ' as unchecked. Hold and send handlers compare the cell with the string "true", which a
+            ' Boolean True equals; Mono draws only a Boolean value as a checked box.
             For intCnt As Integer = 0 To dgOrders.Rows.Count - 1
                 If dgOrders.Rows(intCnt).Cells("Selected").Value = "1" Then
-                    dgOrders.Rows(intCnt).Cells("Send").Value = "true"
+                    dgOrders.Rows(intCnt).Cells("Send").Value = True
                 Else
-                    dgOrders.Rows(intCnt).Cells("Send").Value = "false"
+                    dgOrders.Rows(intCnt).Cells("Send").Value = False
                 End If
             Next
 
