@@ -10,8 +10,21 @@ Public Class ExportTests
     Private Const RCV As String = "S12A.105"
 
 #Region "Helpers"
-    ''' <summary>Salesman 12 on device A, sequence 105: the RCV file is S12A.105.</summary>
+    Private Shared mblnSamples As Boolean = False
+
+    ''' <summary>
+    ''' Salesman 12 on device A, sequence 105: the RCV file is S12A.105. The host's sample customers,
+    ''' items and prices are loaded once through the program's imports; current orders are cleared.
+    ''' </summary>
     Private Shared Sub UseExportSettings()
+        If Not mblnSamples Then
+            Using host As New FtpHost()
+                host.UseInSettings()
+                ObjSettings.IntModeIndex = 0
+                ObjSettings.StrSlsmnNo = "12"
+                mblnSamples = ObjSettings.ObjHostServer.ImportCustomerFile() AndAlso ObjSettings.ObjHostServer.ImportItemFile() AndAlso ObjSettings.ObjHostServer.ImportPriceFile()
+            End Using
+        End If
         ObjSettings.IntModeIndex = 0
         ObjSettings.StrSlsmnNo = "12"
         ObjSettings.StrCustNo = ""
@@ -108,7 +121,7 @@ Public Class ExportTests
             Dim frm = OpenMain()
             ClickCell(frm, 0, RowOf(frm, a), MouseButtons.Left)
             Assert.Equal(1, Status(a))
-            Assert.Equal("true", frm.dgOrders.Rows(RowOf(frm, a)).Cells("Send").Value)
+            Assert.Equal(True, frm.dgOrders.Rows(RowOf(frm, a)).Cells("Send").Value)
             frm.dgOrders.CurrentCell = frm.dgOrders.Rows(RowOf(frm, a)).Cells(3)
             Raise(frm.dgOrders, "OnKeyDown", New KeyEventArgs(Keys.Space))
             Assert.Equal(0, Status(a))
@@ -198,8 +211,8 @@ Public Class ExportTests
     <Fact>
     Public Sub SendAllCheckedIsRefusedForActivationByTheStandInHost()
         Using host As New FtpHost(), w = Watch()
-            host.UseInSettings()
             UseExportSettings()
+            host.UseInSettings()
             Dim a = NewOrder("100001", 1, "200101:3:0")
             Dim b = NewOrder("100002", 1, "200102:1:0")
             Dim frm = OpenMain()
@@ -231,8 +244,8 @@ Public Class ExportTests
     <Fact>
     Public Sub SendUploadsOneRcvFileToTheHostInFolderAndMovesTheOrdersToHistory()
         Using host As New FtpHost(), w = Watch()
-            host.UseInSettings()
             UseExportSettings()
+            host.UseInSettings()
             Dim a = NewOrder("100001", 1, "200101:3:0")
             Dim b = NewOrder("100002", 1, "200102:1:0")
             Dim objOrders As New ClsSQLOrders
@@ -249,8 +262,8 @@ Public Class ExportTests
     <Fact>
     Public Sub SendOneOrderFromTheEditorUploadsItAndMovesItToHistory()
         Using host As New FtpHost(), w = Watch()
-            host.UseInSettings()
             UseExportSettings()
+            host.UseInSettings()
             Dim a = NewOrder("100001", 0, "200101:3:0")
             ObjSettings.ObjSelOrder.ObjLines.LoadLines()
             Assert.True(ObjSettings.ObjSelOrder.SendCurrentOrder(), ObjSettings.ObjSelOrder.StrError)
@@ -293,8 +306,8 @@ Public Class ExportTests
     <Fact>
     Public Sub FailedUploadReportsTheHostServersReasonAndKeepsTheOrders()
         Using host As New FtpHost(), w = Watch()
-            host.UseInSettings("wrong")
             UseExportSettings()
+            host.UseInSettings("wrong")
             Dim a = NewOrder("100001", 1, "200101:3:0")
             Dim objOrders As New ClsSQLOrders
             objOrders.LoadCurrentOrders()
