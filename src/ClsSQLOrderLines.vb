@@ -1069,8 +1069,8 @@ Public Class ClsSQLOrderLines
     ''' <summary>
     ''' Formats a price as three whole digits followed by two cent digits, five wide. For example,
     ''' "12.5" gives main 12, cents length 4 - 1 - 2 = 1, cents "5" padded to "50", and the result is
-    ''' "012" + "50" = "01250"; "2.05" gives "00205". A value with no decimal point and exactly five characters is taken as already split
-    ''' 3 + 2.
+    ''' "012" + "50" = "01250"; "2.05" gives "00205". A value with no decimal point and exactly five
+    ''' characters is taken as already split 3 + 2.
     ''' </summary>
     Private Function ValidatePrice(ByRef pstrValue As String, ByVal pintLen As Integer, ByVal pstrItem As String) As String
         Try
