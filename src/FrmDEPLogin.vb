@@ -1,3 +1,0 @@
-Public Class FrmDEPLogin
-    Inherits System.Windows.Forms.Form
-End Class
