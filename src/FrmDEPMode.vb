@@ -380,7 +380,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowedCR_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowedCR_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowedCR.CheckedChanged
         Try
             mblnChanged = True
             ObjSettings.BlnOrderTypesChanged = True
@@ -389,7 +389,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowLabels_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowLabels_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowLabels.CheckedChanged
         Try
             mblnChanged = True
             ObjSettings.BlnOrderTypesChanged = True
@@ -398,7 +398,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowRetailInv_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowRetailInv_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowRetailInv.CheckedChanged
         Try
             mblnChanged = True
             ObjSettings.BlnOrderTypesChanged = True
@@ -407,7 +407,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowPrebooks_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowPrebooks_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowPrebooks.CheckedChanged
         Try
             mblnChanged = True
             ObjSettings.BlnOrderTypesChanged = True
@@ -416,7 +416,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkUnit1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkUnit1_CheckedChanged(sender As Object, e As EventArgs) Handles chkUnit1.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -424,7 +424,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkUnit2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkUnit2_CheckedChanged(sender As Object, e As EventArgs) Handles chkUnit2.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -432,7 +432,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkUnit3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkUnit3_CheckedChanged(sender As Object, e As EventArgs) Handles chkUnit3.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -440,7 +440,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkUnit4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkUnit4_CheckedChanged(sender As Object, e As EventArgs) Handles chkUnit4.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -448,7 +448,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowPriceChg_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowPriceChg_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowPriceChg.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -456,7 +456,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowRoutes_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowRoutes_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowRoutes.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -464,7 +464,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowPO_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowPO_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowPO.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -472,7 +472,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkMultipleWarehouse_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkMultipleWarehouse_CheckedChanged(sender As Object, e As EventArgs) Handles chkMultipleWarehouse.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -480,7 +480,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkClearScanner_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkClearScanner_CheckedChanged(sender As Object, e As EventArgs) Handles chkClearScanner.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -488,7 +488,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAutoUpdateFiles_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAutoUpdateFiles_CheckedChanged(sender As Object, e As EventArgs) Handles chkAutoUpdateFiles.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -522,7 +522,7 @@ Public Class FrmDEPMode
         End Try
     End Sub
 
-    Private Sub ChkAllowAutoLabels_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAllowAutoLabels_CheckedChanged(sender As Object, e As EventArgs) Handles chkAllowAutoLabels.CheckedChanged
         Try
             mblnChanged = True
             ObjSettings.BlnAllowAutoLabels = chkAllowAutoLabels.Checked
@@ -541,7 +541,7 @@ Public Class FrmDEPMode
             ' runs against unsaved edits.
             If Not SaveUI(False) Then Throw New Exception(mstrError)
 
-            If Not ObjSettings.ObjHostServer.TestDeviceCnn Then Throw New Exception(ObjSettings.StrError)
+            If Not ObjSettings.ObjHostServer.TestDeviceCnn Then Throw New Exception(ObjSettings.ObjHostServer.StrError)
             StrMessageBox("Test file sent.")
 
             Me.Cursor = Cursors.Arrow
@@ -561,12 +561,12 @@ Public Class FrmDEPMode
             If Not SaveUI(False) Then Throw New Exception(mstrError)
             ' All views are dropped before any are created, so a failure in a later create leaves
             ' the rest missing until this is run again.
-            If Not ObjSettings.ObjDatabase.DropViews Then Throw New Exception(ObjSettings.StrError)
+            If Not ObjSettings.ObjDatabase.DropViews Then Throw New Exception(ObjSettings.ObjDatabase.StrError)
             StrMessageBox("Views Dropped.")
-            If Not ObjSettings.ObjDatabase.CreateCOGridView Then Throw New Exception(ObjSettings.StrError)
-            If Not ObjSettings.ObjDatabase.CreateHOGridView Then Throw New Exception(ObjSettings.StrError)
-            If Not ObjSettings.ObjDatabase.CreateTOGridView Then Throw New Exception(ObjSettings.StrError)
-            If Not ObjSettings.ObjDatabase.CreateSOLinesGridView Then Throw New Exception(ObjSettings.StrError)
+            If Not ObjSettings.ObjDatabase.CreateCOGridView Then Throw New Exception(ObjSettings.ObjDatabase.StrError)
+            If Not ObjSettings.ObjDatabase.CreateHOGridView Then Throw New Exception(ObjSettings.ObjDatabase.StrError)
+            If Not ObjSettings.ObjDatabase.CreateTOGridView Then Throw New Exception(ObjSettings.ObjDatabase.StrError)
+            If Not ObjSettings.ObjDatabase.CreateSOLinesGridView Then Throw New Exception(ObjSettings.ObjDatabase.StrError)
             StrMessageBox("Views Created.")
             Me.Cursor = Cursors.Arrow
         Catch ex As Exception
@@ -672,11 +672,7 @@ Public Class FrmDEPMode
             ObjSettings.BlnProductCatalog = ChkProdCat.Checked
             ObjSettings.StrCorpCustNos = txtCorpCustNos.Text.Trim
             ObjSettings.BlnMultipleWarehouse = chkMultipleWarehouse.Checked
-            ' The warehouse and reason lists are not read back from the list boxes. Every save
-            ' stores them empty.
-            ObjSettings.StrWarehouses = ""
             ObjSettings.BlnAllowCR = chkAllowedCR.Checked
-            ObjSettings.StrReasons = ""
             ObjSettings.BlnDefaultCreditsToUM1 = chkDefaultCreditToUM1.Checked
             ObjSettings.BlnAllowPriceChg = chkAllowPriceChg.Checked
             ObjSettings.BlnAllowLabels = chkAllowLabels.Checked
@@ -756,7 +752,7 @@ Public Class FrmDEPMode
             If ObjSettings.ObjHostServer.ActivateAccount Then
                 StrMessage("Account activated.")
             Else
-                Throw New Exception("Problem activating account. " & ObjSettings.StrError)
+                Throw New Exception("Problem activating account. " & ObjSettings.ObjHostServer.StrError)
             End If
 
             ' Only runs after a successful activation. LoadUI then reloads the screen from the
@@ -766,7 +762,7 @@ Public Class FrmDEPMode
                 LoadUI()
             Else
                 Throw New Exception("Problem initializing your account, contact the distributor for options. " &
-                                    ObjSettings.StrError)
+                                    ObjSettings.ObjHostServer.StrError)
             End If
 
         Catch ex As Exception
@@ -784,7 +780,7 @@ Public Class FrmDEPMode
         Try
             ' Assumes StrInstallPath ends with a path separator, because the relative path is
             ' appended directly.
-            Dim strFile As String = ObjSettings.StrInstallPath & "DEPHelp\DEPModeSettings.pdf"
+            Dim strFile As String = ObjSettings.StrInstallPath & "DEPHelp" & gstrPathSep & "DEPModeSettings.pdf"
 
             ' For example, "...\Start.pdf" becomes "...\ZALVERIA-ModeSettings.pdf". Replace changes
             ' every occurrence of the text.
