@@ -71,13 +71,13 @@ Partial Public Class ClsDEPSettings
             If strSetting <> "" Then mblnHostEnableSSL = ConvertBoolean(strSetting)
 
             If LoadRegistryValue("AppName", strSetting, mstrAppName, mstrError) = False Then Throw New Exception(mstrError)
-            ' The global name is assigned here only when the default is applied.
+            ' The global name follows the stored name, or the default when none is stored.
             If strSetting <> "" Then
                 mstrAppName = strSetting
             Else
                 mstrAppName = "CALRODOR Express"
-                gstrAppName = mstrAppName
             End If
+            gstrAppName = mstrAppName
 
             If LoadRegistryValue("LocalImportPath", strSetting, mstrLocalImportPath, mstrError) = False Then Throw New Exception(mstrError)
             If strSetting <> "" Then mstrLocalImportPath = strSetting
@@ -314,11 +314,13 @@ Partial Public Class ClsDEPSettings
             pcbo.Items.Clear()
 
             ' StrMode reads the current index, so each index is set before its text is added. Item
-            ' positions 0 to 2 then match IntModeIndex.
+            ' positions 0 to 2 then match IntModeIndex; the current index is put back afterwards.
+            Dim intKeep As Integer = IntModeIndex
             For intIndex As Integer = 0 To 2
                 IntModeIndex = intIndex
                 pcbo.Items.Add(StrMode)
             Next
+            IntModeIndex = intKeep
 
             mstrMessage = "CBO loaded."
             Return True

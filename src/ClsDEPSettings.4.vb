@@ -772,9 +772,12 @@ Partial Public Class ClsDEPSettings
 
             mstrMessage = ""
             pcbo.Items.Clear()
+            Dim intKeep As Integer = IntLicenseTypeIndex
             For intIdx As Integer = 1 To 4
-                pcbo.Items.Add(modDEPGlobals.ObjSettings.StrLicenseType)
+                IntLicenseTypeIndex = intIdx
+                pcbo.Items.Add(StrLicenseType)
             Next
+            IntLicenseTypeIndex = intKeep
             mstrMessage = "CBO loaded."
 
             LoadLicenseTypeCBO = True
@@ -792,9 +795,12 @@ Partial Public Class ClsDEPSettings
 
             mstrMessage = ""
             pcbo.Items.Clear()
+            Dim intKeep As Integer = IntDistTypeIndex
             For intIdx As Integer = 0 To 1
+                IntDistTypeIndex = intIdx
                 pcbo.Items.Add(StrDistType)
             Next
+            IntDistTypeIndex = intKeep
             mstrMessage = "CBO loaded."
 
             LoadDistTypeCBO = True

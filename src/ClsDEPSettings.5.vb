@@ -105,6 +105,8 @@ Partial Public Class ClsDEPSettings
             If strTemp <> String.Empty Then mblnQtyEntry = ConvertBoolean(strTemp)
             If Not LoadRegistryValue(mstrRegNmAudioFeedback, strTemp, mblnAudioFeedback, mstrError) Then Throw New Exception(mstrError)
             If strTemp <> String.Empty Then mblnAudioFeedback = ConvertBoolean(strTemp)
+            If Not LoadRegistryValue(mstrRegNmScreenRotate, strTemp, mblnScreenRotate, mstrError) Then Throw New Exception(mstrError)
+            If strTemp <> String.Empty Then mblnScreenRotate = ConvertBoolean(strTemp)
             If Not LoadRegistryValue(mstrRegNmAltSRNos, strTemp, mstrAltSRNos, mstrError) Then Throw New Exception(mstrError)
             If strTemp <> String.Empty Then mstrAltSRNos = strTemp
             If Not LoadRegistryValue(mstrRegNmCALRODORConnect, strTemp, mblnCALRODORConnect, mstrError) Then Throw New Exception(mstrError)

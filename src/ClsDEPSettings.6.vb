@@ -14,16 +14,17 @@ Partial Public Class ClsDEPSettings
             ' mstrMessage is cleared first and set again only after every write succeeds, so an
             ' empty message after a call means the save did not finish.
             mstrMessage = ""
-            ' The mode index is derived, not taken from input. A non-blank rep number gives 0.
-            ' Otherwise it is 1, or 2 if corporate customer numbers are non-blank. For example,
-            ' rep "" and corporate "12,15" gives 2, while rep "7" gives 0 whatever the customer
-            ' fields hold. If mstrSlsmnNo or mstrCorpCustNos is Nothing, Trim throws, the Catch
-            ' returns False, and nothing has been written yet.
-            If mstrSlsmnNo.Trim.Length > 0 Then
+            ' The mode index is derived, not taken from input. A rep number other than blank or
+            ' the default "None" gives 0. Otherwise it is 1, or 2 if corporate customer numbers
+            ' are other than blank or the default "000000". For example, rep "" and corporate
+            ' "12,15" gives 2, while rep "7" gives 0 whatever the customer fields hold. If
+            ' mstrSlsmnNo or mstrCorpCustNos is Nothing, Trim throws, the Catch returns False,
+            ' and nothing has been written yet.
+            If mstrSlsmnNo.Trim.Length > 0 AndAlso mstrSlsmnNo <> "None" Then
                 mintModeIndex = 0
             Else
                 mintModeIndex = 1
-                If mstrCorpCustNos.Trim.Length > 0 Then mintModeIndex = 2
+                If mstrCorpCustNos.Trim.Length > 0 AndAlso mstrCorpCustNos <> "000000" Then mintModeIndex = 2
             End If
             ' Each failed write copies its reason into mstrError. The Throw sends control to the
             ' Catch, which stores the same message again and returns False.

@@ -366,7 +366,7 @@ Partial Public Class ClsDEPSettings
 
             If LoadRegistryValue("MultItemAdd", strValue, mstrMultItemAdd, mstrError) = False Then _
                 Throw New Exception(mstrError)
-            If strValue <> "" Then mstrMultItemAdd = "False"
+            If strValue <> "" Then mstrMultItemAdd = strValue
 
             mstrMessage = "Settings loaded."
             Return True
@@ -446,7 +446,7 @@ Partial Public Class ClsDEPSettings
 
             If LoadRegistryValue("LastOrderNumber", strValue, mintLastOrderNumber, mstrError) = False Then _
                 Throw New Exception(mstrError)
-            mintLastOrderNumber = CInt(strValue)
+            If strValue <> "" Then mintLastOrderNumber = CInt(strValue)
 
             mstrMessage = "Settings loaded."
             Return True

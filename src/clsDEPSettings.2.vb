@@ -456,7 +456,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public ReadOnly Property StrDBPathFile As String
         Get
-            Return mstrDBPathFile
+            Return mstrLocalImportPath & gstrPathSep & mstrDBFilename
         End Get
     End Property
 #End Region

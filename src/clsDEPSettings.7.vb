@@ -152,7 +152,7 @@ Partial Public Class ClsDEPSettings
                     ObjSettings.StrColDevPort = lstrValue
                 Case "ScanType"
                     If Not SetRegistryValueWithEncryption("ScanType", lstrValue, mstrError) Then Throw New Exception(mstrError)
-                    ObjSettings.StrColDevPort = lstrValue
+                    ObjSettings.IntScanType = lstrValue
                 Case Else
                     ' Any command other than Port and ScanType is logged in the same message
                     ' buffer as host lines.
