@@ -33,6 +33,28 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub InitialSettingsImportsTheHostsCustomerINI()
+        Using host As New FtpHost(), w As New DialogWatcher()
+            host.UseInSettings()
+            Dim frm = OpenForm(Of FrmDEPInitialSettings)()
+            frm.cboMode.SelectedIndex = 1
+            frm.txtCustNo.Text = "100001"
+            frm.txtSlsmnNo.Text = "None"
+            frm.btnImport.PerformClick()
+            ' No C100001<device>.INI on the host, so the general Customer.INI is read.
+            Assert.Equal("Sample Distributor", frm.lblDistributorName.Text)
+            Assert.Equal(4, ObjSettings.IntScanType)
+            Assert.Equal("2", ObjSettings.StrColDevPort)
+            frm.Close()
+        End Using
+        Dim objRestart As New ClsDEPSettings
+        Assert.True(objRestart.LoadCollectionDeviceSettings() AndAlso objRestart.LoadModeSettings(), objRestart.StrError)
+        Assert.Equal(4, objRestart.IntScanType)
+        Assert.Equal("2", objRestart.StrColDevPort)
+        Assert.Equal("Damaged,Wrong Item", objRestart.StrReasons)
+    End Sub
+
+    <Fact>
     Public Sub CollectionDeviceSavesScanTypePortAndFileForTheNextStart()
         Using w As New DialogWatcher()
             Dim frm = OpenForm(Of FrmDEPCollection)()
