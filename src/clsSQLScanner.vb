@@ -680,7 +680,6 @@ Public Class ClsSQLScanner
     ''' twice.
     ''' </summary>
     Public Function AddToOrder(ByVal pintOrderID As Integer, ByVal pintOrderType As Integer, Optional ByVal pintDefUnit As Integer = 0) As Boolean
-        Dim mobjItem As ClsSQLItem
         Try
             'This goes through the scanner table looking for OrderID and Not SOLine Scanned
             'Then loads the scans into the barcodes dt

@@ -2,9 +2,9 @@ Imports System.IO
 
 ' Stand-in for the Telxon hand-held unit on a serial port (ClsTelxon), which cannot be had here. What
 ' the unit sends when its port is opened is the text of the file named in the collection device
-' settings (StrPathFileLoadCS3070, "CS3070PathFile"): "^"-separated segments, orders as "#...!"
-' (see FrmDEPTelxonImport.ProcessOrders). No file means no unit at the port. Closing the port
-' after the unit has sent its data clears the unit (empties the file).
+' settings, Scanned Barcodes File (StrPathFileLoadCS3070, "CS3070PathFile"): "^"-separated
+' segments, orders as "#...!" (see FrmDEPTelxonImport.ProcessOrders). No file means no unit at the
+' port. Closing the port after the unit has sent its data clears the unit (empties the file).
 Public Class ClsTelxon
     Private mblnOpen As Boolean = False
     Private mlngPort As Long = 0

@@ -2,9 +2,9 @@ Imports System.IO
 
 ' Stand-in for the Opticon scanner on a serial port and its CSP2 SDK (modOpticon and
 ' Opticon.csp2), which cannot be had here. The scanner's memory is the file named in the collection
-' device settings (StrPathFileLoadCS3070, "CS3070PathFile"): one scan per line, as code, symbology
-' and date and time separated by commas (only the code is needed). No file means no scanner at the
-' port; reading returns the scans, clearing empties the file.
+' device settings, Scanned Barcodes File (StrPathFileLoadCS3070, "CS3070PathFile"): one scan per
+' line, as code, symbology and date and time separated by commas (only the code is needed). No file
+' means no scanner at the port; reading returns the scans, clearing empties the file.
 Module modOpticon
     Private mstrError As String = ""
 

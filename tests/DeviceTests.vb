@@ -13,6 +13,20 @@ Public Class DeviceTests
         Return frm
     End Function
 
+    ''' <summary>Clicks the Yes button of a message box; False when the form has none.</summary>
+    Private Shared Function ClickYes(f As Form) As Boolean
+        For Each c As Control In f.Controls
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then
+                CType(c, Button).PerformClick()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>The texts of the message boxes closed by the last ActOn handler.</summary>
+    Private Shared ReadOnly mlstMessages As New List(Of String)
+
     ''' <summary>
     ''' A DialogWatcher handler: runs the action once on the first shown form of type T, after the
     ''' watcher's tick (so the watcher also closes the dialogs the action opens), and closes that
@@ -20,8 +34,14 @@ Public Class DeviceTests
     ''' </summary>
     Private Shared Function ActOn(Of T As Form)(pAction As Action(Of T)) As Func(Of Form, Boolean)
         Dim intStep As Integer = 0
+        mlstMessages.Clear()
         Return Function(f)
-                   If Not TypeOf f Is T Then Return False
+                   If Not TypeOf f Is T Then
+                       ' Mono draws a message box's text; no label holds it.
+                       Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                       If fld IsNot Nothing Then mlstMessages.Add(f.Text & ": " & CStr(fld.GetValue(f)))
+                       Return False
+                   End If
                    If intStep = 0 Then
                        intStep = 1
                        f.BeginInvoke(Sub()
@@ -35,6 +55,126 @@ Public Class DeviceTests
                    Return intStep < 2
                End Function
     End Function
+
+
+    Private Shared mblnSamples As Boolean = False
+
+    ''' <summary>
+    ''' The host's sample customers, items and scan codes, loaded once through the program's imports.
+    ''' </summary>
+    Private Shared Sub LoadSamples()
+        If mblnSamples Then Return
+        Using host As New FtpHost()
+            host.UseInSettings()
+            mblnSamples = ObjSettings.ObjHostServer.ImportCustomerFile() AndAlso ObjSettings.ObjHostServer.ImportItemFile() AndAlso ObjSettings.ObjHostServer.ImportScanFile()
+        End Using
+        Assert.True(mblnSamples, ObjSettings.ObjHostServer.StrError)
+    End Sub
+
+    ''' <summary>The order's lines as "item:qty", in line order.</summary>
+    Private Shared Function Lines(pintOrderID As Integer) As List(Of String)
+        Dim lst As New List(Of String)
+        Using cnn As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
+            cnn.Open()
+            Dim cmd = cnn.CreateCommand()
+            cmd.CommandText = "select ItemNum, Qty from OrderLines where OrderID = @ID order by LineNum"
+            cmd.Parameters.AddWithValue("@ID", pintOrderID)
+            Using rdr = cmd.ExecuteReader()
+                While rdr.Read()
+                    lst.Add(rdr(0) & ":" & rdr(1))
+                End While
+            End Using
+        End Using
+        Return lst
+    End Function
+
+    <Theory>
+    <InlineData(0, False)>
+    <InlineData(1, False)>
+    <InlineData(2, False)>
+    <InlineData(7, False)>
+    <InlineData(1, True)>
+    Public Sub ScannerDumpTurnsCodesIntoOrderLinesAndClearEmptiesTheSource(pintScanType As Integer, pblnV2 As Boolean)
+        Dim frm = OpenMain()
+        LoadSamples()
+        ObjSettings.IntModeIndex = 0
+        ObjSettings.StrSlsmnNo = "12"
+        ObjSettings.IntScanType = pintScanType
+        ObjSettings.SaveCollectionDeviceSettings()
+        ObjSettings.BlnOrdEntryV2 = pblnV2
+        ObjSettings.BlnClearScanner = False
+        ObjSettings.StrPathFileLoadCS3070 = Path.GetTempFileName()
+        Dim strFile As String = ObjSettings.StrPathFileLoadCS3070
+        If pintScanType = 1 Then strFile = ObjSettings.StrPathFileLoadText
+        If pintScanType = 2 Then strFile = ObjSettings.StrPathFileLoadCSV
+        ' The Q code before any item is skipped; 070123001017 is a scan code of item 200101.
+        File.WriteAllText(strFile, "Q3" & vbCrLf & "070123001017" & vbCrLf & "Q5" & vbCrLf & "200102" & vbCrLf)
+        Dim intOrderID As Integer = 0
+        Dim objEdit As Func(Of Form, Boolean)
+        If pblnV2 Then
+            objEdit = ActOn(Of FrmZALVERIAOrderEdit)(Sub(f)
+                                                        f.CboCustomer.SelectedIndex = f.CboCustomer.FindString("CORNER MARKET")
+                                                        f.BtnScannerDump.PerformClick()
+                                                        intOrderID = ObjSettings.ObjSelOrder.IntOrderID
+                                                        f.BtnScannerClear.PerformClick()
+                                                    End Sub)
+        Else
+            objEdit = ActOn(Of frmDEPOrderEdit)(Sub(f)
+                                                   f.cboCustomer.SelectedIndex = f.cboCustomer.FindString("CORNER MARKET")
+                                                   f.btnScannerDump.PerformClick()
+                                                   intOrderID = ObjSettings.ObjSelOrder.IntOrderID
+                                                   f.btnScannerClear.PerformClick()
+                                               End Sub)
+        End If
+        Using w As New DialogWatcher(Function(f) (f.Text.Contains("Clear Scanner") AndAlso ClickYes(f)) OrElse objEdit(f))
+            frm.btnNew.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Contains(mlstMessages, Function(s) s.Contains("Q3") AndAlso s.Contains("SKIPPED no item"))
+        Assert.NotEqual(0, intOrderID)
+        Assert.Equal({"200101:5", "200102:1"}, Lines(intOrderID))
+        Assert.True(Not File.Exists(strFile) OrElse File.ReadAllText(strFile) = "", "source not cleared")
+    End Sub
+
+    <Fact>
+    Public Sub PassthroughSavesTheScansAsAnOrderWithItsLinesAndClearsTheFile()
+        Dim frm = OpenMain()
+        LoadSamples()
+        ObjSettings.IntModeIndex = 1
+        ObjSettings.StrCustNo = "100001"
+        ObjSettings.IntScanType = 1
+        ObjSettings.SaveCollectionDeviceSettings()
+        File.WriteAllText(ObjSettings.StrPathFileLoadText, "070123001017" & vbCrLf & "Q5" & vbCrLf & "200102" & vbCrLf)
+        Dim strCustomer As String = ""
+        Using w As New DialogWatcher(ActOn(Of FrmDEPPassthrough)(Sub(f)
+                                                                     strCustomer = f.lblCustomer.Text
+                                                                     f.chkSend.Checked = False
+                                                                     f.chkClear.Checked = True
+                                                                     f.btnRetrieve.PerformClick()
+                                                                 End Sub))
+            frm.PassthroughToolStripMenuItem.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Empty(mlstMessages)
+        Assert.Equal("100001", ObjSettings.ObjSelOrder.StrCustNum)
+        Assert.Equal("Pass-through", ObjSettings.ObjSelOrder.StrMessage)
+        Assert.Equal({"200101:5", "200102:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
+        Assert.False(File.Exists(ObjSettings.StrPathFileLoadText))
+        Assert.StartsWith("100001-CORNER MARKET", strCustomer)
+    End Sub
+
+    <Fact>
+    Public Sub StoredScansWithQuantityOrUnitCodesBeforeAnyItemArePosted()
+        ObjSettings.BlnAddItemsNotInFile = True
+        ObjSettings.ObjSelOrder = New ClsSQLOrder With {.StrCustNum = "100001"}
+        Assert.True(ObjSettings.ObjSelOrder.SaveOrder())
+        Dim objScan As New ClsSQLScanner
+        Assert.True(objScan.AddScanWithItem(1, "Q12345678", "CODE 39", "Q12345678"))
+        Assert.True(objScan.AddScanWithItem(2, "ABCDEFGHIJ", "CODE 39", "ABCDEFGHIJ"))
+        Assert.True(objScan.AddScanWithItem(3, "U2ABCDEFG", "CODE 39", "U2ABCDEFG"))
+        Assert.True(objScan.AddToOrder(ObjSettings.ObjSelOrder.IntOrderID, 0), objScan.StrError)
+        Assert.Equal({"ABCDEFGHIJ:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
+    End Sub
 
     <Fact>
     Public Sub TelxonDumpOfTwoOrdersGivesTwoOrderFiles()
