@@ -172,8 +172,11 @@ Public Class DeviceTests
         Assert.True(objScan.AddScanWithItem(1, "Q12345678", "CODE 39", "Q12345678"))
         Assert.True(objScan.AddScanWithItem(2, "ABCDEFGHIJ", "CODE 39", "ABCDEFGHIJ"))
         Assert.True(objScan.AddScanWithItem(3, "U2ABCDEFG", "CODE 39", "U2ABCDEFG"))
-        Assert.True(objScan.AddToOrder(ObjSettings.ObjSelOrder.IntOrderID, 0), objScan.StrError)
-        Assert.Equal({"ABCDEFGHIJ:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
+        Assert.True(objScan.AddScanWithItem(4, "KLMNOPQRST", "CODE 39", "KLMNOPQRST"))
+        Dim blnPosted As Boolean = objScan.AddToOrder(ObjSettings.ObjSelOrder.IntOrderID, 0)
+        ObjSettings.BlnAddItemsNotInFile = False
+        Assert.True(blnPosted, objScan.StrError)
+        Assert.Equal({"ABCDEFGHIJ:1", "KLMNOPQRST:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
     End Sub
 
     <Fact>
