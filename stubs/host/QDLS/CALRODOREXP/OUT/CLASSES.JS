@@ -49,11 +49,11 @@
    "desc": "FIZZCO BEVERAGE CO"
   },
   {
-   "brand": "CRUNCHY",
+   "brand": "CRUNCH",
    "desc": "CRUNCHY SNACK FOODS"
   },
   {
-   "brand": "SWEETCO",
+   "brand": "SWEETS",
    "desc": "SWEETCO CONFECTIONS"
   },
   {
