@@ -158,6 +158,8 @@ Public Class ClsFTPUploadV6
             Return True
         Catch ex As Exception
             mstrError = ex.Message
+            pstrError = mstrError
+            pstrLog = mstrMessageDetail
             Return False
         End Try
     End Function
@@ -187,6 +189,8 @@ Public Class ClsFTPUploadV6
             Return True
         Catch ex As Exception
             mstrError = ex.Message
+            pstrError = mstrError
+            pstrLog = mstrMessageDetail
             Return False
         End Try
     End Function
@@ -236,8 +240,8 @@ Public Class ClsFTPUploadV6
 
     ''' <summary>
     ''' Each flag means "fetch this file". For customers, scans and items, False logs
-    ''' "up-to-date"; for classes and prices, False logs nothing. The result is True unless an
-    ''' exception escapes here, so individual failures show up only in StrDATLog.
+    ''' "up-to-date"; for classes and prices, False logs nothing. A failed file adds its "***"
+    ''' line to StrDATLog, does not stop the files after it, and makes the result False.
     ''' </summary>
     Public Function DownloadDATFiles(pblnCusts As Boolean, pblnItems As Boolean, pblnClasses As Boolean, pblnScans As Boolean, pblnPrice As Boolean, pblnAltPrice As Boolean) As Boolean
         Try
@@ -297,7 +301,7 @@ Public Class ClsFTPUploadV6
             End If
             Application.DoEvents()
 
-            Return True
+            Return Not mstrDATLog.Contains("*** Failed to download")
         Catch ex As Exception
             mstrError = ex.Message
             mstrDATLog += mstrError & vbCrLf
@@ -325,10 +329,7 @@ Public Class ClsFTPUploadV6
                 pstrMessage += pstrFile & " file downloaded."
             End If
 
-            ' This returns True unless GetFile throws. A zero result only leaves out the
-            ' "downloaded" message, so the caller writes its failure line only after an
-            ' exception.
-            Return True
+            Return intResult <> 0
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -356,7 +357,7 @@ Public Class ClsFTPUploadV6
             End If
 
 
-            Return True
+            Return intResult <> 0
         Catch ex As Exception
             mstrError = ex.Message
             pstrMessage += mstrError & vbCrLf
@@ -374,7 +375,7 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrItemFile.ToUpper
-            pstrLocalFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
+            pstrLocalFile = ObjSettings.StrItemPathFile
 
             intResult = pftp.GetFile(pstrRemoteFolder & pstrFile, pstrLocalFile)
 
@@ -383,7 +384,7 @@ Public Class ClsFTPUploadV6
             End If
 
 
-            Return True
+            Return intResult <> 0
         Catch ex As Exception
             mstrError = ex.Message
             pstrMessage += mstrError & vbCrLf
@@ -400,7 +401,7 @@ Public Class ClsFTPUploadV6
 
             pstrRemoteFolder = ObjSettings.StrHostCALRODORFolder.ToUpper + "/OUT/"
             pstrFile = ObjSettings.StrClassFile.ToUpper
-            pstrLocalFile = ObjSettings.StrLocalImportPath & gstrPathSep & pstrFile
+            pstrLocalFile = ObjSettings.StrClassPathFile
 
             intResult = pftp.GetFile(pstrRemoteFolder & pstrFile, pstrLocalFile)
 
@@ -550,9 +551,10 @@ Public Class ClsFTPUploadV6
             mstrDOLog = ""
             InternalFTPSetup()
 
-            If Not DownloadDOOrderbook(mstrDOLog, Mftp) Then mstrDOLog += "*** Failed to download order guide." & vbCrLf Else mstrDOLog += "Downloaded order guide." & vbCrLf
+            Dim pblnResult As Boolean = DownloadDOOrderbook(mstrDOLog, Mftp)
+            If Not pblnResult Then mstrDOLog += "*** Failed to download order guide." & vbCrLf Else mstrDOLog += "Downloaded order guide." & vbCrLf
 
-            Return True
+            Return pblnResult
         Catch ex As Exception
             mstrError = ex.Message
             mstrDOLog += mstrError & vbCrLf
@@ -640,9 +642,10 @@ NotZipped:
             mstrDOLog = ""
             InternalFTPSetup()
 
-            If Not DownloadDOHotList(mstrDOLog, Mftp) Then mstrDOLog += "*** Failed to download hot list." & vbCrLf Else mstrDOLog += "Downloaded hot list." & vbCrLf
+            Dim pblnResult As Boolean = DownloadDOHotList(mstrDOLog, Mftp)
+            If Not pblnResult Then mstrDOLog += "*** Failed to download hot list." & vbCrLf Else mstrDOLog += "Downloaded hot list." & vbCrLf
 
-            Return True
+            Return pblnResult
         Catch ex As Exception
             mstrError = ex.Message
             mstrDOLog += mstrError & vbCrLf
@@ -703,9 +706,7 @@ NotZipped:
                 End If
             End If
 
-            ' This returns True whenever no exception is raised. A failed unzip only leaves
-            ' pblnResult False, and that value is not returned.
-            Return True
+            Return pblnResult
         Catch ex As Exception
             mstrError = ex.Message
             pstrMessage += mstrError & vbCrLf
@@ -761,8 +762,7 @@ NotZipped:
             Dim pintSuccess As Integer = 0
             ' The remote folder is named after the SR file without ".DOR". For example,
             ' "S12.DOR" gives "<DO folder>/S12/", and the zip is "S12.ZIP" inside that folder.
-            ' Unlike the other DO paths, this one is not upper-cased.
-            Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO & "/" & ObjSettings.StrDOSRFilename.Replace(".DOR", "") & "/"
+            Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO.ToUpper & "/" & ObjSettings.StrDOSRFilename.Replace(".DOR", "") & "/"
             Dim pstrZipFilename As String = ObjSettings.StrDOSRFilename.Replace(".DOR", ".ZIP")
             Dim pstrZipPathFile As String = ObjSettings.StrDOSRPath & gstrPathSep & pstrZipFilename
 
@@ -842,7 +842,7 @@ NotZipped:
             End If
 
             Dim pintSuccess As Integer = 0
-            Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO & "/" & ObjSettings.StrDOSRFilename.Replace(".DOR", "") & "/"
+            Dim pstrRemoteFolder As String = ObjSettings.StrHostCALRODORFolderDO.ToUpper & "/" & ObjSettings.StrDOAltSRFilename.Replace(".DOR", "") & "/"
             Dim pstrZipFilename As String = ObjSettings.StrDOAltSRFilename.Replace(".DOR", ".ZIP")
             Dim pstrZipPathFile As String = ObjSettings.StrDOAltSRPath & gstrPathSep & pstrZipFilename
 
@@ -866,15 +866,20 @@ NotZipped:
 
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
+
+NotZipped:
+                pintSuccess = pftp.MGetFiles(pstrRemoteFolder, "C*.OSH", ObjSettings.StrDOAltSRPath)
+                If pintSuccess <> 0 Then
+                    pstrMessage += "history Files downloaded: " & pintSuccess & vbCrLf
+                    pblnResult = True
+                Else
+                    Throw New Exception("Couldn't download history.")
+                End If
             End If
 
-
-' This label sits after the If, not inside the Else. A failed zip download therefore skips
-' straight to the mode 0 fetch, and no C*.OSH files are fetched for the alternate rep.
-NotZipped:
             Select Case ObjSettings.IntModeIndex
                 Case 0
-                    pintSuccess = pftp.GetFile(ObjSettings.StrDOAltSRFilename, ObjSettings.StrDOAltSRPathFilename)
+                    pintSuccess = pftp.GetFile(pstrRemoteFolder & ObjSettings.StrDOAltSRFilename, ObjSettings.StrDOAltSRPathFilename)
                     If pintSuccess Then
                         pstrMessage += "DO SR File downloaded: " & pintSuccess & vbCrLf
                     Else
@@ -935,7 +940,7 @@ NotZipped:
             Dim pstrZipPathFile As String = ObjSettings.StrCALRODOROfficePath & gstrPathSep & pstrZipFilename
 
             If ObjSettings.BlnZipDOFiles Then
-                pintSuccess = pftp.GetFile(pstrZipFilename, pstrZipPathFile)
+                pintSuccess = pftp.GetFile(pstrRemoteFolder & "/" & pstrZipFilename, pstrZipPathFile)
                 If pintSuccess Then
                     pstrMessage += "Zipped Voids File downloaded: " & pintSuccess & vbCrLf
                 Else
@@ -956,7 +961,7 @@ NotZipped:
                 pstrMessage += "Zipping not turned on. " & vbCrLf
 
 NotZipped:
-                pintSuccess = pftp.GetFile(ObjSettings.StrDOVoidsFilename, ObjSettings.StrDOVoidsPathFile)
+                pintSuccess = pftp.GetFile(pstrRemoteFolder & "/" & ObjSettings.StrDOVoidsFilename, ObjSettings.StrDOVoidsPathFile)
                 If pintSuccess Then
                     pstrMessage += "Voids File downloaded: " & pintSuccess & vbCrLf
                     pblnResult = True

@@ -422,7 +422,7 @@ Partial Public Class ClsSQLDatabase
 
 				If strType = "BR" Then
 					strClassNumber = strLine.Substring(68, 10)
-					strClassName = strLine.Substring(70, 26)
+					strClassName = strLine.Substring(78, 26)
 					strClassName = strClassName.Replace(",", ".")
 					strClassName = strClassName.Replace("'", ".")
 					strInsert = strInsert.Replace(":T", strType)

@@ -237,7 +237,7 @@ Partial Public Class ClsSQLDatabase
                                             mstrSQL = mstrSQL.Replace(":SQ", mstrText.Trim)
                                         Case 30
                                             'Exclude rows in ITEMS based on the CatNum value.
-                                            If ObjSettings.StrCatsToExclude.IndexOf(mstrText.Trim) >= 0 Then GoTo NextRecord
+                                            If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), mstrText.Trim) >= 0 Then GoTo NextRecord
                                             mstrSQL = mstrSQL.Replace(":CN", mstrText.Trim)
                                         Case 31
                                             mstrSQL = mstrSQL.Replace(":SC", mstrText.Trim)
@@ -509,11 +509,11 @@ ProblemEnd:
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":ST", val)
                                             Case "ssu"
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":SS", val)
-                                            Case 29
+                                            Case "ssuqoh"
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":SQ", val)
                                             Case "catno"
                                                 'Exclude rows in ITEMS based on the CatNum value.
-                                                If ObjSettings.StrCatsToExclude.IndexOf(val) >= 0 Then GoTo NextRecord
+                                                If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), val) >= 0 Then GoTo NextRecord
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":CN", val)
                                             Case "sclass"
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":SC", val)

@@ -408,8 +408,8 @@ Partial Public Class ClsSQLDatabase
                                 mintScanLines += 1
                             Catch exInsert As Exception
                                 mstrError = exInsert.Message
-                                mintProblemCustLines += 1
-                                mstrProblemCustLines &= "*** " & strItem & "-" & strUpc & " " & vbCrLf
+                                mintProblemScanLines += 1
+                                mstrProblemScanLines &= "*** " & strItem & "-" & strUpc & " " & vbCrLf
                             End Try
                         Loop
                         tnxSCANS.Commit()
@@ -464,7 +464,7 @@ Partial Public Class ClsSQLDatabase
 
             strSQL = "INSERT INTO SCANS (UPC, ItemNum, Unit, EffDt, SeqNo, Status) VALUES (@UPC, @IN, @UN, @ED, @SN, @ST); "
             Dim strInsertSQL As String = strSQL
-            mintCustLines = 0
+            mintScanLines = 0
             mintProblemScanLines = 0
             mstrProblemScanLines = ""
             Dim jsonObject As JObject = JsonConvert.DeserializeObject(Of JObject)(requestOutput)

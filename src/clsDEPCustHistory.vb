@@ -323,7 +323,7 @@ Public Class ClsDEPCustHistory
                                 If Not strA Is Nothing Then
                                     ' Rows whose category is in StrCatsToExclude are dropped and
                                     ' counted as neither loaded nor problem lines.
-                                    If ObjSettings.StrCatsToExclude.Contains(strA(1)) Then Continue Do
+                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)
@@ -502,7 +502,7 @@ Public Class ClsDEPCustHistory
 
                             Try
                                 If Not strA Is Nothing Then
-                                    If ObjSettings.StrCatsToExclude.Contains(strA(1)) Then Continue Do
+                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)
@@ -617,6 +617,7 @@ Public Class ClsDEPCustHistory
                     strLoadResult += " ***:   " & oFile.Name & vbCrLf
                 End If
             Next
+            Return True
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -678,7 +679,7 @@ Public Class ClsDEPCustHistory
 
                             Try
                                 If Not strA Is Nothing Then
-                                    If ObjSettings.StrCatsToExclude.Contains(strA(1)) Then Continue Do
+                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)

@@ -328,7 +328,7 @@ Public Class ClsSELTAVOHostServer2
                 If ObjSettings.BlnCorporateMode Then
                     ObjSettings.IntModeIndex = 2
                 Else
-                    ObjSettings.IntModeIndex = 0 ' customer
+                    ObjSettings.IntModeIndex = 1 ' customer
                 End If
                 ' WriteActivateMessageToDAT returns True even when its upload fails, and its
                 ' result is not checked. The local device file is deleted either way.
@@ -715,6 +715,8 @@ Public Class ClsSELTAVOHostServer2
 
             If MobjFTP.DownloadDATFiles(True, False, False, False, False, False) Then
                 mstrMessage = "Downloaded customer file. "
+            Else
+                Throw New Exception(MobjFTP.StrDATLog)
             End If
 
             ' Clear db tables
@@ -738,6 +740,7 @@ Public Class ClsSELTAVOHostServer2
         Finally
             ' Raised on success, on failure and on exception alike, so the UI always refreshes
             ' after an import attempt.
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdateCustomerUI()
         End Try
     End Function
@@ -807,6 +810,8 @@ Public Class ClsSELTAVOHostServer2
 
             If MobjFTP.DownloadDATFiles(False, False, True, False, False, False) Then
                 mstrMessage = "Downloaded Class file. "
+            Else
+                Throw New Exception(MobjFTP.StrDATLog)
             End If
 
             ' Clear db tables
@@ -828,6 +833,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ex.Message
             Return False
         Finally
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdateClassUI()
         End Try
     End Function
@@ -903,6 +909,8 @@ Public Class ClsSELTAVOHostServer2
 
             If MobjFTP.DownloadDATFiles(False, True, False, False, False, False) Then
                 mstrMessage = "Downloaded Item file. "
+            Else
+                Throw New Exception(MobjFTP.StrDATLog)
             End If
 
             ' Clear db tables
@@ -924,6 +932,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ex.Message
             Return False
         Finally
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdateItemUI()
         End Try
     End Function
@@ -993,6 +1002,8 @@ Public Class ClsSELTAVOHostServer2
 
             If MobjFTP.DownloadDATFiles(False, False, False, True, False, False) Then
                 mstrMessage = "Downloaded Scan file. "
+            Else
+                Throw New Exception(MobjFTP.StrDATLog)
             End If
 
             ' Clear db tables
@@ -1014,6 +1025,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ex.Message
             Return False
         Finally
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdateScanUI()
         End Try
     End Function
@@ -1120,13 +1132,14 @@ Public Class ClsSELTAVOHostServer2
                     returnValue = True
                 Else
                     mstrHostLog &= "Could not download Price file. " & vbCrLf
+                    mstrError = MobjFTP.StrDATLog
                     returnValue = False
                 End If
             End If
 
             ' only clear if in table, this solves a problem where you add a price file where there wasn't one before
             ' in the build process and need to clear.
-            If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrPriceFilename).IntLines > 0 Then
+            If ObjSettings.ObjDatabase.LoadPriceCountFromDB() AndAlso ObjSettings.ObjDatabase.IntPriceLines > 0 Then
                 ' Clear db tables
                 If ObjSettings.ObjPrice.ClearPrices() Then
                 Else
@@ -1146,6 +1159,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ex.Message
             Return False
         Finally
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdatePriceUI()
         End Try
         ' This reflects only the download and unzip outcome. A failed clear or load is logged to
@@ -1175,7 +1189,7 @@ Public Class ClsSELTAVOHostServer2
 
             ' only clear if in table, this solves a problem where you add a price file where there wasn't one before
             ' in the build process and need to clear.
-            If ObjSettings.ObjDatabase.ObjFile(ObjSettings.StrPriceFilename).IntLines > 0 Then
+            If ObjSettings.ObjDatabase.LoadPriceCountFromDB() AndAlso ObjSettings.ObjDatabase.IntPriceLines > 0 Then
                 ' Clear db tables
                 If ObjSettings.ObjPrice.ClearPrices() Then
                 Else
@@ -1260,6 +1274,7 @@ Public Class ClsSELTAVOHostServer2
                 Else
                     mstrMessage = "Could not download Alt Price file. "
                     mstrHostLog &= "Could not download Alt Price file. " & vbCrLf
+                    mstrError = MobjFTP.StrDATLog
                     blnStatus = False
                 End If
             End If
@@ -1275,6 +1290,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ex.Message
             blnStatus = False
         Finally
+            mstrDATLog &= MobjFTP.StrDATLog
             RaiseEvent UpdateAltPriceUI()
         End Try
         ' Only the download outcome decides this result. A failed alt load changes the messages
@@ -1321,8 +1337,8 @@ Public Class ClsSELTAVOHostServer2
 #Region " Import DO (SF) Files "
 
     ''' <summary>
-    ''' Starts as Nothing, not "". VB's &amp; treats Nothing as empty, but calling .Length on it
-    ''' would throw.
+    ''' The transfer log of the last office download. Starts as Nothing, not "". VB's &amp; treats
+    ''' Nothing as empty, but calling .Length on it would throw.
     ''' </summary>
     Private mstrDOLog As String
     Public Property StrDOLog() As String
@@ -1342,6 +1358,7 @@ Public Class ClsSELTAVOHostServer2
             ' The function result is set from the download before the file info is updated. The
             ' update runs even when the download returned False.
             ImportDOOGFile = MobjFTP.DownloadDOOGReport()
+            mstrDOLog = MobjFTP.StrDOLog
 
             ObjSettings.ObjDatabase.UpdateFileInfo(ObjSettings.StrDOOGFilename)
 
@@ -1360,6 +1377,7 @@ Public Class ClsSELTAVOHostServer2
             ' The download result becomes the return value. The clear and load below still run if
             ' it failed, using the hot list file already on disk.
             ImportDOHotListFiles = MobjFTP.DownloadDOHotListReport()
+            mstrDOLog = MobjFTP.StrDOLog
 
             ' Clean up memory
             Try
@@ -1403,6 +1421,7 @@ Public Class ClsSELTAVOHostServer2
             mstrError = ""
 
             ImportDOCustHistoryFiles = MobjFTP.DownloadDOCustHistoryReport()
+            mstrDOLog = MobjFTP.StrDOLog
 
             ' Clean up memory
             Try
@@ -1482,6 +1501,7 @@ Public Class ClsSELTAVOHostServer2
             ' Same pattern as the hot list: the return value is the download result, and the table
             ' is rebuilt either way.
             ImportDOVoidFiles = MobjFTP.DownloadDOVoidsReport()
+            mstrDOLog = MobjFTP.StrDOLog
 
             ' Clean up memory
             Try

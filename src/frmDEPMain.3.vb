@@ -375,7 +375,7 @@ Partial Public Class frmDEPmain
             btnTestCnn.Cursor = Cursors.WaitCursor
             ' RefreshCnn has already shown its own message box on failure, so the box below is a
             ' second notice for the same error.
-            If Not RefreshCnn() Then Throw New Exception(ObjSettings.StrError)
+            If Not RefreshCnn() Then Throw New Exception(ObjSettings.ObjHostServer.StrError)
             StrMessage("Connection established.", 0)
         Catch ex As Exception
             ' From here on, mblnDebug stays True for the life of the form.
@@ -397,11 +397,11 @@ Partial Public Class frmDEPmain
         Try
             If ObjSettings.ObjHostServer.TestFTPConnection Then
                 DisplayCnnStatus(True)
-                StrMessage(ObjSettings.StrMessage, 0)
+                StrMessage(ObjSettings.ObjHostServer.StrMessage, 0)
                 Return True
             Else
                 DisplayCnnStatus(False)
-                StrMessageBox(ObjSettings.StrError, 1)
+                StrMessageBox(ObjSettings.ObjHostServer.StrError, 1)
                 Return False
             End If
         Catch ex As Exception
@@ -433,7 +433,7 @@ Partial Public Class frmDEPmain
         End Try
     End Sub
     ''' <summary>
-    ''' Downloads each data file in turn: customers, scans, classes, items, pricing and alternate
+    ''' Downloads each data file in turn: customers, scans, items, classes, pricing and alternate
     ''' pricing. Each step has its own Try, so one failed file does not stop the rest. Returns False
     ''' only when the connection test fails. Failed steps still end with True.
     ''' </summary>
@@ -446,6 +446,8 @@ Partial Public Class frmDEPmain
             End If
             StrMessage("Downloading DAT files... please wait.", 0)
             btnUpdateAll.Cursor = Cursors.WaitCursor
+            ' The host server's DAT log grows with every download; this update shows its own part.
+            Dim lintDATLogStart As Integer = ObjSettings.ObjHostServer.StrDATLog.Length
 
             Try
                 lblPbar.Visible = True
@@ -468,9 +470,21 @@ Partial Public Class frmDEPmain
                 StrMessage("*** problem with scans file.", 0)
             End Try
 
-            ' The classes file is downloaded only when this setting is on.
+            '3rd
+            Try
+                lblPbar.Visible = True
+                pbar.Visible = True
+                lblPbar.Text = "Items"
+                pbar.Value = 0
+                InternalLoadItems()
+            Catch ex As Exception
+                StrMessage("*** problem with item file.", 0)
+            End Try
+
+            ' The classes file is downloaded only when this setting is on, after the items, since its
+            ' import drops the classes that no item uses.
             If ObjSettings.BlnCALRODORClasses Then
-                '3rd
+                '4th
                 Try
                     lblPbar.Visible = True
                     pbar.Visible = True
@@ -481,16 +495,6 @@ Partial Public Class frmDEPmain
                     StrMessage("*** problem with classes file.", 0)
                 End Try
             End If
-            '4th
-            Try
-                lblPbar.Visible = True
-                pbar.Visible = True
-                lblPbar.Text = "Items"
-                pbar.Value = 0
-                InternalLoadItems()
-            Catch ex As Exception
-                StrMessage("*** problem with item file.", 0)
-            End Try
 
             If ObjSettings.BlnShowPricing Then
                 '5th
@@ -524,7 +528,7 @@ Partial Public Class frmDEPmain
             StrMessage("DAT files updated.", 0)
             ' The host's DAT log is read here, before the DO reports step, and shown at the end
             ' whether or not any step failed.
-            Dim lstrMsg As String = ObjSettings.ObjHostServer.StrDATLog
+            Dim lstrMsg As String = ObjSettings.ObjHostServer.StrDATLog.Substring(lintDATLogStart)
 
             If ObjSettings.BlnCALRODOROffice Then
                 Try
@@ -572,14 +576,14 @@ Partial Public Class frmDEPmain
             If Not DownloadCustFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Customer Update failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
 
             ' Runs only after the download has succeeded.
             If Not MobjHost.ImportCustomerFileNoDL() Then
                 DisplayCnnStatus(False)
                 StrMessage("***Customer Update Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
 
             StrMessage("Customer File Updated.", 0)
@@ -644,10 +648,12 @@ Partial Public Class frmDEPmain
                 lblCustCnt.ForeColor = System.Drawing.Color.Red
 
 
-                If mblnAutoLoadFiles Then
+                If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
                     ' The mintTries check limits this to a single automatic download, even if the
                     ' file is still stale afterwards.
+                    mblnAutoLoading = True
                     If mintTries = 0 Then InternalLoadCusts()
+                    mblnAutoLoading = False
                 End If
 
             Else

@@ -18,6 +18,7 @@ Partial Public Class frmDEPmain
     Private mstrError As String = ""
     Private mblnDebug As Boolean = False
     Private mblnAutoLoadFiles As Boolean = False
+    Private mblnAutoLoading As Boolean = False   'an automatic load is running; its own refresh starts no other
     Private mblnDisplayItemCount As Boolean = True
 
     Private mintTries As Integer = 0

@@ -28,14 +28,12 @@ Partial Public Class frmDEPmain
             If Not DownloadClassFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Class Update failed!", 0)
-                ' The text shown is ObjSettings.StrError, not the mstrError the download helper
-                ' set; the catch overwrites mstrError with it.
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
             If Not MobjHost.ImportClassFileNoDL() Then
                 DisplayCnnStatus(False)
                 StrMessage("***Class Update Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
             StrMessage("Class File Updated.", 0)
             DisplayCnnStatus(True)
@@ -73,12 +71,12 @@ Partial Public Class frmDEPmain
             If Not DownloadItemFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Item Update failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
             If Not MobjHost.ImportItemFileNoDL() Then
                 DisplayCnnStatus(False)
                 StrMessage("***Item Update Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
             StrMessage("Item File Updated.", 0)
             DisplayCnnStatus(True)
@@ -121,14 +119,20 @@ Partial Public Class frmDEPmain
         End Try
     End Function
 
-    Private Sub MobjHost_UpdateItemUI() Handles MobjHost.UpdateItemUI
+    ''' <summary>
+    ''' Records the class file once its import has run, then redraws the item panel, whose count
+    ''' reads the class record too.
+    ''' </summary>
+    Private Sub MobjHost_UpdateClassUI() Handles MobjHost.UpdateClassUI
         If Not ObjSettings.ObjDatabase.UpdateFileInfo(ObjSettings.StrClassFile) Then
             MsgBox(ObjSettings.ObjDatabase.StrLog)
             ObjSettings.ObjDatabase.ClearLog()
         End If
-        ' Class info and the class list are reloaded before the items so RefreshItemUI, which
-        ' reads both records, sees current class counts.
         ObjSettings.ObjDatabase.LoadClassesFromDB()
+        RefreshItemUI()
+    End Sub
+
+    Private Sub MobjHost_UpdateItemUI() Handles MobjHost.UpdateItemUI
         If Not ObjSettings.ObjDatabase.UpdateFileInfo(ObjSettings.StrItemFile) Then
             MsgBox(ObjSettings.ObjDatabase.StrLog)
             ObjSettings.ObjDatabase.ClearLog()
@@ -179,9 +183,12 @@ Partial Public Class frmDEPmain
                 lblItemDate.ForeColor = Color.Red
                 lblItemCnt.ForeColor = Color.Red
                 ' The reload runs from inside the refresh. If it fails, its catch clears
-                ' mblnAutoLoadFiles, which ends further automatic attempts.
-                If mblnAutoLoadFiles Then
+                ' mblnAutoLoadFiles, which ends further automatic attempts. The refresh that the
+                ' reload itself triggers does not start another one.
+                If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
+                    mblnAutoLoading = True
                     InternalLoadItems()
+                    mblnAutoLoading = False
                 End If
             Else
                 lblItemDate.ForeColor = Color.Green
@@ -205,7 +212,7 @@ Partial Public Class frmDEPmain
 
         mblnDLScanFile = True
         lblPbar.Visible = True
-        lblPbar.Text = "Customers"
+        lblPbar.Text = "Scans"
         pbar.Visible = True
         pbar.Value = 0
         InternalLoadScans()
@@ -231,12 +238,12 @@ Partial Public Class frmDEPmain
             If Not DownloadScanFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Scan Update failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
             If Not MobjHost.ImportScanFileNoDL Then
                 DisplayCnnStatus(False)
                 StrMessage("***Scan Update Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
 
             StrMessage("Scan File Updated.", 0)
@@ -287,8 +294,10 @@ Partial Public Class frmDEPmain
             If blnChanged Then
                 lblScanDate.ForeColor = Color.Red
                 lblScanCnt.ForeColor = Color.Red
-                If mblnAutoLoadFiles Then
+                If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
+                    mblnAutoLoading = True
                     InternalLoadScans()
+                    mblnAutoLoading = False
                 End If
             Else
                 lblScanDate.ForeColor = Color.Green
@@ -350,11 +359,11 @@ Partial Public Class frmDEPmain
             If Not DownloadPriceFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Price Update failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
             If Not MobjHost.ImportPriceFileNoDL Then
                 StrMessage("***Price Import Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
 
             StrMessage("Price File Updated.", 0)
@@ -422,8 +431,10 @@ Partial Public Class frmDEPmain
             If blnChanged Then
                 lblPriceDate.ForeColor = Color.Red
                 lblPriceCnt.ForeColor = Color.Red
-                If mblnAutoLoadFiles Then
+                If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
+                    mblnAutoLoading = True
                     InternalLoadPrice()
+                    mblnAutoLoading = False
                 End If
             Else
                 lblPriceDate.ForeColor = Color.Green
@@ -460,12 +471,12 @@ Partial Public Class frmDEPmain
             If Not DownloadAltPriceFileV2() Then
                 DisplayCnnStatus(False)
                 StrMessage("*** Alt Price Update failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(mstrError)
             End If
             If Not MobjHost.ImportAltPriceFileNoDL Then
                 DisplayCnnStatus(False)
                 StrMessage("***Alt Price Update Failed!", 0)
-                Throw New Exception(ObjSettings.StrError)
+                Throw New Exception(MobjHost.StrError)
             End If
 
             StrMessage("Alt Price File Updated.", 0)
@@ -545,8 +556,10 @@ Partial Public Class frmDEPmain
             If blnChanged Then
                 lblPriceDate.ForeColor = Color.Red
                 lblPriceCnt.ForeColor = Color.Red
-                If mblnAutoLoadFiles Then
+                If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
+                    mblnAutoLoading = True
                     InternalLoadPrice()
+                    mblnAutoLoading = False
                 End If
             Else
                 lblPriceDate.ForeColor = Color.Green
@@ -665,8 +678,10 @@ Partial Public Class frmDEPmain
 
             If ObjSettings.BlnCALRODOROffice Then
                 If blnChanged Then
-                    If mblnAutoLoadFiles Then
+                    If mblnAutoLoadFiles AndAlso Not mblnAutoLoading Then
+                        mblnAutoLoading = True
                         InternalLoadDOReports()
+                        mblnAutoLoading = False
                     End If
                     lblDODate.ForeColor = Color.Red
                     lblDOCnt.ForeColor = Color.Red
@@ -697,16 +712,14 @@ Partial Public Class frmDEPmain
         blnRtn = True
 
         Try
-            ' The connection is tested before any transfer; this failure text comes from the host
-            ' server's StrLog, not FtpV2.
+            ' The connection is tested before any transfer.
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
             blnRtn = ObjSettings.ObjHostServer.ImportCustomerFile()
 
             If Not blnRtn Then
-                ' The import failure text is taken from FtpV2.StrLog.
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             blnRtn = True
@@ -727,11 +740,11 @@ Partial Public Class frmDEPmain
 
         Try
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
             blnRtn = ObjSettings.ObjHostServer.ImportScanFile()
             If Not blnRtn Then
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             blnRtn = True

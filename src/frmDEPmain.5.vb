@@ -40,17 +40,17 @@ Partial Public Class frmDEPmain
 
     ''' <summary>
     ''' Tests the host connection before importing; on failure mstrError holds the reason and False
-    ''' is returned. The import error text comes from FtpV2.StrLog, not from the host server log.
+    ''' is returned.
     ''' </summary>
     Private Function DownloadClassFileV2() As Boolean
 
         Try
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
 
             If Not ObjSettings.ObjHostServer.ImportClassFile() Then
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             DownloadClassFileV2 = True
@@ -64,11 +64,11 @@ Partial Public Class frmDEPmain
 
         Try
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
 
             If Not ObjSettings.ObjHostServer.ImportItemFile Then
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             DownloadItemFileV2 = True
@@ -82,11 +82,11 @@ Partial Public Class frmDEPmain
 
         Try
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
 
             If Not ObjSettings.ObjHostServer.ImportPriceFile() Then
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             DownloadPriceFileV2 = True
@@ -99,11 +99,11 @@ Partial Public Class frmDEPmain
     Private Function DownloadAltPriceFileV2() As Boolean
         Try
             If Not ObjSettings.ObjHostServer.TestFTPConnection() Then
-                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrLog)
+                Throw New Exception("Failed to connection: " & ObjSettings.ObjHostServer.StrError)
             End If
 
             If Not ObjSettings.ObjHostServer.ImportAltPriceFile() Then
-                Throw New Exception(FtpV2.StrLog)
+                Throw New Exception(ObjSettings.ObjHostServer.StrError)
             End If
 
             DownloadAltPriceFileV2 = True
