@@ -60,12 +60,15 @@ Public Class DeviceTests
     Private Shared mblnSamples As Boolean = False
 
     ''' <summary>
-    ''' The host's sample customers, items and scan codes, loaded once through the program's imports.
+    ''' The host's sample customers (of salesman 12), items and scan codes, loaded once through the
+    ''' program's imports.
     ''' </summary>
     Private Shared Sub LoadSamples()
         If mblnSamples Then Return
         Using host As New FtpHost()
             host.UseInSettings()
+            ObjSettings.IntModeIndex = 0
+            ObjSettings.StrSlsmnNo = "12"
             mblnSamples = ObjSettings.ObjHostServer.ImportCustomerFile() AndAlso ObjSettings.ObjHostServer.ImportItemFile() AndAlso ObjSettings.ObjHostServer.ImportScanFile()
         End Using
         Assert.True(mblnSamples, ObjSettings.ObjHostServer.StrError)
