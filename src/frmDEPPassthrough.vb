@@ -676,8 +676,8 @@ Public Class FrmDEPPassthrough
 
         Try
             StrMessage("")
-            'send the order just saved
-            If Not ObjSettings.ObjSelOrder.SendCurrentOrder Then Throw New Exception(ObjSettings.ObjSelOrder.StrError)
+            'send the order just saved, with its lines
+            If Not ObjSettings.ObjSelOrder.LoadLines OrElse Not ObjSettings.ObjSelOrder.SendCurrentOrder Then Throw New Exception(ObjSettings.ObjSelOrder.StrError)
 
             'increment the receive code
             ObjSettings.StrRCVCode = Val(ObjSettings.StrRCVCode) + 1

@@ -140,30 +140,47 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub PassthroughSavesTheScansAsAnOrderWithItsLinesAndClearsTheFile()
+    Public Sub PassthroughSavesTheScansAsAnOrderWithItsLinesClearsTheFileAndSendsIt()
         Dim frm = OpenMain()
         LoadSamples()
         ObjSettings.IntModeIndex = 1
+        ObjSettings.StrSlsmnNo = ""
         ObjSettings.StrCustNo = "100001"
+        ObjSettings.StrDeviceCode = "A"
+        ObjSettings.StrRCVCode = "105"
         ObjSettings.IntScanType = 1
         ObjSettings.SaveCollectionDeviceSettings()
         File.WriteAllText(ObjSettings.StrPathFileLoadText, "070123001017" & vbCrLf & "Q5" & vbCrLf & "200102" & vbCrLf)
         Dim strCustomer As String = ""
-        Using w As New DialogWatcher(ActOn(Of FrmDEPPassthrough)(Sub(f)
-                                                                     strCustomer = f.lblCustomer.Text
-                                                                     f.chkSend.Checked = False
-                                                                     f.chkClear.Checked = True
-                                                                     f.btnRetrieve.PerformClick()
-                                                                 End Sub))
-            frm.PassthroughToolStripMenuItem.PerformClick()
-            frm.Close()
+        Dim strCounts As String = ""
+        Dim blnSent As Boolean = False
+        Using host As New FtpHost()
+            host.UseInSettings()
+            ' The send that Retrieve makes after its device check (TestDeviceCnnForSend).
+            Using w As New DialogWatcher(ActOn(Of FrmDEPPassthrough)(Sub(f)
+                                                                         strCustomer = f.lblCustomer.Text
+                                                                         f.chkSend.Checked = False
+                                                                         f.chkClear.Checked = True
+                                                                         f.btnRetrieve.PerformClick()
+                                                                         strCounts = f.lblItemCnt.Text & "/" & f.lblPieceCnt.Text
+                                                                         blnSent = CBool(GetType(FrmDEPPassthrough).GetMethod("SendData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing))
+                                                                     End Sub))
+                frm.PassthroughToolStripMenuItem.PerformClick()
+                frm.Close()
+            End Using
+            Assert.Empty(mlstMessages)
+            Assert.Equal("2/6", strCounts)
+            Assert.Equal("100001", ObjSettings.ObjSelOrder.StrCustNum)
+            Assert.Equal("Pass-through", ObjSettings.ObjSelOrder.StrMessage)
+            Assert.Equal({"200101:5", "200102:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
+            Assert.False(File.Exists(ObjSettings.StrPathFileLoadText))
+            Assert.StartsWith("100001-CORNER MARKET", strCustomer)
+            Assert.True(blnSent, ObjSettings.ObjSelOrder.StrError)
+            Dim strRCV As String = File.ReadAllText(Path.Combine(host.Root, "QDLS", "CALRODOREXP", "IN", "C100001A.105"))
+            Assert.Contains("00100001", strRCV)
+            Assert.Contains("I200101", strRCV)
+            Assert.Contains("I200102", strRCV)
         End Using
-        Assert.Empty(mlstMessages)
-        Assert.Equal("100001", ObjSettings.ObjSelOrder.StrCustNum)
-        Assert.Equal("Pass-through", ObjSettings.ObjSelOrder.StrMessage)
-        Assert.Equal({"200101:5", "200102:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
-        Assert.False(File.Exists(ObjSettings.StrPathFileLoadText))
-        Assert.StartsWith("100001-CORNER MARKET", strCustomer)
     End Sub
 
     <Fact>
