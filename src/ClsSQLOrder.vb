@@ -371,9 +371,9 @@ Public Class ClsSQLOrder
                 Case 2
                     Return "L"
                 Case 3
-                    Return "R"
-                Case 4
                     Return "P"
+                Case 4
+                    Return "R"
                 Case 5
                     Return "T"
                 Case Else
@@ -393,9 +393,9 @@ Public Class ClsSQLOrder
                 Case 2
                     Return "Labels"
                 Case 3
-                    Return "Retail Inventory"
-                Case 4
                     Return "Pre-book"
+                Case 4
+                    Return "Retail Inventory"
                 Case 5
                     Return "Template"
                 Case Else

@@ -614,16 +614,16 @@ Public Class ClsSQLOrders
 
 
     ''' <summary>
-    ''' The history grid has no OrderType column, so Dt holds nine columns after this load, not ten.
+    ''' The history grid has no Selected or OrderType column, so Dt holds eight columns after this load.
     ''' </summary>
-    Private Function CreateHOGrid() As Boolean
+    Public Function CreateHOGrid() As Boolean
         Try
             ResetDT()
             Dim strSQL As String
             Using dbSQLite As New SQLite.SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
                 dbSQLite.Open()
                 With dbSQLite.CreateCommand
-                    Dim strColumns As String = "Selected,SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
+                    Dim strColumns As String = "SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
                     strSQL = "Select " & strColumns & " from HOGrid order by orderid desc "
                     .CommandText = strSQL
                     Dim SQLDR As SQLite.SQLiteDataReader = .ExecuteReader
@@ -661,8 +661,8 @@ Public Class ClsSQLOrders
             Using dbSQLite As New SQLite.SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
                 dbSQLite.Open()
                 With dbSQLite.CreateCommand
-                    strSQL = "insert into orders (Whse, Slsrep,CustNum,Message,CreateDt,Route,PONum,status,type,'total') "
-                    strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,0,0,'total' from orders where orderid = @OrderID"
+                    strSQL = "insert into orders (Whse, Slsrep,CustNum,ShipTo,Message,CreateDt,Route,PONum,Source,DefaultCR,ShipDate,status,type,'total') "
+                    strSQL += " select Whse,Slsrep,CustNum,ShipTo,Message,CreateDt,Route,PONum,Source,DefaultCR,ShipDate,0,0,total from orders where orderid = @OrderID"
                     .CommandText = strSQL
                     .Parameters.AddWithValue("@OrderID", pintOrderID)
 
@@ -705,16 +705,16 @@ Public Class ClsSQLOrders
     End Function
 
     ''' <summary>
-    ''' The template grid uses the same nine columns as the history grid.
+    ''' The template grid uses the same eight columns as the history grid.
     ''' </summary>
-    Private Function CreateTOGrid() As Boolean
+    Public Function CreateTOGrid() As Boolean
         Try
             ResetDT()
             Dim strSQL As String
             Using dbSQLite As New SQLite.SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
                 dbSQLite.Open()
                 With dbSQLite.CreateCommand
-                    Dim strColumns As String = "Selected,SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
+                    Dim strColumns As String = "SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
                     strSQL = "Select " & strColumns & " from TOGrid order by orderid desc "
                     .CommandText = strSQL
                     Dim SQLDR As SQLite.SQLiteDataReader = .ExecuteReader
@@ -753,8 +753,8 @@ Public Class ClsSQLOrders
             Using dbSQLite As New SQLite.SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
                 dbSQLite.Open()
                 With dbSQLite.CreateCommand
-                    strSQL = "insert into orders (Whse, Slsrep,CustNum,Message,CreateDt,Route,PONum,status,type,'total') "
-                    strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,3,type,'total' from orders where orderid = @OrderID"
+                    strSQL = "insert into orders (Whse, Slsrep,CustNum,ShipTo,Message,CreateDt,Route,PONum,Source,DefaultCR,ShipDate,status,type,'total') "
+                    strSQL += " select Whse,Slsrep,CustNum,ShipTo,Message,CreateDt,Route,PONum,Source,DefaultCR,ShipDate,3,type,total from orders where orderid = @OrderID"
                     .CommandText = strSQL
                     .Parameters.AddWithValue("@OrderID", pintOrderID)
 
