@@ -237,12 +237,13 @@ Partial Public Class ClsDEPSettings
 
         ' Sets the current font that later SetText, SetLine and SetBox calls copy into their
         ' items. A new Font is built each time, so items added earlier keep the font they were
-        ' given.
+        ' given. The font is made as PdfSharp's own XFont: a System.Drawing.Font converted to one
+        ' needs Windows GDI.
         Try
             If pblnBold Then
-                ObjPDF.ObjFont = New System.Drawing.Font(pstrFontName, pintFontSize, FontStyle.Bold)
+                ObjPDF.ObjFont = New XFont(pstrFontName, pintFontSize, XFontStyle.Bold)
             Else
-                ObjPDF.ObjFont = New System.Drawing.Font(pstrFontName, pintFontSize)
+                ObjPDF.ObjFont = New XFont(pstrFontName, pintFontSize)
             End If
             Return True
 

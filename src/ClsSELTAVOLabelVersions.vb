@@ -583,7 +583,7 @@ Public Class ClsSELTAVOLabelVersions
 
 
             lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
-            lstrSelect &= ", C.ClsName as Class "
+            lstrSelect &= ", IFNull(C.ClsName,'') as Class "
 
             lstrFrom = " from orderlines L "
             lstrFrom &= " left join Orders O on (O.OrderId = L.OrderId) "

@@ -162,18 +162,17 @@ Public Class diaDEPLabels
     End Function
 
     ''' <summary>
-    ''' One row per line of the order (DtRetailData), all selected.
+    ''' One row per line of the order (DtRetailData).
     ''' </summary>
     Private Function LoadLines() As Boolean
         Try
             dgLines.DataSource = Nothing
             If mstrOrderID.Trim.Length = 0 Then Return False
             If Not MobjLabelVersions.ImportSOLinesFromDB(mstrCustNum, mstrOrderID) Then
-                StrMessage("Order " & mstrOrderID & " has no lines.", 0)
+                StrMessage("Order " & mstrOrderID & " has no lines. " & MobjLabelVersions.StrError, 0)
                 Return False
             End If
             dgLines.DataSource = MobjLabelVersions.DtRetailData
-            dgLines.SelectAll()
             StrMessage("Order " & mstrOrderID & ": " & MobjLabelVersions.DtRetailData.Rows.Count & " lines", 0)
             Return True
         Catch ex As Exception
@@ -182,6 +181,18 @@ Public Class diaDEPLabels
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' Every line is selected once the grid shows the order's lines, and again when the form first
+    ''' shows (showing the grid selects its first cell only).
+    ''' </summary>
+    Private Sub DgLines_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgLines.DataBindingComplete
+        dgLines.SelectAll()
+    End Sub
+
+    Private Sub DiaDEPLabels_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        dgLines.SelectAll()
+    End Sub
 
     Private Sub CboSheets_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSheets.SelectedIndexChanged
         If mblnLoading Then Exit Sub
@@ -290,7 +301,7 @@ Public Class diaDEPLabels
                 Dim sngW As Single = CSng(fld("Width"))
                 Dim sngH As Single = CSng(fld("Height"))
 
-                ObjSettings.SetFont(fld("Font").ToString, CInt(fld("FontSize")), fld("Bold").ToString = "Y")
+                If Not ObjSettings.SetFont(fld("Font").ToString, CInt(fld("FontSize")), fld("Bold").ToString = "Y") Then Throw New Exception(ObjSettings.StrError)
                 ObjSettings.SetBrush(New XSolidBrush(XColor.FromName(fld("FontColor").ToString)))
 
                 Select Case lstrField
@@ -367,13 +378,12 @@ Public Class diaDEPLabels
     End Function
 
     ''' <summary>
-    ''' A UPC as its 12 digits: up to 11 digits are padded to 11 and given their check digit, longer
-    ''' codes keep their last 12.
+    ''' A UPC as its 12 digits: the 11 digits before a code's check digit (a shorter code padded to 11)
+    ''' and their check digit; e.g. 10070123001014 gives 070123001017.
     ''' </summary>
     Protected Shared Function UPCTwelve(ByVal pstrUPC As String) As String
         Dim lstrDigits As String = New String(pstrUPC.Where(Function(c) Char.IsDigit(c)).ToArray)
-        If lstrDigits.Length > 12 Then Return lstrDigits.Substring(lstrDigits.Length - 12)
-        If lstrDigits.Length = 12 Then Return lstrDigits
+        If lstrDigits.Length >= 12 Then lstrDigits = lstrDigits.Substring(lstrDigits.Length - 12, 11)
         lstrDigits = lstrDigits.PadLeft(11, "0"c)
         Return lstrDigits & CheckDigit(lstrDigits)
     End Function
