@@ -26,8 +26,6 @@ Partial Class FrmDEPPrintLabels
         '
         'FrmDEPPrintLabels
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Name = "FrmDEPPrintLabels"
         Me.Text = "CALRODOR Express - Print Labels"
         Me.ResumeLayout(False)

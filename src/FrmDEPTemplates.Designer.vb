@@ -30,8 +30,6 @@ Partial Class FrmDEPTemplates
         '
         'FrmDEPTemplates
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Name = "FrmDEPTemplates"
         Me.Text = "CALRODOR Express - Order Templates"
         Me.ResumeLayout(False)

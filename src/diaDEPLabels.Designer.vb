@@ -34,6 +34,8 @@ Partial Class diaDEPLabels
         Me.lblMessage = New System.Windows.Forms.Label()
         Me.btnPrint = New System.Windows.Forms.Button()
         Me.btnExit = New System.Windows.Forms.Button()
+        Me.lblPrinter = New System.Windows.Forms.Label()
+        Me.cboPrinters = New System.Windows.Forms.ComboBox()
         CType(Me.dgLines, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -166,6 +168,30 @@ Partial Class diaDEPLabels
         Me.btnExit.Text = "E&xit"
         Me.btnExit.UseVisualStyleBackColor = True
         '
+        'lblPrinter
+        '
+        Me.lblPrinter.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lblPrinter.AutoSize = True
+        Me.lblPrinter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblPrinter.Location = New System.Drawing.Point(130, 518)
+        Me.lblPrinter.Name = "lblPrinter"
+        Me.lblPrinter.Size = New System.Drawing.Size(54, 20)
+        Me.lblPrinter.TabIndex = 12
+        Me.lblPrinter.Text = "Printer"
+        Me.lblPrinter.Visible = False
+        '
+        'cboPrinters
+        '
+        Me.cboPrinters.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.cboPrinters.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboPrinters.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboPrinters.FormattingEnabled = True
+        Me.cboPrinters.Location = New System.Drawing.Point(200, 515)
+        Me.cboPrinters.Name = "cboPrinters"
+        Me.cboPrinters.Size = New System.Drawing.Size(320, 28)
+        Me.cboPrinters.TabIndex = 13
+        Me.cboPrinters.Visible = False
+        '
         'diaDEPLabels
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -184,6 +210,8 @@ Partial Class diaDEPLabels
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.btnPrint)
         Me.Controls.Add(Me.btnExit)
+        Me.Controls.Add(Me.lblPrinter)
+        Me.Controls.Add(Me.cboPrinters)
         Me.MinimizeBox = False
         Me.Name = "diaDEPLabels"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
@@ -206,4 +234,6 @@ Partial Class diaDEPLabels
     Friend WithEvents lblMessage As System.Windows.Forms.Label
     Friend WithEvents btnPrint As System.Windows.Forms.Button
     Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents lblPrinter As System.Windows.Forms.Label
+    Friend WithEvents cboPrinters As System.Windows.Forms.ComboBox
 End Class
