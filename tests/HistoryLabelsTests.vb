@@ -10,20 +10,26 @@ Public Class HistoryLabelsTests
     Private Shared ReadOnly mstrItems() As String = {"200101", "200102", "200201"}
 
     ''' <summary>
-    ''' The main window (which sets up settings and the database) with the host's items, customers
-    ''' and salesman prices loaded.
+    ''' The main window (which sets up settings and the database) with the host sample's customers,
+    ''' items and salesman prices loaded.
     ''' </summary>
     Private Shared Function OpenMain() As frmDEPmain
         Dim frm As New frmDEPmain()
         frm.Show()
         Application.DoEvents()
-        ' Loaded once: the data stays in the shared database.
-        If CLng(Scalar("select count(*) from Price where CustNum = '100001' and ItemNum = '200101'")) > 0 Then Return frm
+        ' Salesman 12's customers, items and prices from the host sample, loaded from the import
+        ' folder as the host update loads them.
+        ObjSettings.IntModeIndex = 0
+        ObjSettings.StrSlsmnNo = "12"
+        ObjSettings.StrImportItemFile = "ITEMS"
+        ObjSettings.BlnJSONFiles = False
         Dim lstrOut As String = Path.Combine(FtpHost.RepoRoot(), "stubs", "host", "QDLS", "CALRODOREXP", "OUT")
-        ObjSettings.ObjDatabase.LoadCustomersFromFile(Path.Combine(lstrOut, "CUSTS.DAT")) 'TEMPDEV
-        Scalar("insert or ignore into Custs (Num, Customer, Address, City, State, Branch, Slsrep) values ('100001','CORNER MARKET','12 MAIN ST','SPRINGFIELD','IL','1','12')") 'TEMPDEV
-        Assert.True(ObjSettings.ObjDatabase.LoadItemsFromFile(Path.Combine(lstrOut, "ITEMS.DAT")), ObjSettings.ObjDatabase.StrError)
-        Assert.True(ObjSettings.ObjDatabase.LoadPricesFromFile(Path.Combine(lstrOut, "S12.PRC")), ObjSettings.ObjDatabase.StrError)
+        For Each lstrFile As String In {"CUSTS.DAT", "ITEMS.DAT", "S12.PRC"}
+            File.Copy(Path.Combine(lstrOut, lstrFile), ObjSettings.StrLocalImportPath & gstrPathSep & lstrFile, True)
+        Next
+        With ObjSettings.ObjHostServer
+            Assert.True(.ImportCustomerFileNoDL() AndAlso .ImportItemFileNoDL() AndAlso .ImportPriceFileNoDL(), .StrError)
+        End With
         Return frm
     End Function
 
@@ -156,6 +162,8 @@ Public Class HistoryLabelsTests
     Public Sub LabelsPrintOneLabelPerOrderLineToThePDF()
         Dim frm = OpenMain()
         Dim lintOrderID = NewOrder(0)
+        ' Without the classes file the items have no sub-class row: their labels print all the same.
+        ObjSettings.ObjDatabase.ClearClasses()
         Dim lstrMessage As String = ""
         Using w As New DialogWatcher(
             Function(f)
@@ -175,6 +183,24 @@ Public Class HistoryLabelsTests
         For Each lstrItem As String In mstrItems
             Assert.Single(Text.RegularExpressions.Regex.Matches(lstrText, "\b" & lstrItem & "\b"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub EditorLabelsOpenOnTheOrderBeingEdited()
+        Dim frm = OpenMain()
+        frm.Close()
+        Dim lintOrderID = NewOrder(0)
+        Dim lstrShown As String = ""
+        Using w As New DialogWatcher(
+            Function(f)
+                Dim d = TryCast(f, FrmDEPPrintLabels)
+                If d IsNot Nothing Then lstrShown = d.cboCustomers.Text & "/" & d.cboOrders.Text & "/" & d.dgLines.SelectedRows.Count
+                Return False
+            End Function)
+            Dim dlg As New FrmDEPPrintLabels
+            dlg.Dialog_Load()
+        End Using
+        Assert.Equal("100001:CORNER MARKET/" & lintOrderID & "/3", lstrShown)
     End Sub
 
     <Fact>
