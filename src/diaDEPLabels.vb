@@ -302,7 +302,7 @@ Public Class diaDEPLabels
                 Dim sngH As Single = CSng(fld("Height"))
 
                 If Not ObjSettings.SetFont(fld("Font").ToString, CInt(fld("FontSize")), fld("Bold").ToString = "Y") Then Throw New Exception(ObjSettings.StrError)
-                ObjSettings.SetBrush(New XSolidBrush(XColor.FromName(fld("FontColor").ToString)))
+                ObjSettings.SetBrush(New XSolidBrush(XColor.FromArgb(Drawing.Color.FromName(fld("FontColor").ToString).ToArgb)))
 
                 Select Case lstrField
                     Case "Item#-CDREAN8"
