@@ -724,8 +724,4 @@ Partial Public Class FrmZALVERIAOrderEdit
 
     End Sub
 
-    Private Sub DgLines_DpiChangedBeforeParent(sender As Object, e As EventArgs) Handles DgLines.DpiChangedBeforeParent
-
-    End Sub
-
 End Class
