@@ -66,7 +66,10 @@ Public Class DiaZALVERIAOverridePrc
             If ObjSettings.ObjSelOrder.ObjLines.ObjSelLine Is Nothing Then Throw New Exception("Item not valid.")
             lblItem.Text = ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrItem + " : " + ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrItemDesc.Trim()
             mstrUnitPrice = ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrPrice
-            LoadUI()
+            ' Only an order's prices can be overridden; for other types the reason is shown and
+            ' Save stays off.
+            btnSave.Enabled = LoadUI()
+            If Not btnSave.Enabled Then Throw New Exception(mstrError)
         Catch ex As Exception
             lblMessage.Text = ex.Message
         End Try
@@ -133,14 +136,14 @@ Public Class DiaZALVERIAOverridePrc
                     PlayBeep()
                     Throw New Exception("Unable to update price")
                 Else
-                    PlaySound("GoodScan")
+                    PlaySound("Enter")
                 End If
             Else : Dim dc As Boolean = ObjSettings.ObjSelOrder.ObjLines.UpdatePrice(ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrItem, ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrUnit, tempstr)
                 If dc = False Then
                     PlayBeep()
                     Throw New Exception("Unable to update price")
                 Else
-                    PlaySound("GoodScan")
+                    PlaySound("Enter")
                 End If
             End If
             Me.Cursor = Cursors.Arrow

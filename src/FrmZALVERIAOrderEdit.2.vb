@@ -507,6 +507,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 If pintIndex >= 0 Then
                     CboCustomer.SelectedIndex = pintIndex
                 Else
+                    CboCustomer.DataSource = Nothing
                     CboCustomer.Items.Clear()
                     Dim pstrCustName As String = ""
                     pstrCustName = ObjSettings.ObjCustomers.ObjSelCustomer.StrCustomer
@@ -518,6 +519,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     CboCustomer.SelectedIndex = 0
                 End If
             Else
+                CboCustomer.DataSource = Nothing
                 CboCustomer.Items.Clear()
                 Dim pstrDefault As String = "Not In File"
                 CboCustomer.Items.Add(pstrDefault.PadRight(35, " "c) & ":" & pstrCustNum)

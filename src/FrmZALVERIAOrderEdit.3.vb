@@ -383,7 +383,7 @@ Partial Public Class FrmZALVERIAOrderEdit
 
                     'IF we've previously ordered this item this month, display the date
                     Try
-                        LblLastOrdered.Text = Me.mobjItem2.GetLastOrder(Me.lblCustomer.Text, TxtEnteredData.Text)
+                        LblLastOrdered.Text = Me.mobjItem2.GetLastOrder(Me.TxtCustNo.Text, TxtEnteredData.Text)
                     Catch ex As Exception
 
                     End Try

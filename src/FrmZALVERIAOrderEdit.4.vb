@@ -19,7 +19,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 Try
                     ' A failed last-order lookup is ignored, so the item can still be shown and
                     ' added.
-                    LblLastOrdered.Text = mobjItem2.GetLastOrder(lblCustomer.Text, TxtEnteredData.Text)
+                    LblLastOrdered.Text = mobjItem2.GetLastOrder(TxtCustNo.Text, TxtEnteredData.Text)
                 Catch ex As Exception
                 End Try
                 ' Throwing here skips the fallback search: an inactive item is never retried by

@@ -597,7 +597,6 @@ Partial Public Class FrmZALVERIAOrderEdit
             Select Case CboOrderType.Text
                 Case "0-Order"
                     ObjSettings.ObjSelOrder.IntType = 0
-                    ObjSettings.ObjSelOrder.StrRoute = ""
                 Case "1-Credit"
                     ObjSettings.ObjSelOrder.IntType = 1
                     ObjSettings.ObjSelOrder.StrRoute = "CR"
@@ -605,13 +604,9 @@ Partial Public Class FrmZALVERIAOrderEdit
                     ObjSettings.ObjSelOrder.IntType = 3
                 Case "2-Labels"
                     ObjSettings.ObjSelOrder.IntType = 2
-                Case "4-Retail"
+                Case "4-Retail Inventory"
                     ObjSettings.ObjSelOrder.IntType = 4
             End Select
-
-            ' Message and PO number are cleared on every save.
-            ObjSettings.ObjSelOrder.StrMessage = ""
-            ObjSettings.ObjSelOrder.StrPONum = ""
 
             ' Checking export saves the order with status 1, otherwise 0.
             If ChkExportOrder.Checked = True Then
