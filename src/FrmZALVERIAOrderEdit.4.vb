@@ -417,19 +417,15 @@ Partial Public Class FrmZALVERIAOrderEdit
                 End If
                 If ChkShowAllCol.Checked = False Then
                     'Setup Grid properties first
-                    DgLines.Columns("OrderID").Width = 0
                     DgLines.Columns("OrderID").Visible = False
-                    DgLines.Columns("LineNum").Width = 0
                     DgLines.Columns("LineNum").Visible = False
                     If ObjSettings.BlnMultipleWarehouse Then
-                        DgLines.Columns("Whse").Width = 0
                         DgLines.Columns("Whse").Visible = False
                     Else
                         DgLines.Columns("Whse").Visible = False
                     End If
 
                     DgLines.Columns("Item").Width = 60
-                    DgLines.Columns("Unit").Width = 0
                     DgLines.Columns("Unit").Visible = False
                     DgLines.Columns("Qty").Width = 40
                     DgLines.Columns("UM").Width = 40
