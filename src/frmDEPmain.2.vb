@@ -18,6 +18,7 @@ Partial Public Class frmDEPmain
     Private mstrError As String = ""
     Private mblnDebug As Boolean = False
     Private mblnAutoLoadFiles As Boolean = False
+    Private mblnAutoLoading As Boolean = False   'an automatic load is running; its own refresh starts no other
     Private mblnDisplayItemCount As Boolean = True
 
     Private mintTries As Integer = 0
@@ -202,12 +203,13 @@ Partial Public Class frmDEPmain
             dgOrders.Columns("Type").Visible = False
 
             ' The Send checkbox mirrors the "Selected" value: "1" shows as checked, anything else
-            ' as unchecked. Hold and send handlers compare the cell with the string "true".
+            ' as unchecked. Hold and send handlers compare the cell with the string "true", which a
+            ' Boolean True equals; Mono draws only a Boolean value as a checked box.
             For intCnt As Integer = 0 To dgOrders.Rows.Count - 1
                 If dgOrders.Rows(intCnt).Cells("Selected").Value = "1" Then
-                    dgOrders.Rows(intCnt).Cells("Send").Value = "true"
+                    dgOrders.Rows(intCnt).Cells("Send").Value = True
                 Else
-                    dgOrders.Rows(intCnt).Cells("Send").Value = "false"
+                    dgOrders.Rows(intCnt).Cells("Send").Value = False
                 End If
             Next
 
@@ -234,6 +236,7 @@ Partial Public Class frmDEPmain
     Private Sub DgOrders_Enter(sender As Object, e As EventArgs) Handles dgOrders.Enter
         Try
             StrMessage("", 0)
+            If dgOrders.Rows.Count = 0 Then Exit Sub
             If Not SelectOrder() Then Throw New Exception(mstrError)
         Catch ex As Exception
             mstrError = ex.Message
