@@ -362,22 +362,25 @@ Public Class OrderEntryV2Tests
     End Sub
 
     ''' <summary>
-    ''' A scanned code shows when this customer last had the item on a sent order.
+    ''' A scanned code shows when this customer last had the item on a sent order (the newest one,
+    ''' dated tomorrow here, as other tests may send orders today).
     ''' </summary>
     <Fact>
     Public Sub ScannedItemShowsTheCustomersLastOrder()
         Dim frm As frmDEPmain = OpenMain()
+        Dim strDate As String = Today.AddDays(1).ToString("yyyy-MM-dd")
         Using cnn As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
             cnn.Open()
-            Using cmd As New SQLiteCommand("insert into ORDERS (EntryDt, CustNum, status, type) values ('2025-03-04', '100002', 2, 0); " &
+            Using cmd As New SQLiteCommand("insert into ORDERS (EntryDt, CustNum, status, type) values (@D, '100002', 2, 0); " &
                                            "insert into ORDERLINES (OrderID, LineNum, ItemNum, Qty, Unit) values ((select max(OrderID) from ORDERS), 1, '200102', '6', '0')", cnn)
+                cmd.Parameters.AddWithValue("@D", strDate)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
         Edit(frm.btnNew, Sub(ed)
                               Assert.True(ed.UpdateCustBox("100002"))
                               EnterData(ed, "070123001024")
-                              Assert.Equal("Last Ordered: 2025-03-04 (6)", ed.LblLastOrdered.Text.Trim)
+                              Assert.Equal("Last Ordered: " & strDate & " (6)", ed.LblLastOrdered.Text.Trim)
                           End Sub)
         frm.Close()
     End Sub
