@@ -11,12 +11,6 @@ Public Class ClsPDFQtyScanSheet
     Private Const mintColumns As Integer = 4
     Private Const mintRows As Integer = 15
 
-    Public ReadOnly Property StrError As String
-        Get
-            Return mstrError
-        End Get
-    End Property
-
     Public Function CreateNewPDF(ByVal pstrPathFile As String, ByVal pstrPrefix As String) As Boolean
         Try
             Dim objPDF As New ClsPDFSharp
