@@ -426,7 +426,7 @@ Partial Public Class ClsDEPSettings
     Public Property IntLastOrderNumber() As Integer
         Get
             If mintLastOrderNumber <= 0 Then
-                If LoadDACordSettings() = False Then
+                If LoadDACordSettings() = False OrElse mintLastOrderNumber <= 0 Then
                     mintLastOrderNumber = 111111 'Assign a violet number.
                 End If
             End If

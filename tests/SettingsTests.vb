@@ -194,6 +194,7 @@ Public Class SettingsTests
         Dim obj As New ClsDEPSettings
         obj.SetRegistryValueWithEncryption("LastOrderNumber", "", "")
         Assert.True(obj.LoadDACordSettings(), obj.StrError)
+        Assert.Equal(111111, obj.IntLastOrderNumber)
     End Sub
 
     <Fact>
