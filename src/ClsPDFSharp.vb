@@ -17,6 +17,8 @@ Public Class ClsPDFSharp
     Private mobjPen As XPen = XPens.Black
     Private mblnFooterPageOf As Boolean = False
     Private msngMargin As Single = 36
+    Private msngPageWidth As Single = 0
+    Private msngPageHeight As Single = 0
 
     Shared Sub New()
         ' Off Windows, PdfSharp cannot read fonts through GDI: the fonts come from the system's
@@ -27,6 +29,16 @@ Public Class ClsPDFSharp
     End Sub
 
     Public Sub New()
+        mobjDoc = New PdfDocument()
+        NewPage()
+    End Sub
+
+    ''' <summary>
+    ''' Pages of the size given in points (a receipt roll) instead of letter.
+    ''' </summary>
+    Public Sub New(ByVal psngPageWidth As Single, ByVal psngPageHeight As Single)
+        msngPageWidth = psngPageWidth
+        msngPageHeight = psngPageHeight
         mobjDoc = New PdfDocument()
         NewPage()
     End Sub
@@ -90,7 +102,12 @@ Public Class ClsPDFSharp
     Public Sub NewPage()
         If mobjGfx IsNot Nothing Then mobjGfx.Dispose()
         mobjPage = mobjDoc.AddPage()
-        mobjPage.Size = PageSize.Letter
+        If msngPageWidth > 0 Then
+            mobjPage.Width = XUnit.FromPoint(msngPageWidth)
+            mobjPage.Height = XUnit.FromPoint(msngPageHeight)
+        Else
+            mobjPage.Size = PageSize.Letter
+        End If
         mobjGfx = XGraphics.FromPdfPage(mobjPage)
     End Sub
 

@@ -377,8 +377,7 @@ Public Class FrmDEPDeviceHistory
 
     ''' <summary>
     ''' Copies a column's positive values into Qty only where Qty is empty or 0, so existing
-    ''' quantities are kept. Every row with a positive source value is still sent to AddItemLine,
-    ''' using the resulting Qty.
+    ''' quantities are kept. Only the rows copied are sent to AddItemLine.
     ''' </summary>
     Private Function PerformUpdateGridWithColumn(ByVal pstrColName As String) As Boolean
         Try
@@ -388,14 +387,8 @@ Public Class FrmDEPDeviceHistory
                 ' Empty cells in the source column are skipped.
                 If objRow.Item(pstrColName) Is System.DBNull.Value Then
                 Else
-                    If Val(objRow.Item(pstrColName)) > 0 Then
-                        If objRow.Item("Qty") Is System.DBNull.Value Then
-                            objRow.Item("Qty") = objRow.Item(pstrColName)
-                        Else
-                            If Val(objRow.Item("Qty")) = 0 Then
-                                objRow.Item("Qty") = objRow.Item(pstrColName)
-                            End If
-                        End If
+                    If Val(objRow.Item(pstrColName)) > 0 AndAlso Val(objRow.Item("Qty") & "") = 0 Then
+                        objRow.Item("Qty") = objRow.Item(pstrColName)
                         intQty = objRow.Item("Qty")
                         AddItemLine(objRow.Item("ItemNum"), mstrDefaultUnit, intQty)
                     End If
@@ -454,7 +447,7 @@ Public Class FrmDEPDeviceHistory
 
             ' Quantity arrives as text and is converted with CInt. Text that is not a number
             ' throws and is reported like any other failure.
-            If Not ObjSettings.ObjSelOrder.ObjLines.UpdateQty(
+            If Not ObjSettings.ObjSelOrder.ObjLines.ReplaceQty(
                    pstrItemNo, CInt(pstrQty), pstrUnit) _
                Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             If ObjSettings.BlnOrdEntryV2 = True Then
@@ -473,9 +466,9 @@ Public Class FrmDEPDeviceHistory
 
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
-            ' The quantity and unit go to UpdateUnit in that argument order.
+            ' The line with this item and quantity gets the new unit.
             If Not ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(
-                pstrItemNo, pstrQty, pstrUnit) _
+                pstrItemNo, CInt(pstrQty), pstrUnit) _
                 Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             If ObjSettings.BlnOrdEntryV2 = True Then
                 frmParent2.RefreshGridNew()

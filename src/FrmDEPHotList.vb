@@ -437,7 +437,7 @@ Public Class FrmDEPHotList
 
     Private Sub UpdateItemLine(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
-            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateQty(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If Not (ObjSettings.ObjSelOrder.ObjLines.ReplaceQty(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
 
             'Now update the order screen
             LoadHotListItems()
@@ -453,7 +453,7 @@ Public Class FrmDEPHotList
     Private Sub UpdateItemUnit(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
 
-            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
 
             'Now update the order screen
             frmParent.RefreshGridNew()

@@ -1413,10 +1413,10 @@ Public Class ClsDEPCustHistory
                 com = conMaster.CreateCommand
 
                 Dim strSql As String
-                ' Updates every line on the order with this item and exact unit. A line stored
-                ' with unit 0 is not matched by its standard unit number. Returns True even when x
-                ' is 0.
-                strSql = "Update orderlines set qty = " & pintQty.ToString & " WHERE OrderID = " & IntOrderID.ToString & " and ItemNum = :ItemNum and Unit = :Unit"
+                ' Updates every line on the order with this item and unit. A line stored with unit
+                ' 0 is matched by the item's standard selling unit, as the history counts it.
+                ' Returns True even when x is 0.
+                strSql = "Update orderlines set qty = " & pintQty.ToString & " WHERE OrderID = " & IntOrderID.ToString & " and ItemNum = :ItemNum and (Unit = :Unit or (Unit = 0 and :Unit in (Select StdSell from Items where ItemNum = :ItemNum)))"
                 com.CommandText = strSql
                 com.Parameters.AddWithValue(":ItemNum", pstrItemNum)
                 com.Parameters.AddWithValue(":Unit", pstrUnit)
@@ -1446,7 +1446,7 @@ Public Class ClsDEPCustHistory
                 Dim strSql As String
                 ' Uses the same matching as UpdateItemLine. Returns True even when nothing is
                 ' deleted.
-                strSql = "Delete from orderlines WHERE OrderID = " & IntOrderID.ToString & " and ItemNum = :ItemNum and Unit = :Unit"
+                strSql = "Delete from orderlines WHERE OrderID = " & IntOrderID.ToString & " and ItemNum = :ItemNum and (Unit = :Unit or (Unit = 0 and :Unit in (Select StdSell from Items where ItemNum = :ItemNum)))"
                 com.CommandText = strSql
                 com.Parameters.AddWithValue(":ItemNum", pstrItemNum)
                 com.Parameters.AddWithValue(":Unit", pstrUnit)

@@ -212,9 +212,6 @@ Public Class ClsDEPDeviceHistory
                             strfilter += "Brand = '" & strsearchval & "' "
                         End If
                     End If
-                ' Clearing here also drops any condition built by the first pair.
-                Case Else
-                    strfilter = ""
             End Select
 
             If LoadHistoryOrders(strfilter) = False Then Throw New Exception(mstrError)

@@ -354,7 +354,7 @@ Public Class FrmDEPVoidsReport
     End Sub
     Private Sub UpdateItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
-            If ObjSettings.ObjSelOrder.ObjLines.UpdateQty(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If ObjSettings.ObjSelOrder.ObjLines.ReplaceQty(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             LoadGrid()
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
@@ -368,7 +368,7 @@ Public Class FrmDEPVoidsReport
     ''' </summary>
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
-            If ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
         Catch ex As Exception
