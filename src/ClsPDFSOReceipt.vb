@@ -39,7 +39,7 @@ Public Class ClsPDFSOReceipt
             Dim blnLetter As Boolean = (psngPageWidth = 0)
             Dim sngLine As Single = pintFontSize * 1.4!
             Dim sngMargin As Single = If(blnLetter, 36, 9)
-            Dim intRows As Integer = pdg.Rows.Count
+            Dim intRows As Integer = pdg.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
             Dim objPDF As ClsPDFSharp
 
             ' The header and the totals take under 10 lines; each line of the grid takes 2 on a roll.

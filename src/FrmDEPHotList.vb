@@ -49,8 +49,10 @@ Public Class FrmDEPHotList
             ' combo.
             LoadHotList = mobjHotList.LoadHotLists
             If LoadHotList Then
-                cboHotList.DataSource = mobjHotList.DtHotLists
+                ' The display column is set before the rows, so the first list's text is there
+                ' when binding selects it.
                 cboHotList.DisplayMember = "Hot List"
+                cboHotList.DataSource = mobjHotList.DtHotLists
             Else
                 cboHotList.DataSource = New DataTable
             End If
