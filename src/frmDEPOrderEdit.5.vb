@@ -35,6 +35,8 @@ Partial Public Class frmDEPOrderEdit
                 StrMessage(ex.Message, 0)
             End Try
 
+            LoadVoidsReport = True
+
         Catch ex As Exception
             LoadVoidsReport = False
             mstrError = ex.Message
