@@ -17,6 +17,7 @@ Public Class SideScreenTests
             ObjSettings.StrHostCALRODORFolder = "/QDLS/CALRODORExp"
             ObjSettings.IntModeIndex = 0
             ObjSettings.StrSlsmnNo = "12"
+            ObjSettings.StrAltSRNos = "14"
             ObjSettings.StrCatsToExclude = ""
             ObjSettings.BlnShowPricing = True
             ObjSettings.BlnCALRODOROffice = True
