@@ -31,7 +31,7 @@ Public Class FrmDEPHotList
 
             ' Failures are shown through mstrError in the catch below rather than raised further.
             If Not (LoadHotList()) Then Throw New Exception(mstrError)
-            ' Setting the index raises SelectedIndexChanged, which loads the first list's items.
+            ' Binding the lists selects the first one, and SelectedIndexChanged loads its items.
             If cboHotList.Items.Count >= 1 Then cboHotList.SelectedIndex = 0
 
             Me.Location = New Point(20, 20)
