@@ -16,12 +16,15 @@ Public Class DiaZALVERIAProductCatalog
             If Not mobjProductImages.LoadItemImages() Then Throw New Exception("Could not load the items.")
             dg.DataSource = mobjProductImages.DtItems
 
-            ' The picture column comes first; an empty cell shows nothing rather than the
+            ' The picture column comes first; a missing picture is a blank image rather than the
             ' grid's missing-image mark.
-            Dim objImageCol As New DataGridViewImageColumn With {
-                .Name = "Image", .HeaderText = "", .Width = 100, .ImageLayout = DataGridViewImageCellLayout.Zoom}
-            objImageCol.DefaultCellStyle.NullValue = Nothing
-            dg.Columns.Insert(0, objImageCol)
+            Dim objBlank As New Bitmap(1, 1)
+            dg.Columns.Insert(0, New DataGridViewImageColumn With {
+                .Name = "Image", .HeaderText = "", .AutoSizeMode = DataGridViewAutoSizeColumnMode.None,
+                .Width = 100, .ImageLayout = DataGridViewImageCellLayout.Zoom})
+            For Each objRow As DataGridViewRow In dg.Rows
+                objRow.Cells("Image").Value = objBlank
+            Next
 
             For Each objCol As DataGridViewColumn In dg.Columns
                 objCol.Visible = False
@@ -29,7 +32,6 @@ Public Class DiaZALVERIAProductCatalog
             For Each strCol As String In New String() {"Image", "Qty", "Unit", "ItemNum", "Item", "RtlPak", "SSPrice", "Retail", "SSUQOH"}
                 dg.Columns(strCol).Visible = True
             Next
-            dg.Columns("Image").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
             dg.Columns("SSPrice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dg.Columns("Retail").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             StrMessage(dg.RowCount.ToString & " items")

@@ -372,7 +372,7 @@ Public Class SideScreenTests
             End Function)
         Assert.Equal(8, intRows)
         Assert.Equal("7", strQty)
-        Assert.Null(objImage)
+        Assert.Equal(0, CType(objImage, Drawing.Bitmap).GetPixel(0, 0).A)
     End Sub
 
     <Fact>
