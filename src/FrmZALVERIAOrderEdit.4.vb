@@ -19,7 +19,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 Try
                     ' A failed last-order lookup is ignored, so the item can still be shown and
                     ' added.
-                    LblLastOrdered.Text = mobjItem2.GetLastOrder(lblCustomer.Text, TxtEnteredData.Text)
+                    LblLastOrdered.Text = mobjItem2.GetLastOrder(TxtCustNo.Text, TxtEnteredData.Text)
                 Catch ex As Exception
                 End Try
                 ' Throwing here skips the fallback search: an inactive item is never retried by
@@ -417,19 +417,15 @@ Partial Public Class FrmZALVERIAOrderEdit
                 End If
                 If ChkShowAllCol.Checked = False Then
                     'Setup Grid properties first
-                    DgLines.Columns("OrderID").Width = 0
                     DgLines.Columns("OrderID").Visible = False
-                    DgLines.Columns("LineNum").Width = 0
                     DgLines.Columns("LineNum").Visible = False
                     If ObjSettings.BlnMultipleWarehouse Then
-                        DgLines.Columns("Whse").Width = 0
                         DgLines.Columns("Whse").Visible = False
                     Else
                         DgLines.Columns("Whse").Visible = False
                     End If
 
                     DgLines.Columns("Item").Width = 60
-                    DgLines.Columns("Unit").Width = 0
                     DgLines.Columns("Unit").Visible = False
                     DgLines.Columns("Qty").Width = 40
                     DgLines.Columns("UM").Width = 40

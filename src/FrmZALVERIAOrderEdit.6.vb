@@ -13,7 +13,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             Dim strScanCode As String = ""
             Dim strSymbol As String = ""
             Dim strSkiped As String = ""
-            Dim objScanItem As New ClsSQLItem
+            Dim objScanItem As ClsSQLItem = Nothing
             Dim objScanner As New ClsSQLScanner
             Dim intQty As Integer = 0
             Dim blnReplaceQty As Boolean = True
@@ -54,12 +54,13 @@ Partial Public Class FrmZALVERIAOrderEdit
 
                 ElseIf strScanCode.Substring(0, 1) = "U" Then
                     'this row contains item unit
-                    strSkiped += mclsBarCodes.barCodes.Item(i).barcode & "  " & mclsBarCodes.barCodes.Item(i).readableSymbology & "  Unit Changed for " & objScanItem.StrItemNum & "  " & objScanItem.StrItem
+                    strSkiped += mclsBarCodes.barCodes.Item(i).barcode & "  " & mclsBarCodes.barCodes.Item(i).readableSymbology & "  Unit Changed for " & objScanItem?.StrItemNum & "  " & objScanItem?.StrItem
 
                 Else
                     'add and look for next match
 
                     'locate item via logic
+                    objScanItem = New ClsSQLItem
                     objScanItem.FindViaCALRODORLogic(strScanCode, strSymbol)
 
                     ' The scan is stored with its 1-based position i in the barcode list.
@@ -597,7 +598,6 @@ Partial Public Class FrmZALVERIAOrderEdit
             Select Case CboOrderType.Text
                 Case "0-Order"
                     ObjSettings.ObjSelOrder.IntType = 0
-                    ObjSettings.ObjSelOrder.StrRoute = ""
                 Case "1-Credit"
                     ObjSettings.ObjSelOrder.IntType = 1
                     ObjSettings.ObjSelOrder.StrRoute = "CR"
@@ -605,13 +605,9 @@ Partial Public Class FrmZALVERIAOrderEdit
                     ObjSettings.ObjSelOrder.IntType = 3
                 Case "2-Labels"
                     ObjSettings.ObjSelOrder.IntType = 2
-                Case "4-Retail"
+                Case "4-Retail Inventory"
                     ObjSettings.ObjSelOrder.IntType = 4
             End Select
-
-            ' Message and PO number are cleared on every save.
-            ObjSettings.ObjSelOrder.StrMessage = ""
-            ObjSettings.ObjSelOrder.StrPONum = ""
 
             ' Checking export saves the order with status 1, otherwise 0.
             If ChkExportOrder.Checked = True Then
@@ -721,10 +717,6 @@ Partial Public Class FrmZALVERIAOrderEdit
     End Sub
 
     Private Sub DgLines_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DgLines.CellContentClick
-
-    End Sub
-
-    Private Sub DgLines_DpiChangedBeforeParent(sender As Object, e As EventArgs) Handles DgLines.DpiChangedBeforeParent
 
     End Sub
 

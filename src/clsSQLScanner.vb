@@ -680,7 +680,6 @@ Public Class ClsSQLScanner
     ''' twice.
     ''' </summary>
     Public Function AddToOrder(ByVal pintOrderID As Integer, ByVal pintOrderType As Integer, Optional ByVal pintDefUnit As Integer = 0) As Boolean
-        Dim mobjItem As ClsSQLItem
         Try
             'This goes through the scanner table looking for OrderID and Not SOLine Scanned
             'Then loads the scans into the barcodes dt
@@ -761,7 +760,7 @@ Public Class ClsSQLScanner
                                     mintBarcodeLineID -= 1
                                     mblnFirstScan = False
                                 End If
-                                If mstrBarcode.Trim > 0 And mintBarcodeLineID > 0 Then
+                                If mstrBarcode.Trim.Length > 0 And mintBarcodeLineID > 0 Then
                                     If objSettings.ObjSelOrder.ObjLines.AddItem(mstrBarcode, mintBarcodeLineID, CStr(mintDefUnitNum)) = False Then
                                         Throw New Exception(objSettings.ObjSelOrder.ObjLines.StrError)
                                     End If
