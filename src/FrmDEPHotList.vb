@@ -31,7 +31,7 @@ Public Class FrmDEPHotList
 
             ' Failures are shown through mstrError in the catch below rather than raised further.
             If Not (LoadHotList()) Then Throw New Exception(mstrError)
-            ' Setting the index raises SelectedIndexChanged, which loads the first list's items.
+            ' Binding the lists selects the first one, and SelectedIndexChanged loads its items.
             If cboHotList.Items.Count >= 1 Then cboHotList.SelectedIndex = 0
 
             Me.Location = New Point(20, 20)
@@ -49,8 +49,10 @@ Public Class FrmDEPHotList
             ' combo.
             LoadHotList = mobjHotList.LoadHotLists
             If LoadHotList Then
-                cboHotList.DataSource = mobjHotList.DtHotLists
+                ' The display column is set before the rows, so the first list's text is there
+                ' when binding selects it.
                 cboHotList.DisplayMember = "Hot List"
+                cboHotList.DataSource = mobjHotList.DtHotLists
             Else
                 cboHotList.DataSource = New DataTable
             End If
@@ -437,7 +439,7 @@ Public Class FrmDEPHotList
 
     Private Sub UpdateItemLine(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
-            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateQty(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If Not (ObjSettings.ObjSelOrder.ObjLines.ReplaceQty(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
 
             'Now update the order screen
             LoadHotListItems()
@@ -453,7 +455,7 @@ Public Class FrmDEPHotList
     Private Sub UpdateItemUnit(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
 
-            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
 
             'Now update the order screen
             frmParent.RefreshGridNew()
