@@ -224,18 +224,20 @@ Partial Public Class frmDEPOrderEdit
                     dgLines.Rows(mintSelItemRow).Selected = True
                 End If
                 If chkShowAllCol.Checked = False Then
-                    dgLines.Columns("OrderID").Width = 0
+                    ' A hidden column is narrowed to its MinimumWidth, the least it takes (a smaller
+                    ' width is raised to it on Windows and refused elsewhere).
+                    dgLines.Columns("OrderID").Width = dgLines.Columns("OrderID").MinimumWidth
                     dgLines.Columns("OrderID").Visible = False
-                    dgLines.Columns("LineNum").Width = 0
+                    dgLines.Columns("LineNum").Width = dgLines.Columns("LineNum").MinimumWidth
                     dgLines.Columns("LineNum").Visible = False
                     If ObjSettings.BlnMultipleWarehouse = True Then
-                        dgLines.Columns("Whse").Width = 0
+                        dgLines.Columns("Whse").Width = dgLines.Columns("Whse").MinimumWidth
                         dgLines.Columns("Whse").Visible = False
                     Else
                         dgLines.Columns("Whse").Visible = False
                     End If
                     dgLines.Columns("Item").Width = 60
-                    dgLines.Columns("Unit").Width = 0
+                    dgLines.Columns("Unit").Width = dgLines.Columns("Unit").MinimumWidth
                     dgLines.Columns("Unit").Visible = False
                     dgLines.Columns("Qty").Width = 40
                     dgLines.Columns("UM").Width = 40

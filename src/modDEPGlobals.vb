@@ -747,8 +747,8 @@ Module modDEPGlobals
     ''' status fails.
     ''' </summary>
     Public Function CheckBatteryPercent()
-        Dim Info As PowerStatus = SystemInformation.PowerStatus
         Try
+            Dim Info As PowerStatus = SystemInformation.PowerStatus
             Dim fltLifePercent As Single
 
             ' The message is cleared first because the lines below append to it.
