@@ -261,7 +261,7 @@ Partial Public Class frmDEPOrderEdit
                     ' setting the combobox also will call the change function
                 Else
                     'we need to clear out the combo box
-                    cboCustomer.Items.Clear()
+                    cboCustomer.DataSource = Nothing
                     'add the customer to the combo box
                     Dim strCustomer As String = ""
                     strCustomer = ObjSettings.ObjCustomers.ObjSelCustomer.StrCustomer
@@ -277,7 +277,7 @@ Partial Public Class frmDEPOrderEdit
             Else
                 ' An unknown number still gets a "Not In File" entry, so the order can go ahead
                 ' with it.
-                cboCustomer.Items.Clear()
+                cboCustomer.DataSource = Nothing
                 'add the added customer
                 Dim strCustomer As String = "Not In File"
                 cboCustomer.Items.Add(strCustomer.PadRight(35, " "c) & ":" & strCustNo)
@@ -322,7 +322,7 @@ Partial Public Class frmDEPOrderEdit
 
                 Else
                     'we need to clear out the combo box
-                    cboCustomer.Items.Clear()
+                    cboCustomer.DataSource = Nothing
                     'add the customer to the combo box
                     Dim strCustomer As String = ""
                     strCustomer = ObjSettings.ObjCustomers.ObjSelCustomer.StrCustomer
@@ -336,7 +336,7 @@ Partial Public Class frmDEPOrderEdit
                 If MsgBox("Customer not on file, Create anyway?", MsgBoxStyle.YesNo, "CALRODOR Express- Create Anyway?") = MsgBoxResult.Yes Then
                     'we need to clear out the combo box
 
-                    cboCustomer.Items.Clear()
+                    cboCustomer.DataSource = Nothing
                     'add the added customer
                     Dim strCustomer As String = "Not In File"
                     cboCustomer.Items.Add(strCustomer.PadRight(35, " "c) & ":" & strCustNo)
@@ -417,14 +417,14 @@ Partial Public Class frmDEPOrderEdit
                 Case 3  'pre-book
                     cboOrderType.SelectedItem = "3-Pre-book"
                     lblRouteHeader.Text = "Ship Date"
-                    ' The ship date is stored as six characters: day, month, then a two-digit year
-                    ' that is prefixed with "20". Fewer than six characters makes Substring throw,
-                    ' and LoadHeaderTab returns False.
+                    ' The ship date is stored as six characters, MMddyy as the save writes it: month,
+                    ' day, then a two-digit year that is prefixed with "20". Fewer than six
+                    ' characters makes Substring throw, and LoadHeaderTab returns False.
                     Dim strShipDate As String = ObjSettings.ObjSelOrder.StrShipDate
-                    Dim strShipDay As String = strShipDate.Substring(0, 2)
-                    Dim strShipMonth As String = strShipDate.Substring(2, 2)
+                    Dim strShipMonth As String = strShipDate.Substring(0, 2)
+                    Dim strShipDay As String = strShipDate.Substring(2, 2)
                     Dim strShipYear As String = "20" & strShipDate.Substring(4, 2)
-                    dtpShipDate.Value = CDate(strShipDay & "/" & strShipMonth & "/" & strShipYear)
+                    dtpShipDate.Value = DateSerial(CInt(strShipYear), CInt(strShipMonth), CInt(strShipDay))
                 Case 4
                     lblRouteHeader.Text = "Route"
                     cboOrderType.SelectedItem = "4-Retail Inventory"

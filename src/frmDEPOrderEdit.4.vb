@@ -109,7 +109,7 @@ Partial Public Class frmDEPOrderEdit
                     ' While loading, the picker is set from the stored order rather than writing
                     ' back. Assigning Value re-enters this handler, and the repeat assigns the
                     ' same date, so it stops.
-                    dtpShipDate.Value = CDate(ObjSettings.ObjSelOrder.StrShipDate)
+                    dtpShipDate.Value = Date.ParseExact(ObjSettings.ObjSelOrder.StrShipDate.Insert(4, "20"), "MMddyyyy", Globalization.CultureInfo.InvariantCulture)
                 Else
                     ' Stored as two digits each for month, day and year: six characters, no
                     ' separators. A change of time of day alone gives the same string, so

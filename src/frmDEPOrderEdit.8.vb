@@ -335,7 +335,7 @@ Partial Public Class frmDEPOrderEdit
                     ObjSettings.ObjSelOrder.IntType = 2
                     ObjSettings.ObjSelOrder.StrRoute = txtRoute.Text
 
-                Case "4-Retail"
+                Case "4-Retail Inventory"
                     'Retail'
                     ObjSettings.ObjSelOrder.IntType = 4
                     ObjSettings.ObjSelOrder.StrRoute = txtRoute.Text
