@@ -702,7 +702,7 @@ Public Class FrmDEPItemSearch
 
     Private Sub UpdateItemLine(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
-            If Not ObjSettings.ObjSelOrder.ObjLines.UpdateQty(pstrItemNo, CInt(pstrQty), pstrUnit) Then
+            If Not ObjSettings.ObjSelOrder.ObjLines.ReplaceQty(pstrItemNo, CInt(pstrQty), pstrUnit) Then
                 Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             End If
             LoadGrid()
@@ -718,7 +718,7 @@ Public Class FrmDEPItemSearch
 
     Private Sub UpdateItemUnit(pstrItemNo As String, pstrUnit As String, pstrQty As String)
         Try
-            If Not ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit) Then
+            If Not ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) Then
                 Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             End If
             frmParent.PlaySound("Enter")
