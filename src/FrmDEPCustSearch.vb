@@ -422,9 +422,10 @@ Public Class FrmDEPCustSearch
                 ' Have to set it here in case it is changed on the cell edit or cell change events
                 mstrSelCustNo = CStr(dgCusts.Rows(ht.RowIndex).Cells(0).Value)
 
-                ' The customer passed to the order form is the NameNum column ("name:number"),
-                ' read by name because SELECT * puts it after however many columns CUSTS has.
-                mstrSelCustNo = CStr(dgCusts.Rows(ht.RowIndex).Cells("NameNum").Value)
+                ' The customer number passed to the order form comes from column index 7. That
+                ' index follows the SELECT * column order. Users reordering columns changes only
+                ' DisplayIndex, so the index still points at the same field.
+                mstrSelCustNo = CStr(dgCusts.Rows(ht.RowIndex).Cells(7).Value)
 
                 mintSelCustRow = ht.RowIndex
                 mintSelCustCol = ht.ColumnIndex
