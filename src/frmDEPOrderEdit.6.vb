@@ -360,8 +360,9 @@ Partial Public Class frmDEPOrderEdit
             txtItemNo.Focus()
             LoadTotalTab()
             If dgLines.Rows.Count > 0 Then
-                ' A negative saved index falls back to the first row.
-                If mintSelItemRow < 0 Then
+                ' A saved index outside the rows (none yet, or past the end after a delete) falls
+                ' back to the first row.
+                If mintSelItemRow < 0 OrElse mintSelItemRow >= dgLines.Rows.Count Then
                     mintSelItemRow = 0
                 End If
                 dgLines.CurrentCell = dgLines.Rows(mintSelItemRow).Cells("Item")

@@ -233,7 +233,9 @@ Partial Public Class frmDEPOrderEdit
                 End If
 
                 'Check Unit Price
-                If Me.dgLines.Rows(intCnt).Cells("Price").Value Is System.DBNull.Value Then
+                If Not Me.dgLines.Columns.Contains("Price") Then
+                    'retail inventory lines are priced at retail and have no Price column
+                ElseIf Me.dgLines.Rows(intCnt).Cells("Price").Value Is System.DBNull.Value Then
                     'Add a count for 0 price item
                     intability = intability + 1
                 Else
