@@ -161,6 +161,7 @@ Public Class OrderEditTests
                 Dim fc = TryCast(f, FrmDEPCustSearch)
                 If fc IsNot Nothing Then Return Sub()
                                                     fc.txtSlsrep.Text = ""
+                                                    fc.txtCustNo.Text = ""
                                                     fc.txtCustName.Text = "VALLEY"
                                                     fc.btnFind.PerformClick()
                                                     ClickCell(fc.dgCusts, RowOf(fc.dgCusts, "100002", "Num"), "Customer", 2)
