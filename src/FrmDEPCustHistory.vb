@@ -10,11 +10,11 @@ Public Class FrmDEPCustHistory
 
     'Variables
     Private mblnLoading As Boolean = True
-    Private mintFilterBy As Integer = 0
-    Private mstrFilterBy As String = ""
-    Private mintFilterBy2 As Integer = 0
-    Private mstrFilterBy2 As String = ""
-    Private mstrSortBy As String = "Item"
+    Protected mintFilterBy As Integer = 0
+    Protected mstrFilterBy As String = ""
+    Protected mintFilterBy2 As Integer = 0
+    Protected mstrFilterBy2 As String = ""
+    Protected mstrSortBy As String = "Item"
     Private mintOldQty As Integer = 0
     Private mstrError As String = ""
 
@@ -130,26 +130,31 @@ Public Class FrmDEPCustHistory
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The history for the filter chosen, into ObjCustHistory.Dt.
+    ''' </summary>
+    Protected Overridable Function LoadHistory() As Boolean
+        If mstrFilterBy.Length = 0 Then
+            Return ObjSettings.ObjCustHistory.LoadHistory(mstrSortBy, False)
+        Else
+            Return ObjSettings.ObjCustHistory.LoadHistory(mintFilterBy, mstrFilterBy, mintFilterBy2, mstrFilterBy2, mstrSortBy, False)
+        End If
+    End Function
+
     Private Function LoadGrid() As Boolean
         Try
-            Dim blnLoaded As Boolean
-            If mstrFilterBy.Length = 0 Then
-                blnLoaded = ObjSettings.ObjCustHistory.LoadHistory(mstrSortBy, False)
-            Else
-                blnLoaded = ObjSettings.ObjCustHistory.LoadHistory(mintFilterBy, mstrFilterBy, mintFilterBy2, mstrFilterBy2, mstrSortBy, False)
-            End If
-            If Not blnLoaded Then Throw New Exception(ObjSettings.ObjCustHistory.StrError)
+            If Not LoadHistory() Then Throw New Exception(ObjSettings.ObjCustHistory.StrError)
 
             dg.DataSource = ObjSettings.ObjCustHistory.Dt
-            ' Only the quantity is keyed; every other column is read-only.
+            ' Only the quantities are keyed; every other column is read-only.
             For Each objCol As DataGridViewColumn In dg.Columns
-                objCol.ReadOnly = (objCol.Name.ToUpper <> "QTY")
+                objCol.ReadOnly = Not IsQtyColumn(objCol.Name)
+                If Not objCol.ReadOnly Then
+                    objCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                    objCol.DefaultCellStyle.BackColor = Color.LightYellow
+                End If
             Next
-            dg.Columns("CustNum").Visible = False
-            dg.Columns("Unit").Visible = False
-            dg.Columns("StdSell").Visible = False
-            dg.Columns("Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            dg.Columns("Qty").DefaultCellStyle.BackColor = Color.LightYellow
+            ShowColumns()
             dg.AutoResizeColumns()
             StrMessage(dg.RowCount.ToString & " history lines")
             Return True
@@ -160,13 +165,40 @@ Public Class FrmDEPCustHistory
         End Try
     End Function
 
+    ''' <summary>
+    ''' The column Qty is keyed.
+    ''' </summary>
+    Protected Overridable Function IsQtyColumn(ByVal pstrColName As String) As Boolean
+        Return pstrColName.ToUpper = "QTY"
+    End Function
+
+    ''' <summary>
+    ''' The customer, unit and standard price columns are hidden.
+    ''' </summary>
+    Protected Overridable Sub ShowColumns()
+        dg.Columns("CustNum").Visible = False
+        dg.Columns("Unit").Visible = False
+        dg.Columns("StdSell").Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Every quantity cell takes a quantity.
+    ''' </summary>
+    Protected Overridable Function CanKeyCell(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
+        Return True
+    End Function
+
     Private Sub Dg_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dg.CellBeginEdit
+        If Not CanKeyCell(e.RowIndex, e.ColumnIndex) Then
+            e.Cancel = True
+            Exit Sub
+        End If
         mintOldQty = Val(dg.Item(e.ColumnIndex, e.RowIndex).Value & "")
     End Sub
 
     Private Sub Dg_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dg.CellEndEdit
         Try
-            If dg.Columns(e.ColumnIndex).Name.ToUpper <> "QTY" Then Exit Sub
+            If Not IsQtyColumn(dg.Columns(e.ColumnIndex).Name) Then Exit Sub
             PerformUpdateQty(e.RowIndex, e.ColumnIndex)
         Catch ex As Exception
             StrMessage("Could not update the quantity.", 1)
@@ -174,13 +206,14 @@ Public Class FrmDEPCustHistory
     End Sub
 
     ''' <summary>
-    ''' The quantity keyed replaces the line's in the row's unit: from 0 the line is added, at 0 it
-    ''' is deleted. Text that is not a whole number puts the old quantity back.
+    ''' The quantity keyed replaces that of the cell's line (GetCellLine): from 0 the line is added,
+    ''' at 0 it is deleted. Text that is not a whole number puts the old quantity back.
     ''' </summary>
     Private Function PerformUpdateQty(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
         Try
-            Dim strItemNo As String = dg.Item("ItemNo", pintRow).Value
-            Dim strUnit As String = dg.Item("Unit", pintRow).Value
+            Dim strItemNo As String = ""
+            Dim strUnit As String = ""
+            GetCellLine(pintRow, pintCol, strItemNo, strUnit)
             Dim strQty As String = (dg.Item(pintCol, pintRow).Value & "").Trim
             If strQty.Length = 0 Then strQty = "0"
             If Not IsNumeric(strQty) OrElse Val(strQty) < 0 OrElse Val(strQty) <> Int(Val(strQty)) Then
@@ -199,6 +232,7 @@ Public Class FrmDEPCustHistory
                     If Not .UpdateItemLine(strItemNo, strUnit, intNewQty) Then Throw New Exception(.StrError)
                 End If
             End With
+            ShowQty(strItemNo, pintCol, intNewQty)
 
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
@@ -212,6 +246,20 @@ Public Class FrmDEPCustHistory
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' The order line a quantity cell stands for: the row's item and unit.
+    ''' </summary>
+    Protected Overridable Sub GetCellLine(ByVal pintRow As Integer, ByVal pintCol As Integer, ByRef pstrItemNo As String, ByRef pstrUnit As String)
+        pstrItemNo = dg.Item("ItemNo", pintRow).Value
+        pstrUnit = dg.Item("Unit", pintRow).Value
+    End Sub
+
+    ''' <summary>
+    ''' The row keyed already shows its new quantity.
+    ''' </summary>
+    Protected Overridable Sub ShowQty(ByVal pstrItemNo As String, ByVal pintCol As Integer, ByVal pintQty As Integer)
+    End Sub
 
     ''' <summary>
     ''' Text the quantity column cannot hold is refused and the old quantity stays.
@@ -234,7 +282,7 @@ Public Class FrmDEPCustHistory
     ''' <summary>
     ''' A colour above 0 adds the "Error : " prefix. Blank messages leave the label unchanged.
     ''' </summary>
-    Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
+    Protected Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage

@@ -4,165 +4,38 @@
 ''' under a unit adds, changes or removes the order's line in that unit.
 ''' </summary>
 Public Class FrmDEPCustHistory2
+    Inherits FrmDEPCustHistory
 
-    'Objects
-    Public frmParent As frmDEPOrderEdit
-
-    'Variables
-    Private mblnLoading As Boolean = True
-    Private mintFilterBy As Integer = 0
-    Private mstrFilterBy As String = ""
-    Private mintFilterBy2 As Integer = 0
-    Private mstrFilterBy2 As String = ""
-    Private mstrSortBy As String = "Item"
-    Private mintOldQty As Integer = 0
-    Private mstrError As String = ""
-
-    Private Sub FrmDEPCustHistory2_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Try
-            StrMessage(".")
-            mblnLoading = True
-            lblCustomer.Text = ObjSettings.ObjSelOrder.ObjCustomer.StrCustomer
-
-            ' The history object is shared and keeps the customer and order it was made with.
-            ObjSettings.ObjCustHistory.StrCustNum = ObjSettings.ObjSelOrder.StrCustNum
-            ObjSettings.ObjCustHistory.IntOrderID = ObjSettings.ObjSelOrder.IntOrderID
-
-            ' The kind of filter and its value come from the order screen.
-            mintFilterBy = frmParent.mintFilterBy
-            If mintFilterBy > 0 Then mstrFilterBy = frmParent.mstrFilterBy
-            If frmParent.chkSortByNum.Checked Then mstrSortBy = "ItemNo"
-            lblFilter.Text = frmParent.lblHistoryFilter.Text
-
-            LoadFilters()
-            mblnLoading = False
-            If Not LoadGrid() Then Throw New Exception(mstrError)
-            Me.Location = New Point(20, 20)
-
-        Catch ex As Exception
-            mblnLoading = False
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
-        End Try
+    Public Sub New()
+        MyBase.New()
+        Me.Name = "FrmDEPCustHistory2"
+        Me.GroupBox2.Text = "Key a quantity under a unit to order it"
     End Sub
+
+    Protected Overrides Function LoadHistory() As Boolean
+        If mstrFilterBy.Length = 0 Then
+            Return ObjSettings.ObjCustHistory.LoadHistoryV2(mstrSortBy, False)
+        Else
+            Return ObjSettings.ObjCustHistory.LoadHistoryV2(mintFilterBy, mstrFilterBy, mintFilterBy2, mstrFilterBy2, mstrSortBy, False)
+        End If
+    End Function
 
     ''' <summary>
-    ''' The first box lists the classes of the filter's kind found in the history, the order screen's
-    ''' one selected when present; for a category the second lists its sales classes.
+    ''' The unit quantities U1Qty to U4Qty are keyed.
     ''' </summary>
-    Private Sub LoadFilters()
-        Try
-            cboFilter1.Enabled = False
-            cboFilter2.Enabled = False
-            If mintFilterBy = 0 Then Exit Sub
-            If Not ObjSettings.ObjCustHistory.LoadFilter1(mintFilterBy) Then Throw New Exception(ObjSettings.ObjCustHistory.StrError)
-            cboFilter1.DataSource = ObjSettings.ObjCustHistory.DtFilter1
-            cboFilter1.DisplayMember = "Display"
-            cboFilter1.Enabled = True
-            cboFilter1.SelectedIndex = -1
-            For intRow As Integer = 0 To ObjSettings.ObjCustHistory.DtFilter1.Rows.Count - 1
-                If ObjSettings.ObjCustHistory.DtFilter1.Rows(intRow).Item(0).ToString = mstrFilterBy Then
-                    cboFilter1.SelectedIndex = intRow
-                End If
-            Next
-            If cboFilter1.SelectedIndex < 0 Then mstrFilterBy = ""
-            LoadFilter2()
-
-        Catch ex As Exception
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
-        End Try
-    End Sub
-
-    Private Sub LoadFilter2()
-        mintFilterBy2 = 0
-        mstrFilterBy2 = ""
-        cboFilter2.DataSource = Nothing
-        cboFilter2.Enabled = False
-        If mintFilterBy <> ENUM_FILTER_BY.CATEGORY OrElse mstrFilterBy.Length = 0 Then Exit Sub
-        If Not ObjSettings.ObjCustHistory.LoadFilter2(mstrFilterBy) Then Throw New Exception(ObjSettings.ObjCustHistory.StrError)
-        cboFilter2.DataSource = ObjSettings.ObjCustHistory.DtFilter2
-        cboFilter2.DisplayMember = "Display"
-        cboFilter2.SelectedIndex = -1
-        cboFilter2.Enabled = True
-    End Sub
-
-    Private Sub CboFilter1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFilter1.SelectedIndexChanged
-        Try
-            If mblnLoading OrElse cboFilter1.SelectedIndex < 0 Then Exit Sub
-            mblnLoading = True
-            ' The code is the first column, as in the order screen's class box.
-            mstrFilterBy = CType(cboFilter1.SelectedItem, DataRowView)(0).ToString
-            LoadFilter2()
-            mblnLoading = False
-            LoadGrid()
-        Catch ex As Exception
-            mblnLoading = False
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
-        End Try
-    End Sub
-
-    Private Sub CboFilter2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFilter2.SelectedIndexChanged
-        Try
-            If mblnLoading OrElse cboFilter2.SelectedIndex < 0 Then Exit Sub
-            mintFilterBy2 = ENUM_FILTER_BY.SALES_CLASS
-            mstrFilterBy2 = CType(cboFilter2.SelectedItem, DataRowView)(0).ToString
-            LoadGrid()
-        Catch ex As Exception
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
-        End Try
-    End Sub
-
-    Private Sub BtnShowAll_Click(sender As Object, e As EventArgs) Handles btnShowAll.Click
-        Try
-            mblnLoading = True
-            mstrFilterBy = ""
-            cboFilter1.SelectedIndex = -1
-            LoadFilter2()
-            mblnLoading = False
-            LoadGrid()
-        Catch ex As Exception
-            mblnLoading = False
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
-        End Try
-    End Sub
-
-    Private Function LoadGrid() As Boolean
-        Try
-            Dim blnLoaded As Boolean
-            If mstrFilterBy.Length = 0 Then
-                blnLoaded = ObjSettings.ObjCustHistory.LoadHistoryV2(mstrSortBy, False)
-            Else
-                blnLoaded = ObjSettings.ObjCustHistory.LoadHistoryV2(mintFilterBy, mstrFilterBy, mintFilterBy2, mstrFilterBy2, mstrSortBy, False)
-            End If
-            If Not blnLoaded Then Throw New Exception(ObjSettings.ObjCustHistory.StrError)
-
-            dg.DataSource = ObjSettings.ObjCustHistory.Dt
-            ' Only the unit quantities are keyed; every other column is read-only.
-            For Each objCol As DataGridViewColumn In dg.Columns
-                objCol.ReadOnly = (UnitOfColumn(objCol.Name) = 0)
-                objCol.Visible = False
-            Next
-            For Each strCol As String In New String() {"ItemNum", "Item", "UM", "LastPurch", "MinQty", "MaxQty", "AvgQty", "Price", "Retail", "RtlPak",
-                                                        "U1Qty", "U1Price", "U2Qty", "U2Price", "U3Qty", "U3Price", "U4Qty", "U4Price", "SSUQOH"}
-                dg.Columns(strCol).Visible = True
-            Next
-            For intUnit As Integer = 1 To 4
-                dg.Columns("U" & intUnit & "Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                dg.Columns("U" & intUnit & "Qty").DefaultCellStyle.BackColor = Color.LightYellow
-            Next
-            dg.AutoResizeColumns()
-            StrMessage(dg.RowCount.ToString & " history lines")
-            Return True
-
-        Catch ex As Exception
-            mstrError = ex.Message
-            Return False
-        End Try
+    Protected Overrides Function IsQtyColumn(ByVal pstrColName As String) As Boolean
+        Return UnitOfColumn(pstrColName) > 0
     End Function
+
+    Protected Overrides Sub ShowColumns()
+        For Each objCol As DataGridViewColumn In dg.Columns
+            objCol.Visible = False
+        Next
+        For Each strCol As String In New String() {"ItemNum", "Item", "UM", "LastPurch", "MinQty", "MaxQty", "AvgQty", "Price", "Retail", "RtlPak",
+                                                    "U1Qty", "U1Price", "U2Qty", "U2Price", "U3Qty", "U3Price", "U4Qty", "U4Price", "SSUQOH"}
+            dg.Columns(strCol).Visible = True
+        Next
+    End Sub
 
     ''' <summary>
     ''' 1 to 4 for the columns U1Qty to U4Qty, 0 for any other.
@@ -180,97 +53,30 @@ Public Class FrmDEPCustHistory2
     ''' <summary>
     ''' A unit the item is not sold in (its U1SS to U4SS flag is not "Y") takes no quantity.
     ''' </summary>
-    Private Sub Dg_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dg.CellBeginEdit
-        Dim intUnit As Integer = UnitOfColumn(dg.Columns(e.ColumnIndex).Name)
-        If intUnit > 0 AndAlso (dg.Item("U" & intUnit & "SS", e.RowIndex).Value & "") <> "Y" Then
-            e.Cancel = True
+    Protected Overrides Function CanKeyCell(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
+        Dim intUnit As Integer = UnitOfColumn(dg.Columns(pintCol).Name)
+        If intUnit > 0 AndAlso (dg.Item("U" & intUnit & "SS", pintRow).Value & "") <> "Y" Then
             StrMessage("The item is not sold in unit " & intUnit & ".", 1)
-            Exit Sub
-        End If
-        mintOldQty = Val(dg.Item(e.ColumnIndex, e.RowIndex).Value & "")
-    End Sub
-
-    Private Sub Dg_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dg.CellEndEdit
-        Try
-            If UnitOfColumn(dg.Columns(e.ColumnIndex).Name) = 0 Then Exit Sub
-            PerformUpdateQty(e.RowIndex, e.ColumnIndex)
-        Catch ex As Exception
-            StrMessage("Could not update the quantity.", 1)
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The quantity keyed replaces the line's in the column's unit: from 0 the line is added, at 0
-    ''' it is deleted. Text that is not a whole number puts the old quantity back. Other rows of the
-    ''' item show the same unit quantity.
-    ''' </summary>
-    Private Function PerformUpdateQty(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
-        Try
-            Dim strItemNo As String = dg.Item("ItemNum", pintRow).Value
-            Dim strUnit As String = UnitOfColumn(dg.Columns(pintCol).Name).ToString
-            Dim strQty As String = (dg.Item(pintCol, pintRow).Value & "").Trim
-            If strQty.Length = 0 Then strQty = "0"
-            If Not IsNumeric(strQty) OrElse Val(strQty) < 0 OrElse Val(strQty) <> Int(Val(strQty)) Then
-                dg.Item(pintCol, pintRow).Value = mintOldQty
-                Throw New Exception("Enter a quantity of 0 or more.")
-            End If
-            Dim intNewQty As Integer = CInt(strQty)
-            If intNewQty = mintOldQty Then Return True
-
-            With ObjSettings.ObjCustHistory
-                If mintOldQty = 0 Then
-                    If Not .InsertItemLine(strItemNo, strUnit, intNewQty) Then Throw New Exception(.StrError)
-                ElseIf intNewQty = 0 Then
-                    If Not .DeleteItemLine(strItemNo, strUnit) Then Throw New Exception(.StrError)
-                Else
-                    If Not .UpdateItemLine(strItemNo, strUnit, intNewQty) Then Throw New Exception(.StrError)
-                End If
-            End With
-            For Each objRow As DataGridViewRow In dg.Rows
-                If objRow.Cells("ItemNum").Value = strItemNo Then objRow.Cells(pintCol).Value = intNewQty
-            Next
-
-            frmParent.RefreshGridNew()
-            frmParent.UpdatePrices()
-            frmParent.PlaySound("QtyUpdated")
-            StrMessage(strItemNo & " updated.")
-            Return True
-
-        Catch ex As Exception
-            mstrError = ex.Message
-            StrMessage(mstrError, 1)
             Return False
-        End Try
+        End If
+        Return True
     End Function
 
     ''' <summary>
-    ''' Text the quantity column cannot hold is refused and the old quantity stays.
+    ''' The order line a quantity cell stands for: the row's item in the column's unit.
     ''' </summary>
-    Private Sub Dg_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dg.DataError
-        e.Cancel = False
-        e.ThrowException = False
-        dg.CancelEdit()
-        StrMessage("Enter a quantity of 0 or more.", 1)
-    End Sub
-
-    Private Sub BtnExit_Click(sender As Object, e As EventArgs) Handles btnExit.Click
-        Try
-            Me.Close()
-        Catch ex As Exception
-
-        End Try
+    Protected Overrides Sub GetCellLine(ByVal pintRow As Integer, ByVal pintCol As Integer, ByRef pstrItemNo As String, ByRef pstrUnit As String)
+        pstrItemNo = dg.Item("ItemNum", pintRow).Value
+        pstrUnit = UnitOfColumn(dg.Columns(pintCol).Name).ToString
     End Sub
 
     ''' <summary>
-    ''' A colour above 0 adds the "Error : " prefix. Blank messages leave the label unchanged.
+    ''' Other rows of the item show the same unit quantity.
     ''' </summary>
-    Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        If pstrMessage.Trim.Length = 0 Then Exit Sub
-        If pintColor > 0 Then
-            lblMessage.Text = "Error : " & pstrMessage
-        Else
-            lblMessage.Text = pstrMessage
-        End If
+    Protected Overrides Sub ShowQty(ByVal pstrItemNo As String, ByVal pintCol As Integer, ByVal pintQty As Integer)
+        For Each objRow As DataGridViewRow In dg.Rows
+            If objRow.Cells("ItemNum").Value = pstrItemNo Then objRow.Cells(pintCol).Value = pintQty
+        Next
     End Sub
 
 End Class
