@@ -432,6 +432,9 @@ Partial Public Class frmDEPOrderEdit
             If Not ObjSettings.ObjSelOrder Is Nothing Then ObjSettings.ObjSelOrder.Cleanup()
 
             'Close form
+            ' Mono's Close validates every box, not only the one focus leaves: the route box would
+            ' write its text over the credit or pre-book route the save has just built.
+            txtRoute.CausesValidation = False
             Me.Close()
         Catch ex As Exception
             mstrError = ex.Message
