@@ -155,6 +155,13 @@ Public Class FrmDEPCustHistory
                 End If
             Next
             ShowColumns()
+            ' Keys typed on opening go to the first row's first quantity cell, not a hidden column.
+            For Each objCol As DataGridViewColumn In dg.Columns
+                If dg.RowCount > 0 AndAlso objCol.Visible AndAlso Not objCol.ReadOnly Then
+                    dg.CurrentCell = dg.Rows(0).Cells(objCol.Index)
+                    Exit For
+                End If
+            Next
             dg.AutoResizeColumns()
             StrMessage(dg.RowCount.ToString & " history lines")
             Return True
