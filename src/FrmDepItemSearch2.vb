@@ -1292,96 +1292,25 @@ Public Class FrmDEPItemSearch2
     End Sub
 
     Private Sub BtnU3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU3.Click
-        'Process the unit
-        Try
-            lblMessage.Text = ""
-            Dim lstrUnit As String = ""
-            Dim lstrStdSS As String = ""
-            Dim lstrData As String = "Qty:" & strData & vbCrLf
-            lstrUnit = CStr(3)
-            lstrStdSS = dg.Item("StdSell", mintCurrrentRow).Value
-            If lstrStdSS = lstrUnit Then
-                lstrUnit = CStr(0)
-            End If
-
-            Dim lintOldQty As Integer = 0
-            Dim lintNewQty As Integer = Val(strData)
-            Select Case lstrUnit
-                Case Is = "1"
-                    lintOldQty = CInt(dg.Item("U1Qty", mintCurrrentRow).Value)
-                    dg.Item("U1Qty", mintCurrrentRow).Value = lintNewQty
-                Case Is = "2"
-                    lintOldQty = CInt(dg.Item("U2Qty", mintCurrrentRow).Value)
-                    dg.Item("U2Qty", mintCurrrentRow).Value = lintNewQty
-                Case Is = "3"
-                    lintOldQty = CInt(dg.Item("U3Qty", mintCurrrentRow).Value)
-                    dg.Item("U3Qty", mintCurrrentRow).Value = lintNewQty
-                Case Is = "4"
-                    lintOldQty = CInt(dg.Item("U4Qty", mintCurrrentRow).Value)
-                    dg.Item("U4Qty", mintCurrrentRow).Value = lintNewQty
-                Case Else
-                    Select Case lstrStdSS
-                        Case Is = "1"
-                            lintOldQty = CInt(dg.Item("U1Qty", mintCurrrentRow).Value)
-                            dg.Item("U1Qty", mintCurrrentRow).Value = lintNewQty
-                        Case Is = "2"
-                            lintOldQty = CInt(dg.Item("U2Qty", mintCurrrentRow).Value)
-                            dg.Item("U2Qty", mintCurrrentRow).Value = lintNewQty
-                        Case Is = "3"
-                            lintOldQty = CInt(dg.Item("U3Qty", mintCurrrentRow).Value)
-                            dg.Item("U3Qty", mintCurrrentRow).Value = lintNewQty
-                        Case Is = "4"
-                            lintOldQty = CInt(dg.Item("U4Qty", mintCurrrentRow).Value)
-                            dg.Item("U4Qty", mintCurrrentRow).Value = lintNewQty
-                        Case Else
-                            lintOldQty = 0
-                    End Select
-
-            End Select
-            If lintOldQty = 0 Then
-                If lintNewQty = 0 Then
-                    StrMessageBox("Enter a quantity before adding this item.")
-                    Exit Sub
-                Else
-                    If ObjSettings.ObjSelOrder.IntType = 1 And dg.Item("GuReturn", mintCurrrentRow).Value = "N" Then
-                        MsgBox("This item is not a guaranteed return item.")
-                    End If
-                    AddItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, lstrUnit, lintNewQty)
-                End If
-            Else
-                If lintNewQty = 0 Then
-                    DeleteItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, lstrUnit)
-                Else
-                    UpdateItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, lstrUnit, lintNewQty)
-                End If
-            End If
-            dg.Update()
-            RefreshLineDetail()
-            If Val(dg.Item("SSUQOH", mintCurrrentRow).Value) <= 0 Then
-                dg.Item("ItemNum", mintCurrrentRow).Style.BackColor = Color.Red
-                dg.Item("ItemNum", mintCurrrentRow).Style.SelectionBackColor = Color.Red
-            ElseIf Val(dg.Item("SSUQOH", mintCurrrentRow).Value) <= lintNewQty Then
-                dg.Item("ItemNum", mintCurrrentRow).Style.BackColor = Color.Red
-                dg.Item("ItemNum", mintCurrrentRow).Style.SelectionBackColor = Color.Yellow
-            ElseIf Val(dg.Item("SSUQOH", mintCurrrentRow).Value) < 10 Then
-                dg.Item("ItemNum", mintCurrrentRow).Style.BackColor = Color.Yellow
-                dg.Item("ItemNum", mintCurrrentRow).Style.SelectionBackColor = Color.Yellow
-            End If
-            strData = ""
-            blnSSU = True
-        Catch ex As Exception
-
-        End Try
+        ProcessUnitButton(3)
     End Sub
 
     Private Sub BtnU4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU4.Click
+        ProcessUnitButton(4)
+    End Sub
+
+    ''' <summary>
+    ''' The unit buttons U3 and U4: the keyed quantity goes to that unit's line (the item's standard
+    ''' selling unit is stored as unit 0).
+    ''' </summary>
+    Private Sub ProcessUnitButton(ByVal pintUnit As Integer)
         'Process the unit
         Try
             lblMessage.Text = ""
             Dim lstrUnit As String = ""
             Dim lstrStdSS As String = ""
             Dim lstrData As String = "Qty:" & strData & vbCrLf
-            lstrUnit = CStr(4)
+            lstrUnit = CStr(pintUnit)
             lstrStdSS = dg.Item("StdSell", mintCurrrentRow).Value
             If lstrStdSS = lstrUnit Then
                 lstrUnit = CStr(0)
