@@ -417,15 +417,21 @@ Partial Public Class FrmZALVERIAOrderEdit
                 End If
                 If ChkShowAllCol.Checked = False Then
                     'Setup Grid properties first
+                    ' A hidden column is narrowed to its MinimumWidth, the least it takes (a smaller
+                    ' width is raised to it on Windows and refused elsewhere).
+                    DgLines.Columns("OrderID").Width = DgLines.Columns("OrderID").MinimumWidth
                     DgLines.Columns("OrderID").Visible = False
+                    DgLines.Columns("LineNum").Width = DgLines.Columns("LineNum").MinimumWidth
                     DgLines.Columns("LineNum").Visible = False
                     If ObjSettings.BlnMultipleWarehouse Then
+                        DgLines.Columns("Whse").Width = DgLines.Columns("Whse").MinimumWidth
                         DgLines.Columns("Whse").Visible = False
                     Else
                         DgLines.Columns("Whse").Visible = False
                     End If
 
                     DgLines.Columns("Item").Width = 60
+                    DgLines.Columns("Unit").Width = DgLines.Columns("Unit").MinimumWidth
                     DgLines.Columns("Unit").Visible = False
                     DgLines.Columns("Qty").Width = 40
                     DgLines.Columns("UM").Width = 40
