@@ -522,6 +522,13 @@ Partial Public Class ClsDEPSettings
         End Set
     End Property
 
+    ''' <summary>
+    ''' True when the category is one of the whole codes in StrCatsToExclude (a comma or space list).
+    ''' </summary>
+    Public Function BlnCatExcluded(ByVal pstrCat As String) As Boolean
+        Return Array.IndexOf(mstrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), pstrCat) >= 0
+    End Function
+
     Public Property BlnShowPricing() As Boolean
         Get
             Return mblnShowPricing

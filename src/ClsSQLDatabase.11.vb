@@ -237,7 +237,7 @@ Partial Public Class ClsSQLDatabase
                                             mstrSQL = mstrSQL.Replace(":SQ", mstrText.Trim)
                                         Case 30
                                             'Exclude rows in ITEMS based on the CatNum value.
-                                            If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), mstrText.Trim) >= 0 Then GoTo NextRecord
+                                            If ObjSettings.BlnCatExcluded(mstrText.Trim) Then GoTo NextRecord
                                             mstrSQL = mstrSQL.Replace(":CN", mstrText.Trim)
                                         Case 31
                                             mstrSQL = mstrSQL.Replace(":SC", mstrText.Trim)
@@ -513,7 +513,7 @@ ProblemEnd:
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":SQ", val)
                                             Case "catno"
                                                 'Exclude rows in ITEMS based on the CatNum value.
-                                                If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), val) >= 0 Then GoTo NextRecord
+                                                If ObjSettings.BlnCatExcluded(val) Then GoTo NextRecord
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":CN", val)
                                             Case "sclass"
                                                 mstrCurrentSQL = mstrCurrentSQL.Replace(":SC", val)

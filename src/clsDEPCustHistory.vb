@@ -323,7 +323,7 @@ Public Class ClsDEPCustHistory
                                 If Not strA Is Nothing Then
                                     ' Rows whose category is in StrCatsToExclude are dropped and
                                     ' counted as neither loaded nor problem lines.
-                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
+                                    If ObjSettings.BlnCatExcluded(strA(1)) Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)
@@ -502,7 +502,7 @@ Public Class ClsDEPCustHistory
 
                             Try
                                 If Not strA Is Nothing Then
-                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
+                                    If ObjSettings.BlnCatExcluded(strA(1)) Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)
@@ -679,7 +679,7 @@ Public Class ClsDEPCustHistory
 
                             Try
                                 If Not strA Is Nothing Then
-                                    If Array.IndexOf(ObjSettings.StrCatsToExclude.Split(New Char() {","c, " "c}, StringSplitOptions.RemoveEmptyEntries), strA(1)) >= 0 Then Continue Do
+                                    If ObjSettings.BlnCatExcluded(strA(1)) Then Continue Do
                                     strLine = strInsert1
                                     com.Parameters.Clear()
                                     com.Parameters.AddWithValue(":CN", strFileCustNum)
