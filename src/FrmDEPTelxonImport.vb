@@ -306,8 +306,8 @@ Public Class FrmDEPTelxonImport
                 mclsTelxon.CloseCom(mstrError)
             End If
 
-            ' One file is written per header row. mstrError is overwritten for each order, so
-            ' after the loop it holds only the last order's result.
+            ' One file is written and one order saved per header row. mstrError is overwritten for
+            ' each order, so after the loop it holds only the last order's result.
             For i As Integer = 0 To dgOrdHdr.Rows.Count - 1
                 Dim dr As DataGridViewRow = dgOrdHdr.Rows(i)
                 SaveOrder(dr)
@@ -350,6 +350,19 @@ Public Class FrmDEPTelxonImport
                 File.WriteAllText(strFile, strData)
                 mstrError = "Order was saved but not sent."
             End If
+
+            'save the order in the database too, with its own lines, as Passthrough saves its scans
+            Dim objItems As New ClsDEPSelItems
+            objItems.LoadItems()
+            For Each drLine As DataGridViewRow In dgOrdLines.Rows
+                If drLine.Cells("Index").Value = intIndex Then objItems.AddNew(drLine.Cells("Item").Value, "0", drLine.Cells("Quantity").Value)
+            Next
+            Dim objOrder As New ClsDEPOrder With {.mstrCustNumber = pdr.Cells("Customer").Value,
+                                                    .mstrSlsmnNo = pdr.Cells("Salesrep").Value,
+                                                    .mstrRoute = pdr.Cells("Route").Value,
+                                                    .mstrMessage = pdr.Cells("Message").Value
+                                                    }
+            If Not objOrder.SaveOrder(objItems) Then Throw New Exception(objOrder.StrError)
             Return True
         Catch ex As Exception
             mstrError = ex.Message

@@ -199,11 +199,34 @@ Public Class DeviceTests
         Assert.Equal({"ABCDEFGHIJ:1", "KLMNOPQRST:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
     End Sub
 
+    ''' <summary>
+    ''' The main grid's orders, newest first, as "OrderID CustNum SR LineCnt/QtyCnt", then the order's
+    ''' route and message and its lines from the database.
+    ''' </summary>
+    Private Shared Function GridOrders(frm As frmDEPmain) As List(Of String)
+        Dim lst As New List(Of String)
+        Using cnn As New SQLiteConnection(ObjSettings.ObjDatabase.StrConn)
+            cnn.Open()
+            For Each r As DataGridViewRow In frm.dgOrders.Rows
+                Dim cmd = cnn.CreateCommand()
+                cmd.CommandText = "select Route || ' ' || Message from ORDERS where OrderID = @ID"
+                cmd.Parameters.AddWithValue("@ID", r.Cells("OrderID").Value)
+                lst.Add(String.Join(" ", r.Cells("OrderID").Value, r.Cells("CustNum").Value, r.Cells("SR").Value, r.Cells("LineCnt").Value & "/" & r.Cells("QtyCnt").Value,
+                                    cmd.ExecuteScalar(), String.Join(",", Lines(r.Cells("OrderID").Value))))
+            Next
+        End Using
+        Return lst
+    End Function
+
     <Fact>
-    Public Sub TelxonDumpOfTwoOrdersGivesTwoOrderFiles()
-        ' The second order's segment has text before its "#", and its first item is 16 long.
+    Public Sub TelxonDumpsGiveOrderFilesAndOrdersInTheMainGrid()
+        ' In the first dump the second order's segment has text before its "#" and another salesman,
+        ' and its first item is 16 long; the second dump is the README's.
+        Dim astrDumps() As String = {"V1^#S12C100001R1MFIRST ORDER&I200101Q5&I1234567890123456Q12&!^ORD2#S14C100002R2MSECOND&I200103Q1&!",
+                                     "#S12C100003R1MRUSH&I200201Q4&I200302Q2&!^#S12C100004R2MSECOND&I200103Q6&!"}
         Dim strDump As String = Path.GetTempFileName()
-        File.WriteAllText(strDump, "V1^#S12C100001R1MFIRST ORDER&I200101Q5&I1234567890123456Q12&!^ORD2#S12C100002R2MSECOND&I200103Q1&!")
+        ObjSettings.IntModeIndex = 0
+        ObjSettings.StrSlsmnNo = "12"
         ObjSettings.IntScanType = gScanType.Telxon
         ObjSettings.StrColDevPort = "1"
         ObjSettings.StrPathFileLoadCS3070 = strDump
@@ -213,17 +236,24 @@ Public Class DeviceTests
             File.Delete(strOld)
         Next
         Dim blnImportOnPage As Boolean = False
-        Using w As New DialogWatcher(ActOn(Of FrmDEPTelxonImport)(Sub(f)
-                                                                      blnImportOnPage = f.TabPage2.ClientRectangle.Contains(f.OK_Button.Bounds)
-                                                                      f.TabControl1.SelectedTab = f.TabPage2
-                                                                      f.OK_Button.PerformClick()
-                                                                  End Sub))
-            Dim frm = OpenMain()
-            Assert.True(frm.btnTelxon.Visible)
-            frm.btnTelxon.PerformClick()
-            frm.Close()
-            Assert.Empty(w.Seen)
-        End Using
+        Dim lstGrids As New List(Of List(Of String))
+        For Each strData As String In astrDumps
+            File.WriteAllText(strDump, strData)
+            Using w As New DialogWatcher(ActOn(Of FrmDEPTelxonImport)(Sub(f)
+                                                                          blnImportOnPage = f.TabPage2.ClientRectangle.Contains(f.OK_Button.Bounds)
+                                                                          f.TabControl1.SelectedTab = f.TabPage2
+                                                                          f.OK_Button.PerformClick()
+                                                                      End Sub))
+                Dim frm = OpenMain()
+                Assert.True(frm.btnTelxon.Visible)
+                If lstGrids.Count = 0 Then lstGrids.Add(GridOrders(frm))
+                frm.btnTelxon.PerformClick()
+                lstGrids.Add(GridOrders(frm))
+                frm.Close()
+                Assert.Empty(w.Seen)
+            End Using
+            Assert.Equal("", File.ReadAllText(strDump))
+        Next
         Assert.True(blnImportOnPage, "Import button outside its tab page")
         Dim astr1() As String = File.ReadAllLines(ObjSettings.StrLocalExportPath & gstrPathSep & "H100001000501O99999999.ORD")
         Dim astr2() As String = File.ReadAllLines(ObjSettings.StrLocalExportPath & gstrPathSep & "H100002000502O99999999.ORD")
@@ -231,7 +261,12 @@ Public Class DeviceTests
                       "I200101       0005 0000000  ", "I12345678901230012 0000000  "}, astr1)
         Assert.Equal("I200103       0001 0000000  ", astr2(2))
         Assert.Equal(3, astr2.Length)
-        Assert.Equal("", File.ReadAllText(strDump))
+        ' Each import adds its orders (newest first) and leaves the orders already there as they were.
+        Assert.Equal({"100002 14 1/1 2 SECOND 200103:1", "100001 12 2/17 1 FIRST ORDER 200101:5,1234567890123456:12"},
+                     lstGrids(1).Except(lstGrids(0)).Select(Function(s) s.Substring(s.IndexOf(" ") + 1)))
+        Assert.Equal({"100004 12 1/6 2 SECOND 200103:6", "100003 12 2/6 1 RUSH 200201:4,200302:2"},
+                     lstGrids(2).Except(lstGrids(1)).Select(Function(s) s.Substring(s.IndexOf(" ") + 1)))
+        Assert.Empty(lstGrids(1).Except(lstGrids(2)))
     End Sub
 
     <Fact>
