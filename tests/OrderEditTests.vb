@@ -214,7 +214,7 @@ Public Class OrderEditTests
                 ed.btnLineDel.PerformClick()
                 ed.chkShowAllCol.Checked = True
                 Assert.DoesNotContain("Error", ed.lblMessage.Text)
-                Assert.Equal("200103/0/6,200302/3/3", Lines(ed.dgLines))
+                Assert.Equal("200103/0/6,200302/1/3", Lines(ed.dgLines))
                 Assert.Equal("EA", ed.dgLines.Rows(1).Cells("UM").Value)
                 ed.btnExit.PerformClick()
             End Sub,
@@ -225,7 +225,7 @@ Public Class OrderEditTests
                            If ObjSettings.ObjSelOrder.ObjLines.ObjSelLine.StrItem = "200103" Then
                                fq.btn6.PerformClick()
                            Else
-                               fq.cboUnit.SelectedItem = "3-EA"
+                               fq.cboUnit.SelectedItem = "1-EA"
                            End If
                            fq.btnEnter.PerformClick()
                        End Sub
@@ -236,7 +236,7 @@ Public Class OrderEditTests
         Dim rc = frm.dgOrders.GetCellDisplayRectangle(frm.dgOrders.Columns("Customer").Index, intRow, False)
         Raise(frm.dgOrders, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, rc.X + 5, rc.Y + 5, 0))
         Drive(Of frmDEPOrderEdit)(AddressOf frm.EditToolStripMenuItem.PerformClick,
-            Sub(ed) Assert.Equal("200103/0/6,200302/3/3", Lines(ed.dgLines)))
+            Sub(ed) Assert.Equal("200103/0/6,200302/1/3", Lines(ed.dgLines)))
         frm.Close()
     End Sub
 
@@ -256,8 +256,8 @@ Public Class OrderEditTests
                            fs.txtItem.Text = "CRUNCHY POTATO"
                            fs.btnFind.PerformClick()
                            fs.dg.CurrentCell = fs.dg.Rows(0).Cells("Item")
-                           ' The unit-0 line counts in the item's selling unit (CS, unit 1).
-                           Assert.Equal("3-21", fs.txtU1Qty.Text)
+                           ' The unit-0 line counts in the item's selling unit (CS, unit 2).
+                           Assert.Equal("3-21", fs.txtU2Qty.Text)
                            fs.btn5.PerformClick()
                            fs.btnEnter.PerformClick()
                        End Sub

@@ -172,7 +172,7 @@ Public Class SideScreenTests
                 ClickCell(h.dgItems, "Unit", RowOf(h.dgItems, "ItemNum", "200201"))
                 Return False
             End Function)
-        Assert.Equal("3/2", DbQty(intOrder, "200201"))
+        Assert.Equal("3/1", DbQty(intOrder, "200201"))
         Assert.Equal("200201 3", strShown)
     End Sub
 
@@ -196,7 +196,7 @@ Public Class SideScreenTests
                 ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200102"))
                 Return False
             End Function)
-        Assert.Equal("2/2", DbQty(intOrder, "200102"))
+        Assert.Equal("2/1", DbQty(intOrder, "200102"))
         Assert.Equal("200102 2", strShown)
     End Sub
 
@@ -293,7 +293,7 @@ Public Class SideScreenTests
                 KeyCell(h.dg, "Qty", RowOf(h.dg, "ItemNo", "200201"), "3")
                 Return False
             End Function)
-        Assert.Equal("3/1", DbQty(intOrder, "200201"))
+        Assert.Equal("3/2", DbQty(intOrder, "200201"))
         Assert.Equal("200201 3", strShown)
     End Sub
 
@@ -306,7 +306,7 @@ Public Class SideScreenTests
         Dim w = RunEditor(
             Sub(frm)
                 intOrder = ObjSettings.ObjSelOrder.IntOrderID
-                ' Item entry's default unit 0 is the item's selling unit (1 for 200101).
+                ' Item entry's default unit 0 is the item's selling unit (2 for 200101).
                 ObjSettings.ObjSelOrder.ObjLines.AddItem("200101", 2, "0")
                 frm.chkUseNewCustHist.Checked = True
                 Press(frm.btnCustHistory)
@@ -316,8 +316,8 @@ Public Class SideScreenTests
                 Dim h = TryCast(f, FrmDEPCustHistory2)
                 If h Is Nothing Then Return False
                 Dim r = RowOf(h.dg, "ItemNum", "200101")
-                strCounted = h.dg.Item("U1Qty", r).Value.ToString
-                KeyCell(h.dg, "U1Qty", r, "5")
+                strCounted = h.dg.Item("U2Qty", r).Value.ToString
+                KeyCell(h.dg, "U2Qty", r, "5")
                 Return False
             End Function)
         Assert.Equal("2", strCounted)
@@ -346,7 +346,7 @@ Public Class SideScreenTests
                 ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200101"))
                 Return False
             End Function)
-        Assert.Equal("2/2", DbQty(intOrder, "200101"))
+        Assert.Equal("2/1", DbQty(intOrder, "200101"))
         Assert.Equal("200101 2", strShown)
         Assert.DoesNotContain("could not be loaded", strMessage)
     End Sub
