@@ -223,9 +223,9 @@ Public Class ClsDEPVoids
                 mstrSQL = "select ifNull(L.Qty,0) as Qty, ifNull(case L.Unit when 0 then I.StdSell else L.Unit end,I.StdSell) as Unit "
                 ' Price column is chosen by StdSell from 1 to 4. Other values, or no price row for
                 ' this customer, give 0.
-                mstrSQL += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0) as SSPrice "
+                mstrSQL += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end),0.0) as SSPrice "
                 ' Retail always comes from the unit 1 retail column, whatever the selling unit is.
-                mstrSQL += ", ifNull(P.U1Retail,0) as Retail "
+                mstrSQL += ", ifNull(P.U1Retail,0.0) as Retail "
                 mstrSQL += ",I.Whse,I.ItemNum,I.Item,I.UM1,I.U1SS,I.QM1,I.UPC1,I.UM2,I.U2SS,I.QM2,I.UPC2,I.UM3,I.U3SS,I.QM3,I.UPC3,I.UM4 "
                 mstrSQL += ",I.U4SS,I.QM4,I.UPC4,I.RtlPak,I.GuReturn,I.SubItem,I.Status,I.StdSell,I.SSUQOH,I.CatNum,I.SCNum,I.PCNum,I.brand "
                 mstrSQL += ",I.PHNum "

@@ -443,13 +443,13 @@ Public Class ClsSELTAVOLabelVersions
             lstrSelect &= ", I.UM1, I.UM2, I.UM3, I.UM4 "
 
             lstrSelect &= ", I.UPC1, I.UPC2, I.UPC3, I.UPC4 "
-            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
+            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0.0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
 
             lstrSelect &= ", I.GuReturn as GRet, I.StdSell  "
             lstrSelect &= ", 0 as U1MOQ, 0 as U2MOQ, 0 as U3MOQ, 0 as U4MOQ "
 
 
-            lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
+            lstrSelect &= ", IFNull(P.U1Price,0.0) as U1Price, IFNull(P.U2Price,0.0) as U2Price, IFNull(P.U3Price,0.0) as U3Price, IFNull(P.U4Price,0.0) as U4Price  "
             lstrSelect &= ", C.ClsName as Class "
 
             lstrFrom = " FROM ITEMS I "
@@ -535,13 +535,13 @@ Public Class ClsSELTAVOLabelVersions
             lstrSelect &= ", I.UM1, I.UM2, I.UM3, I.UM4 "
 
             lstrSelect &= ", I.UPC1, I.UPC2, I.UPC3, I.UPC4 "
-            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
+            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0.0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
 
             lstrSelect &= ", I.GuReturn as GRet, I.StdSell  "
             lstrSelect &= ", 0 as U1MOQ, 0 as U2MOQ, 0 as U3MOQ, 0 as U4MOQ "
 
 
-            lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
+            lstrSelect &= ", IFNull(P.U1Price,0.0) as U1Price, IFNull(P.U2Price,0.0) as U2Price, IFNull(P.U3Price,0.0) as U3Price, IFNull(P.U4Price,0.0) as U4Price  "
             lstrSelect &= ", C.ClsName as Class "
 
             lstrFrom = " FROM ITEMS I "
@@ -576,13 +576,13 @@ Public Class ClsSELTAVOLabelVersions
             lstrSelect &= ", I.UM1, I.UM2, I.UM3, I.UM4 "
 
             lstrSelect &= ", I.UPC1, I.UPC2, I.UPC3, I.UPC4 "
-            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
+            lstrSelect &= ", 0 MSRP, IFNull(P.U1Retail,0.0) as Retail, 0 as ConUnits, I.RtlPak as RtlPakDesc "
 
             lstrSelect &= ", I.GuReturn as GRet, I.StdSell  "
             lstrSelect &= ", 0 as U1MOQ, 0 as U2MOQ, 0 as U3MOQ, 0 as U4MOQ "
 
 
-            lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
+            lstrSelect &= ", IFNull(P.U1Price,0.0) as U1Price, IFNull(P.U2Price,0.0) as U2Price, IFNull(P.U3Price,0.0) as U3Price, IFNull(P.U4Price,0.0) as U4Price  "
             lstrSelect &= ", IFNull(C.ClsName,'') as Class "
 
             lstrFrom = " from orderlines L "

@@ -542,7 +542,7 @@ ProblemCustomer:
 					AddToLog(" *** : Could not drop table price. " & mstrError)
 				End Try
 
-				strSQL = "CREATE TABLE PRICE (CustNum VARCHAR(6) NOT NULL, ItemNum VARCHAR(6) NOT NULL , SSU NUMERIC default 0 not null, U1Price NUMERIC default 0.00 not null, U2Price NUMERIC default 0.00 not null, U3Price NUMERIC default 0.00 not null, U4Price NUMERIC default 0.00 not null, U1Retail NUMERIC default 0.00 not null, primary key (CustNum, ItemNum) )"
+				strSQL = "CREATE TABLE PRICE (CustNum VARCHAR(6) NOT NULL, ItemNum VARCHAR(6) NOT NULL , SSU NUMERIC default 0 not null, U1Price REAL default 0.00 not null, U2Price REAL default 0.00 not null, U3Price REAL default 0.00 not null, U4Price REAL default 0.00 not null, U1Retail REAL default 0.00 not null, primary key (CustNum, ItemNum) )"
 				Try
 					objCmd.CommandText = strSQL
 					objCmd.ExecuteNonQuery()

@@ -1022,8 +1022,8 @@ Public Class ClsDEPCustHistory
                 strSql += ", I.SSUQOH as SSUQOH, H.MINQTY as MinQty, h.MAXQTY as MaxQty, H.AVGQTY as AvgQty "
                 ' Shows a price of 0 when the customer has no Price row or the unit is outside 1
                 ' to 4.
-                strSql += ", ifnull((case H.UNIT when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end ),0) as Price "
-                strSql += ", ifnull(P.U1Retail,0) as Retail "
+                strSql += ", ifnull((case H.UNIT when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end ),0.0) as Price "
+                strSql += ", ifnull(P.U1Retail,0.0) as Retail "
 
                 strSql += ", I.Item as Item, H.UNIT as Unit, I.StdSell as StdSell "
                 strSql += " FROM CustHist H "
@@ -1208,20 +1208,20 @@ Public Class ClsDEPCustHistory
                 strSql += ", round(cast(H.AvgQTY*H.TotInv/13.0 as double),2) as AvgQty "
                 strSql += ", round(ifNull((case H.Unit when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0),2) as Price"
                 ' Price of the item's standard selling unit, whatever unit the history row uses.
-                strSql += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0) as SSPrice"
+                strSql += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end),0.0) as SSPrice"
                 ' A unit price is shown only when that unit's UnSS flag is 'Y'; otherwise it is 0.
-                strSql += ", ifNull(P.U1Retail,0) as Retail, I.RtlPak, ifNull((case I.U1SS when 'Y' then P.U1Price else 0 end),0) as U1Price "
+                strSql += ", ifNull(P.U1Retail,0.0) as Retail, I.RtlPak, ifNull((case I.U1SS when 'Y' then P.U1Price else 0.0 end),0.0) as U1Price "
 
                 ' Sums every line on the selected order for this item in unit 1. A line with unit
                 ' 0 counts toward the item's StdSell unit. For example, with StdSell 1, lines
                 ' (unit 0, qty 2) and (unit 1, qty 3) give U1Qty 5. The same applies to U2Qty to
                 ' U4Qty.
                 strSql += ", ifNull((Select sum(L1.qty) from orderlines L1 where L1.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L1.itemnum =I.itemnum and (L1.unit = 1 or (L1.unit =0 and I.StdSell=1)) ),0) as U1Qty "
-                strSql += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0 end),0) as U2Price "
+                strSql += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0.0 end),0.0) as U2Price "
                 strSql += ", ifNull((Select sum(L2.qty) from orderlines L2 where L2.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L2.itemnum =I.itemnum and (L2.unit = 2 or (L2.unit =0 and I.StdSell=2)) ),0) as U2Qty "
-                strSql += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0 end),0) as U3Price "
+                strSql += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0.0 end),0.0) as U3Price "
                 strSql += ", ifNull((Select sum(L3.qty) from orderlines L3 where L3.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L3.itemnum =I.itemnum and (L3.unit = 3 or (L3.unit =0 and I.StdSell=3)) ),0) as U3Qty "
-                strSql += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0 end),0) as U4Price "
+                strSql += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0.0 end),0.0) as U4Price "
                 strSql += ", ifNull((Select sum(L4.qty) from orderlines L4 where L4.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L4.itemnum =I.itemnum and (L4.unit = 4 or (L4.unit =0 and I.StdSell=4)) ),0) as U4Qty "
 
                 strSql += ", I.Whse,I.ItemNum,I.UM1,I.U1SS,I.QM1,I.UPC1,I.UM2,I.U2SS,I.QM2,I.UPC2,I.UM3,I.U3SS,I.QM3,I.UPC3,I.UM4"
@@ -1318,15 +1318,15 @@ Public Class ClsDEPCustHistory
                 strSql += ", round(cast(H.MaxQTY*H.TotInv/13.0 as double),2) as MaxQty "
                 strSql += ", round(cast(H.AvgQTY*H.TotInv/13.0 as double),2) as AvgQty "
                 strSql += ", round(ifNull((case H.Unit when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0),2) as Price"
-                strSql += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0) as SSPrice"
-                strSql += ", ifNull(P.U1Retail,0) as Retail, I.RtlPak, ifNull((case I.U1SS when 'Y' then P.U1Price else 0 end),0) as U1Price "
+                strSql += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end),0.0) as SSPrice"
+                strSql += ", ifNull(P.U1Retail,0.0) as Retail, I.RtlPak, ifNull((case I.U1SS when 'Y' then P.U1Price else 0.0 end),0.0) as U1Price "
 
                 strSql += ", ifNull((Select sum(L1.qty) from orderlines L1 where L1.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L1.itemnum =I.itemnum and (L1.unit = 1 or (L1.unit =0 and I.StdSell=1)) ),0) as U1Qty "
-                strSql += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0 end),0) as U2Price "
+                strSql += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0.0 end),0.0) as U2Price "
                 strSql += ", ifNull((Select sum(L2.qty) from orderlines L2 where L2.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L2.itemnum =I.itemnum and (L2.unit = 2 or (L2.unit =0 and I.StdSell=2)) ),0) as U2Qty "
-                strSql += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0 end),0) as U3Price "
+                strSql += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0.0 end),0.0) as U3Price "
                 strSql += ", ifNull((Select sum(L3.qty) from orderlines L3 where L3.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L3.itemnum =I.itemnum and (L3.unit = 3 or (L3.unit =0 and I.StdSell=3)) ),0) as U3Qty "
-                strSql += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0 end),0) as U4Price "
+                strSql += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0.0 end),0.0) as U4Price "
                 strSql += ", ifNull((Select sum(L4.qty) from orderlines L4 where L4.orderid = " & ObjSettings.ObjSelOrder.IntOrderID.ToString & " and L4.itemnum =I.itemnum and (L4.unit = 4 or (L4.unit =0 and I.StdSell=4)) ),0) as U4Qty "
 
                 strSql += ", I.Whse,I.ItemNum,I.UM1,I.U1SS,I.QM1,I.UPC1,I.UM2,I.U2SS,I.QM2,I.UPC2,I.UM3,I.U3SS,I.QM3,I.UPC3,I.UM4"

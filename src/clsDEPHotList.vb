@@ -225,9 +225,9 @@ Public Class ClsDEPHotList
                 returnstring = "select ifNull(L.Qty,0) as Qty,ifNull(case L.Unit when 0 then I.StdSell else L.Unit end,I.StdSell) as Unit "
                 ' The price follows StdSell, not the order line's unit, so StdSell 2 gives
                 ' U2Price. A StdSell outside 1 to 4, or no price row for the customer, gives 0.
-                returnstring += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0) as SSPrice "
+                returnstring += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end),0.0) as SSPrice "
                 ' Retail is always the unit 1 retail, whatever unit is chosen.
-                returnstring += ", ifNull(P.U1Retail,0) as Retail "
+                returnstring += ", ifNull(P.U1Retail,0.0) as Retail "
                 returnstring += ",I.Whse,I.ItemNum,I.Item,I.UM1,I.U1SS,I.QM1,I.UPC1,I.UM2,I.U2SS,I.QM2,I.UPC2,I.UM3,I.U3SS,I.QM3,I.UPC3,I.UM4 "
                 returnstring += ",I.U4SS,I.QM4,I.UPC4,I.RtlPak,I.GuReturn,I.SubItem,I.Status,I.StdSell,I.SSUQOH,I.CatNum,I.SCNum,I.PCNum,I.brand "
                 returnstring += ",I.PHNum "

@@ -418,7 +418,7 @@ Partial Public Class ClsSQLDatabase
                 objCreate.CommandText = "CREATE TABLE ORDERLINES (OrderID INTEGER NOT NULL , LineNum INTEGER NOT NULL , ItemNum Varchar(15) NOT NULL, Filler Varchar(7), Qty Varchar(3) NOT NULL  DEFAULT '001', Sign Varchar(1) NOT NULL  DEFAULT '+', Unit Varchar(1), Zeros Varchar(2) NOT NULL  DEFAULT '00', Price Varchar(5) NOT NULL  DEFAULT '00000', Blank Varchar(1), Price2 Varchar(5) NOT NULL  DEFAULT '00000', CR Varchar(1), PRIMARY KEY (OrderID, LineNum))"
                 objCreate.ExecuteNonQuery()
 
-                objCreate.CommandText = "CREATE TABLE PRICE (CustNum VARCHAR(6) NOT NULL, ItemNum VARCHAR(6) NOT NULL , SSU NUMERIC default 0 not null, U1Price NUMERIC default 0.00 not null, U2Price NUMERIC default 0.00 not null, U3Price NUMERIC default 0.00 not null, U4Price NUMERIC default 0.00 not null, U1Retail NUMERIC default 0.00 not null, primary key (CustNum, ItemNum) )"
+                objCreate.CommandText = "CREATE TABLE PRICE (CustNum VARCHAR(6) NOT NULL, ItemNum VARCHAR(6) NOT NULL , SSU NUMERIC default 0 not null, U1Price REAL default 0.00 not null, U2Price REAL default 0.00 not null, U3Price REAL default 0.00 not null, U4Price REAL default 0.00 not null, U1Retail REAL default 0.00 not null, primary key (CustNum, ItemNum) )"
                 objCreate.ExecuteNonQuery()
 
                 objCreate.CommandText = "CREATE TABLE SCANS (UPC varchar(15) NOT NULL , ItemNum varchar(6) NOT NULL , Unit varchar(1) NOT NULL , EffDt varchar(8), Seqno varchar(3), Status varchar(1))"

@@ -277,15 +277,15 @@ Public Class ClsSQLItems
                 objconnection.Open()
                 ' create command object
                 Dim objcommand As SQLiteCommand = objconnection.CreateCommand()
-                strSQL = "Select I.Item, I.RtlPak, ifNull(P.U1Retail,0) as Retail"
-                strSQL += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0 end),0) as SSPrice"
-                strSQL += ", ifNull((case I.U1SS when 'Y' then P.U1Price else 0 end),0) as U1Price "
+                strSQL = "Select I.Item, I.RtlPak, ifNull(P.U1Retail,0.0) as Retail"
+                strSQL += ", ifNull((case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else 0.0 end),0.0) as SSPrice"
+                strSQL += ", ifNull((case I.U1SS when 'Y' then P.U1Price else 0.0 end),0.0) as U1Price "
                 strSQL += ", ifNull((Select sum(L1.qty) from orderlines L1 where L1.orderid = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L1.itemnum =I.itemnum and (L1.unit = 1 or (L1.unit = 0 and I.StdSell = 1)) ),0) as U1Qty "
-                strSQL += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0 end),0) as U2Price "
+                strSQL += ", ifNull((case I.U2SS when 'Y' then P.U2Price else 0.0 end),0.0) as U2Price "
                 strSQL += ", ifNull((Select sum(L2.qty) from orderlines L2 where L2.orderid = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L2.itemnum =I.itemnum and (L2.unit = 2 or (L2.unit = 0 and I.StdSell = 2)) ),0) as U2Qty "
-                strSQL += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0 end),0) as U3Price "
+                strSQL += ", ifNull((case I.U3SS when 'Y' then P.U3Price else 0.0 end),0.0) as U3Price "
                 strSQL += ", ifNull((Select sum(L3.qty) from orderlines L3 where L3.orderid = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L3.itemnum =I.itemnum and (L3.unit = 3 or (L3.unit = 0 and I.StdSell = 3)) ),0) as U3Qty "
-                strSQL += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0 end),0) as U4Price "
+                strSQL += ", ifNull((case I.U4SS when 'Y' then P.U4Price else 0.0 end),0.0) as U4Price "
                 strSQL += ", ifNull((Select sum(L4.qty) from orderlines L4 where L4.orderid = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L4.itemnum =I.itemnum and (L4.unit = 4 or (L4.unit = 0 and I.StdSell = 4)) ),0) as U4Qty "
                 strSQL += ", I.Whse,I.ItemNum,I.UM1,I.U1SS,I.QM1,I.UPC1,I.UM2,I.U2SS,I.QM2,I.UPC2,I.UM3,I.U3SS,I.QM3,I.UPC3,I.UM4"
                 strSQL += ", I.U4SS,I.QM4,I.UPC4,I.GuReturn,I.SubItem,I.Status,I.StdSell,I.SSUQOH,I.CatNum,I.SCNum,I.PCNum,I.brand"

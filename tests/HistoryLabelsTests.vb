@@ -34,9 +34,10 @@ Public Class HistoryLabelsTests
     End Function
 
     ''' <summary>
-    ''' A new order of customer 100001 with one line per item, saved as the editor saves it.
+    ''' A new order of customer 100001 with one line per item (mstrItems unless given), saved as the
+    ''' editor saves it.
     ''' </summary>
-    Private Shared Function NewOrder(pintType As Integer, Optional pintStatus As Integer = 0) As Integer
+    Private Shared Function NewOrder(pintType As Integer, Optional pintStatus As Integer = 0, Optional pstrItems() As String = Nothing) As Integer
         ObjSettings.ObjSelOrder = New ClsSQLOrder
         With ObjSettings.ObjSelOrder
             .StrCustNum = "100001"
@@ -47,7 +48,7 @@ Public Class HistoryLabelsTests
             .StrDefaultCR = "3"
             .DblTotal = 12.5
             Assert.True(.SaveOrder(), .StrError)
-            For Each lstrItem As String In mstrItems
+            For Each lstrItem As String In If(pstrItems, mstrItems)
                 Assert.True(.ObjLines.AddItem(lstrItem, 2, "0"))
             Next
             Return .IntOrderID
@@ -183,6 +184,20 @@ Public Class HistoryLabelsTests
         For Each lstrItem As String In mstrItems
             Assert.Single(Text.RegularExpressions.Regex.Matches(lstrText, "\b" & lstrItem & "\b"))
         Next
+    End Sub
+
+    ''' <summary>
+    ''' The labels of an order whose first line's price is whole (chips, 21.00 a case) keep the
+    ''' cents of the next line's price (candy, 4.86 a box).
+    ''' </summary>
+    <Fact>
+    Public Sub LabelPricesKeepTheirCentsAfterAWholeFirstPrice()
+        Dim frm = OpenMain()
+        frm.Close()
+        Dim lintOrderID = NewOrder(0, 0, {"200201", "200301"})
+        Dim objLabels As New ClsSELTAVOLabelVersions
+        Assert.True(objLabels.ImportSOLinesFromDB("100001", lintOrderID.ToString), objLabels.StrError)
+        Assert.Equal({21.0, 4.86}, objLabels.DtRetailData.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("U2Price"))))
     End Sub
 
     <Fact>
