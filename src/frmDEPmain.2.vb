@@ -250,9 +250,11 @@ Partial Public Class frmDEPmain
                     Case Keys.Enter, Keys.Space
                         If Not SelectOrder() Then Throw New Exception(mstrError)
                         ' Enter or Space toggles the same way as a click: a checked order is held,
-                        ' otherwise it is sent.
+                        ' otherwise it is sent, unless it has no lines.
                         If dgOrders.Rows(mintSelOrderRow).Cells(0).Value = "true" Then
                             HoldOrder()
+                        ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString = "0" Then
+                            MsgBox("Add items to order before sending")
                         Else
                             CompleteOrder()
                         End If

@@ -132,6 +132,21 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ' Slip: Enter or Space marked an order with no lines ready, which a click refuses.
+    <Fact>
+    Public Sub KeyboardToggleRefusesAnEmptyOrderAsAClickDoes()
+        UseExportSettings()
+        Dim b = NewOrder("100002", 0)
+        Using w = Watch()
+            Dim frm = OpenMain()
+            frm.dgOrders.CurrentCell = frm.dgOrders.Rows(RowOf(frm, b)).Cells(3)
+            Raise(frm.dgOrders, "OnKeyDown", New KeyEventArgs(Keys.Space))
+            Assert.Equal(0, Status(b))
+            Assert.Contains(w.Seen, Function(s) s.Contains("Add items to order before sending"))
+            frm.Close()
+        End Using
+    End Sub
+
     ' Slip: both radio handlers ran on one click (one unchecked, one checked).
     <Fact>
     Public Sub SelectAllAndClearAllEachDoOnlyTheirOwnJob()
