@@ -526,12 +526,13 @@ Partial Public Class FrmZALVERIAOrderEdit
     End Function
 
     ''' <summary>
-    ''' Unlike the order path, this adds no line and runs no search when the lookup fails. It only
-    ''' refocuses the entry box after a success.
+    ''' As on the order path, a found item goes in with Qty 1 for a quantity typed next to set.
+    ''' Unlike it, no search runs when the lookup fails.
     ''' </summary>
     Public Sub ValidateItemForCredit(ByVal pstr As String)
         Try
             If Me.GetItemDetailsForCredit Then
+                AddItemLineNew(Me.mobjItem2.StrItemNum.Trim, 1)
                 FocusOnEnteredDataBox(pstr)
             End If
 
@@ -647,6 +648,7 @@ Partial Public Class FrmZALVERIAOrderEdit
     Public Sub ValidateItemForOther(ByVal pstr As String)
         Try
             If GetItemDetailsForOther() Then
+                AddItemLineNew(mobjItem2.StrItemNum.Trim, 1)
                 FocusOnEnteredDataBox(pstr)
             End If
 

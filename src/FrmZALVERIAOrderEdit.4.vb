@@ -316,9 +316,10 @@ Partial Public Class FrmZALVERIAOrderEdit
             If ObjSettings.ObjSelOrder.ObjLines.FindItemQty(strItemUPC, strUnit) = False Then
                 ' With no line for this unit, the item must already sit on the order at unit 0.
                 ' That line is moved to the requested unit with the new quantity. Otherwise the
-                ' entry is rejected.
+                ' entry is rejected, and its quantity is not kept for a later add.
                 If ObjSettings.ObjSelOrder.ObjLines.FindItemQty(strItemUPC, 0) = False Then
                     PlayBeep()
+                    mintQty = 1
                     Throw New Exception("Enter the item before entering a quantity.")
                 Else
                     If ObjSettings.ObjSelOrder.ObjLines.UpdateUnitQty(strItemUPC, 0, strUnit, intQty) = False Then

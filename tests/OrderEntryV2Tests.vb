@@ -253,7 +253,6 @@ Public Class OrderEntryV2Tests
                               ed.BtnHeader.PerformClick()
                               Assert.Equal(1, ObjSettings.ObjSelOrder.IntType)
                               EnterData(ed, "200103")
-                              Raise(ed.CboItemUnit, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                               ClickCell(ed.DgLines, "200103", "CR")
                               Assert.Equal("E", Cell(ed.DgLines, "200103", "CR"))
                               ClickCell(ed.DgLines, "200103", "Extended")
@@ -280,6 +279,28 @@ Public Class OrderEntryV2Tests
                   Return False
               End Function)
         Assert.Equal("Can only override price on an order|False", strPriceMessage)
+        frm.Close()
+    End Sub
+
+    ' Slip: a credit's item was only looked up, and a quantity typed next was refused.
+    <Fact>
+    Public Sub CreditLineTakesTheItemThenItsQuantity()
+        Dim frm As frmDEPmain = OpenMain()
+        Edit(frm.btnNew, Sub(ed)
+                              Assert.True(ed.UpdateCustBox("100001"))
+                              ed.BtnHeader.PerformClick()
+                              EnterData(ed, "200103")
+                              EnterData(ed, "12")
+                              Assert.Equal("12", Cell(ed.DgLines, "200103", "Qty"))
+                          End Sub,
+              Function(f)
+                  Dim fh = TryCast(f, DiaZALVERIAOrderHeader)
+                  If fh Is Nothing Then Return False
+                  fh.cboOrderType.SelectedItem = "1-Credit"
+                  fh.cboDefReason.SelectedIndex = 0
+                  fh.btnSave.PerformClick()
+                  Return True
+              End Function)
         frm.Close()
     End Sub
 
@@ -454,7 +475,6 @@ Public Class OrderEntryV2Tests
                              Raise(ed.TxtCustNo, "OnValidated", EventArgs.Empty)
                              ed.BtnHeader.PerformClick()
                              EnterData(ed, "200103")
-                             Raise(ed.CboItemUnit, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                              ClickCell(ed.DgLines, "200103", "CR")
                              intCredit = ObjSettings.ObjSelOrder.IntOrderID
                              ed.BtnExit.PerformClick()
