@@ -295,9 +295,9 @@ Partial Public Class frmDEPOrderEdit
 
     Private Sub FocusOnQtyBox(ByVal pstr As String)
         Try
-            ' With quantity entry off there is nothing to type, so the quantity already in the box
-            ' is validated right away.
-            If chkQtyEntry.Checked Then
+            ' With quantity entry off, or the box disabled (a label batch's fixed 1), there is
+            ' nothing to type, so the quantity already in the box is validated right away.
+            If chkQtyEntry.Checked AndAlso txtQty.Enabled Then
                 txtQty.Focus()
                 txtQty.Text = ""
                 txtQty.Select(0, pstr.Length)

@@ -311,6 +311,26 @@ Public Class OrderEditTests
         frm.Close()
     End Sub
 
+    ' Slip: with Qty Entry checked, Enter on an item of a label batch blanked its fixed 1 and added no line.
+    <Fact>
+    Public Sub LabelBatchTakesAnItemWithQtyEntryChecked()
+        Dim frm = OpenMain(Sub()
+                               ObjSettings.BlnAllowLabels = True
+                               ObjSettings.BlnQtyEntry = True
+                           End Sub)
+        Drive(Of frmDEPOrderEdit)(AddressOf frm.btnNew.PerformClick,
+            Sub(ed)
+                Assert.True(ed.UpdateCustBox("100001"))
+                ed.cboOrderType.SelectedItem = "2-Labels"
+                ed.txtItemNo.Text = "200101"
+                Raise(ed.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.Equal("200101/2/1", Lines(ed.dgLines))
+                ed.btnExit.PerformClick()
+            End Sub)
+        ObjSettings.BlnQtyEntry = False
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub CustomerNumberOutsideTheListStartsTheOrder()
         Dim frm = OpenMain()
