@@ -263,7 +263,7 @@ Public Class FrmDEPOrderView
                 dgLines.Columns("Qty").Width = 40
                 dgLines.Columns("Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                 dgLines.Columns("Override").Visible = False
-                dgLines.Columns("Price").Width = 0
+                dgLines.Columns("Price").Width = dgLines.Columns("Price").MinimumWidth
                 dgLines.Columns("Price").Visible = False
                 dgLines.Columns("Extended").Width = 100
                 dgLines.Columns("Extended").Visible = True
@@ -294,6 +294,7 @@ Public Class FrmDEPOrderView
 
         Try
             Dim i As Integer
+            Dim sngTotal As Single = 0
 
             StrMessage("", 0)
             lblItemCnt.Text = CStr(dgLines.RowCount)
@@ -307,8 +308,14 @@ Public Class FrmDEPOrderView
                     ' gives CInt(2.5) = 2.
                     i = CInt(i + Val(dgLines.Rows(Row).Cells("Qty").Value))
                 End If
+                ' The total sums the lines' Extended as the order editor does; a line without a
+                ' price adds 0.
+                If Not IsDBNull(dgLines.Rows(Row).Cells("Extended").Value) Then
+                    sngTotal = sngTotal + Val(dgLines.Rows(Row).Cells("Extended").Value)
+                End If
             Next
             lblPieceCnt.Text = i.ToString
+            lblTotalOrder.Text = sngTotal.ToString("N2")
 
             Return True
         Catch ex As Exception

@@ -104,6 +104,32 @@ Public Class HistoryLabelsTests
         Assert.Equal(lintOrderID & "/Pre-book/122524/3", lstrViewed)
     End Sub
 
+    ' Slip: the order view showed "Total Order: 0"; nothing set its total.
+    <Fact>
+    Public Sub OrderViewShowsTheTotalOfItsLines()
+        Dim frm = OpenMain()
+        Dim lintOrderID = NewOrder(0, 1)
+        Assert.True(New ClsSQLOrders().MoveToHistory(lintOrderID))
+        Dim lstrTotal As String = ""
+        Using w As New DialogWatcher(
+            Function(f)
+                Dim h = TryCast(f, FrmDEPHistory)
+                If h IsNot Nothing AndAlso lstrTotal = "" Then
+                    lstrTotal = "not viewed"
+                    h.dgOrders.CurrentCell = (From r As DataGridViewRow In h.dgOrders.Rows Where CStr(r.Cells("OrderID").Value) = CStr(lintOrderID)).First().Cells("OrderID")
+                    h.BeginInvoke(New Action(Sub() h.btnView.PerformClick()))
+                ElseIf TypeOf f Is FrmDEPOrderView Then
+                    lstrTotal = CType(f, FrmDEPOrderView).lblTotalOrder.Text
+                End If
+                Return h IsNot Nothing AndAlso lstrTotal = "not viewed"
+            End Function)
+            frm.ViewHistoryToolStripMenuItem.PerformClick()
+        End Using
+        frm.Close()
+        ' 2 x (9.60 + 9.60 + 21.00)
+        Assert.Equal("80.40", lstrTotal)
+    End Sub
+
     <Fact>
     Public Sub TemplateCopiedBackBecomesACurrentOrderWithTheSameLines()
         Dim frm = OpenMain()
