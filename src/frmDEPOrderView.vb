@@ -239,6 +239,9 @@ Public Class FrmDEPOrderView
     ''' </summary>
     Private Sub RefreshGrid()
         Try
+            ' The grid's tab is not shown yet: its window is made before binding, or Mono binds it
+            ' again when the tab opens and the column set-up below is lost.
+            Dim hWnd As IntPtr = dgLines.Handle
             dgLines.DataSource = ObjSettings.ObjSelOrder.ObjLines.Dt
             dgLines.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
 

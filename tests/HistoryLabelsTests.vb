@@ -119,15 +119,17 @@ Public Class HistoryLabelsTests
                     h.dgOrders.CurrentCell = (From r As DataGridViewRow In h.dgOrders.Rows Where CStr(r.Cells("OrderID").Value) = CStr(lintOrderID)).First().Cells("OrderID")
                     h.BeginInvoke(New Action(Sub() h.btnView.PerformClick()))
                 ElseIf TypeOf f Is FrmDEPOrderView Then
-                    lstrTotal = CType(f, FrmDEPOrderView).lblTotalOrder.Text
+                    Dim v = CType(f, FrmDEPOrderView)
+                    v.ssTabs.SelectedIndex = 1
+                    lstrTotal = v.lblTotalOrder.Text & "/" & v.dgLines.Columns("OrderID").Visible
                 End If
                 Return h IsNot Nothing AndAlso lstrTotal = "not viewed"
             End Function)
             frm.ViewHistoryToolStripMenuItem.PerformClick()
         End Using
         frm.Close()
-        ' 2 x (9.60 + 9.60 + 21.00)
-        Assert.Equal("80.40", lstrTotal)
+        ' 2 x (9.60 + 9.60 + 21.00); the Item Lines tab, once opened, keeps its internal columns hidden.
+        Assert.Equal("80.40/False", lstrTotal)
     End Sub
 
     <Fact>
