@@ -239,6 +239,9 @@ Public Class FrmDEPOrderView
     ''' </summary>
     Private Sub RefreshGrid()
         Try
+            ' The grid's tab is not shown yet: its window is made before binding, or Mono binds it
+            ' again when the tab opens and the column set-up below is lost.
+            Dim hWnd As IntPtr = dgLines.Handle
             dgLines.DataSource = ObjSettings.ObjSelOrder.ObjLines.Dt
             dgLines.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
 
@@ -263,7 +266,7 @@ Public Class FrmDEPOrderView
                 dgLines.Columns("Qty").Width = 40
                 dgLines.Columns("Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                 dgLines.Columns("Override").Visible = False
-                dgLines.Columns("Price").Width = 0
+                dgLines.Columns("Price").Width = dgLines.Columns("Price").MinimumWidth
                 dgLines.Columns("Price").Visible = False
                 dgLines.Columns("Extended").Width = 100
                 dgLines.Columns("Extended").Visible = True
@@ -294,6 +297,7 @@ Public Class FrmDEPOrderView
 
         Try
             Dim i As Integer
+            Dim sngTotal As Single = 0
 
             StrMessage("", 0)
             lblItemCnt.Text = CStr(dgLines.RowCount)
@@ -307,8 +311,14 @@ Public Class FrmDEPOrderView
                     ' gives CInt(2.5) = 2.
                     i = CInt(i + Val(dgLines.Rows(Row).Cells("Qty").Value))
                 End If
+                ' The total sums the lines' Extended as the order editor does; a line without a
+                ' price adds 0.
+                If Not IsDBNull(dgLines.Rows(Row).Cells("Extended").Value) Then
+                    sngTotal = sngTotal + Val(dgLines.Rows(Row).Cells("Extended").Value)
+                End If
             Next
             lblPieceCnt.Text = i.ToString
+            lblTotalOrder.Text = sngTotal.ToString("N2")
 
             Return True
         Catch ex As Exception
