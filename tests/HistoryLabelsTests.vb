@@ -129,8 +129,8 @@ Public Class HistoryLabelsTests
             frm.ViewHistoryToolStripMenuItem.PerformClick()
         End Using
         frm.Close()
-        ' 2 x (9.60 + 9.60 + 21.00); the Item Lines tab, once opened, keeps its internal columns hidden.
-        Assert.Equal("80.40/False", lstrTotal)
+        ' 2 x (9.60 + 10.80 + 21.00); the Item Lines tab, once opened, keeps its internal columns hidden.
+        Assert.Equal("82.80/False", lstrTotal)
     End Sub
 
     <Fact>

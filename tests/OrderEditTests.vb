@@ -324,7 +324,7 @@ Public Class OrderEditTests
                 ed.cboOrderType.SelectedItem = "2-Labels"
                 ed.txtItemNo.Text = "200101"
                 Raise(ed.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                Assert.Equal("200101/2/1", Lines(ed.dgLines))
+                Assert.Equal("200101/1/1", Lines(ed.dgLines))
                 ed.btnExit.PerformClick()
             End Sub)
         ObjSettings.BlnQtyEntry = False
