@@ -261,7 +261,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             DiaItemSearch.Close()
             DiaItemSearch = Nothing
 
-            TxtEnteredData.Select(0, TxtEnteredData.Text.Length - 1)
+            TxtEnteredData.Select(0, Math.Max(0, TxtEnteredData.Text.Length - 1))
             TxtEnteredData.Focus()
 
         Catch ex As Exception
@@ -415,7 +415,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             DiaZALVERIA10KeyLg.Close()
             DiaZALVERIA10KeyLg = Nothing
 
-            TxtEnteredData.Select(0, Me.TxtEnteredData.Text.Length - 1)
+            TxtEnteredData.Select(0, Math.Max(0, Me.TxtEnteredData.Text.Length - 1))
             TxtEnteredData.Focus()
 
         Catch ex As Exception

@@ -204,6 +204,7 @@ Public Class OrderEntryV2Tests
                                          Assert.True(ed.UpdateCustBox("100001"))
                                          EnterData(ed, "CRUNCHY")
                                          Assert.Equal("2", Cell(ed.DgLines, "200202", "Qty"))
+                                         Assert.True(ed.TxtEnteredData.Focused)
                                      End Sub,
                          Function(f)
                              Dim fs = TryCast(f, FrmDEPItemSearch2)
@@ -366,9 +367,11 @@ Public Class OrderEntryV2Tests
                               Assert.Equal("RIVERSIDE DELI", ed.lblCustomer.Text.Trim)
                               Assert.True(ed.grpItemEntry.Enabled)
                               Assert.Equal("100004", ObjSettings.ObjSelOrder.StrCustNum)
+                              Assert.DoesNotContain("SelectionLength", ed.LblMessage.Text)
                               strKeys = "200102"
                               ed.Btn10Key.PerformClick()
                               Assert.Equal("1", Cell(ed.DgLines, "200102", "Qty"))
+                              Assert.DoesNotContain("SelectionLength", ed.LblMessage.Text)
                           End Sub,
               Function(f)
                   Dim fk = TryCast(f, DiaZALVERIA10KeyLg)
