@@ -26,7 +26,7 @@ Public Class ClsDEPItemSearch
             mstrFilterBy = pstrFilterBy
             mstrSortBy = pstrSortBy
             mblnSortDesc = pblnSortDesc
-            LoadDataTable()
+            If LoadDataTable() = False Then Throw New Exception(mstrError)
             Return mdtHistory
         End Get
     End Property
