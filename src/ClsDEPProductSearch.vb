@@ -194,11 +194,10 @@ Public Class ClsDEPProductSearch
 
             'Then FilterBy3, which is set by the special products checkbox in frmProductSearch
             If mstrFilterBy3.Trim.Length > 0 Then
-                ' This raw fragment is appended only when the first or second filter produced a
-                ' condition; used on its own, it is dropped.
-                If strFilterString.Trim.Length > 0 Then
-                    strFilterString += " AND " & mstrFilterBy3
-                End If
+                ' This raw fragment is joined with AND when the first or second filter produced a
+                ' condition; otherwise it is used on its own.
+                If strFilterString.Trim.Length > 0 Then strFilterString += " AND "
+                strFilterString += mstrFilterBy3
             End If
 
             'Then SortBy
