@@ -306,6 +306,7 @@ Public Class ClsDEPSelItems
                 ldr.Delete()
             Catch
             End Try
+            mdtItems.AcceptChanges()
 
 
             Return True
@@ -538,7 +539,7 @@ Public Class ClsDEPSelItems
                     Throw New Exception("not found")
                 End If
 
-            Else
+            End If
 
                 ' Adds to the quantity already on the line rather than replacing it. Example: 2 on
                 ' the line plus 3 gives 5.
@@ -556,7 +557,6 @@ Public Class ClsDEPSelItems
                 End If
                 ' Stored as text with two decimals, formatted for the current culture.
                 ldr(EnumDTColumns.inteColExtended) = sngExtended.ToString("N2")
-            End If
 
             ' Commits the row changes so later reads see plain unchanged rows.
             mdtItems.AcceptChanges()
@@ -779,7 +779,11 @@ Public Class ClsDEPSelItems
                 ldr.Item(EnumDTColumns.inteColUM) = GetUM(rgColumns(1), Val(rgColumns(2)))
                 ldr.Item(EnumDTColumns.inteColPrice) = Val(pstrPrice)
                 ldr.Item(EnumDTColumns.inteColUP) = GetRegularPrice(mstrCustNum.Trim & "," & rgColumns(1).Trim, rgColumns(2))
-                ldr.Item(EnumDTColumns.inteColExtended) = GetExtendedPrice(pstrQty, ldr.Item(EnumDTColumns.inteColUP))
+                If Val(pstrPrice) > 0 Then
+                    ldr.Item(EnumDTColumns.inteColExtended) = GetExtendedPrice(pstrQty, pstrPrice)
+                Else
+                    ldr.Item(EnumDTColumns.inteColExtended) = GetExtendedPrice(pstrQty, ldr.Item(EnumDTColumns.inteColUP))
+                End If
                 ldr.Item(EnumDTColumns.inteColCR) = pstrCR
 
                 ldr.Item(EnumDTColumns.inteColItemDesc) = strItemDescription
@@ -827,14 +831,19 @@ Public Class ClsDEPSelItems
         End Get
     End Property
     ''' <summary>
-    ''' Recomputed on every read of SngTotalOrder by summing Extended through Val. A missing table
+    ''' Recomputed on every read of SngTotalOrder by summing Extended, read in the current culture. A missing table
     ''' gives 0.
     ''' </summary>
     Private Function CalculateTotalOrder() As Single
         Try
             msngTotalOrder = 0.0
             For iLoop As Integer = 0 To mdtItems.Rows.Count - 1
-                msngTotalOrder += Val(mdtItems.Rows(iLoop).Item(EnumDTColumns.inteColExtended).ToString)
+                Dim lsngExtended As Single = 0
+                If Single.TryParse(mdtItems.Rows(iLoop).Item(EnumDTColumns.inteColExtended).ToString, Globalization.NumberStyles.Number, Globalization.CultureInfo.CurrentCulture, lsngExtended) Then
+                    msngTotalOrder += lsngExtended
+                Else
+                    msngTotalOrder += Val(mdtItems.Rows(iLoop).Item(EnumDTColumns.inteColExtended).ToString)
+                End If
             Next
 
             Return msngTotalOrder
@@ -846,6 +855,7 @@ Public Class ClsDEPSelItems
     Private Function InternalLoadItems() As Boolean
         Try
             For lintColNum As Integer = 0 To EnumDTColumns.inteColCount - 1
+                If mdtItems.Columns.Contains(mstrDTColumn(lintColNum)) Then Continue For
                 If lintColNum = EnumDTColumns.inteColLine Then
                     ' Line is the only Int32 column, so line numbers add as numbers. All other
                     ' columns hold strings.
@@ -879,6 +889,7 @@ Public Class ClsDEPSelItems
         msngTotalOrder = 0.0
         Try
             For lintColNum As Integer = 0 To EnumDTColumns.inteColCount - 1
+                If mdtItems.Columns.Contains(mstrDTColumn(lintColNum)) Then Continue For
                 If lintColNum = EnumDTColumns.inteColLine Then
                     mdtItems.Columns.Add(mstrDTColumn(lintColNum), Type.GetType("System.Int32"))
                 Else
@@ -909,7 +920,7 @@ Public Class ClsDEPSelItems
                 ldr(EnumDTColumns.inteColUnit) = Val(pobj.Item(inteCount).mstrUnit)
                 ldr(EnumDTColumns.inteColQty) = Val(pobj.Item(inteCount).mstrQty)
                 ldr(EnumDTColumns.inteColUM) = GetUM(lstrItemNo, Val(pobj.Item(inteCount).mstrUnit))
-                ldr(EnumDTColumns.inteColPrice) = pobj.Item(inteCount).msngPrice.ToString("N2")
+                ldr(EnumDTColumns.inteColPrice) = pobj.Item(inteCount).msngPrice.ToString("F2", Globalization.CultureInfo.InvariantCulture)
 
                 ldr(EnumDTColumns.inteColUP) = GetRegularPrice(StrCustNum & "," & pobj.Item(inteCount).mstrItemNo, pobj.Item(inteCount).mstrUnit)
 
