@@ -555,6 +555,9 @@ Partial Public Class ClsDEPSettings
                 End If
 
             Catch ex As Exception
+                mstrProcedure = "PerformPathFileValidation: " & ex.Message
+                pstrError = mstrProcedure
+                Return False
             End Try
 
             If Not System.IO.File.Exists(pstrPathFilename) Then
