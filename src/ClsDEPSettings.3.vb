@@ -351,9 +351,10 @@ Partial Public Class ClsDEPSettings
             strRec &= "Device Code: " & StrDeviceCode & vbCrLf
             ' Date text follows the current culture. The time parts are not zero-padded, so
             ' 9:05:03.007 is written as 9:5:3.7.
-            strRec &= "Setup Date:  " & Today.Date & vbCrLf
-            strRec &= "Setup Time:  " & Now.Hour & ":" & Now.Minute & ":" _
-                   & Now.Second & "." & Now.Millisecond & vbCrLf
+            Dim dtNow As DateTime = Now
+            strRec &= "Setup Date:  " & dtNow.Date & vbCrLf
+            strRec &= "Setup Time:  " & dtNow.Hour & ":" & dtNow.Minute & ":" _
+                   & dtNow.Second & "." & dtNow.Millisecond & vbCrLf
             strRec &= "Path:        " & Application.LocalUserAppDataPath & vbCrLf
             strRec &= vbCrLf
 
