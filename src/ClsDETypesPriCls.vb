@@ -139,16 +139,20 @@ Public Class ClsDEBatches
 
     Private Function InternalLoad(pstrFilename As String) As Boolean
         Try
-            For lp As Integer = 0 To 3
-                mdt.Columns.Add(strBDTColumn(lp))
-            Next
+            If mdt.Columns.Count = 0 Then
+                For lp As Integer = 0 To 3
+                    mdt.Columns.Add(strBDTColumn(lp))
+                Next
+            End If
         Catch ex As Exception
             mstrError = "Error: InternalLoad - problem with columns. " & ex.Message
             Return False
         End Try
 
         Try
-            InternalLoadFromFile(pstrFilename)
+            If Not InternalLoadFromFile(pstrFilename) Then
+                Return False
+            End If
         Catch ex As Exception
             mstrError = "Error: InternalLoad - problem with Item.DAT file. " & ex.Message
             Return False
