@@ -492,7 +492,7 @@ Public Class ClsSELTAVOLabelVersions
             If pstrSO.Trim.Length > 0 Then
                 lstrSQL = GetSQLforRSLOrderSO(pstrSO)
             Else
-                lstrWhere = " WHERE I.ITEMNUM in (SELECT Distinct ItemNum FROM OrderLines where OrderID = " & pstrSO & ") "
+                lstrWhere = " WHERE I.ITEMNUM in (SELECT Distinct ItemNum FROM OrderLines where OrderID in (SELECT OrderID FROM Orders WHERE CustNum = @CustNum)) "
                 lstrSQL = GetSQLforRSLOrder(pstrCustNum, lstrWhere)
             End If
             Using sqlconn As New SQLite.SQLiteConnection(ObjSettings.ObjDatabase.StrConn) ' creating a new instance for connection to SQLite
@@ -542,7 +542,7 @@ Public Class ClsSELTAVOLabelVersions
 
 
             lstrSelect &= ", IFNull(P.U1Price,0.0) as U1Price, IFNull(P.U2Price,0.0) as U2Price, IFNull(P.U3Price,0.0) as U3Price, IFNull(P.U4Price,0.0) as U4Price  "
-            lstrSelect &= ", C.ClsName as Class "
+            lstrSelect &= ", IFNull(C.ClsName,'') as Class "
 
             lstrFrom = " FROM ITEMS I "
             lstrFrom &= " left join price P on (P.CustNum = @CustNum and P.ItemNum= I.ItemNum) "
