@@ -95,7 +95,7 @@ Partial Public Class ClsSQLDatabase
 	''' <returns></returns>
 	Private Function InternalLoadCustsFromFile(pstrPathFile As String) As Boolean
 
-		Dim objFile As System.IO.StreamReader
+		Dim objFile As System.IO.StreamReader = Nothing
 		Dim strSQL As String
 		Dim objCmd As SQLiteCommand
 		Dim objTrans As SQLiteTransaction
@@ -118,7 +118,7 @@ Partial Public Class ClsSQLDatabase
 					InternalLoadCustsFromFile = True
 					Exit Function
 				Else
-					pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+					pstrPathFile = System.IO.Path.ChangeExtension(pstrPathFile, ".DAT")
 				End If
 			End If
 			objFile = System.IO.File.OpenText(pstrPathFile)
@@ -234,6 +234,7 @@ ProblemCustomer:
 
 						Catch ex As Exception
 							mstrError = ex.Message
+							Throw
 						End Try
 					End Using
 
@@ -257,6 +258,7 @@ ProblemCustomer:
 		Catch ex As Exception
 			mstrError = ex.Message
 			InternalLoadCustsFromFile = False
+			If objFile IsNot Nothing Then objFile.Dispose()
 			AddToLog("*** " & mstrError)
 		End Try
 
@@ -310,7 +312,7 @@ ProblemCustomer:
 				Using reader As JsonTextReader = New JsonTextReader(New System.IO.StringReader(result.ToString))
 					Do
 						Try
-							strItemValue = reader.Value.ToString
+							strItemValue = If(TypeOf reader.Value Is Double, CDbl(reader.Value).ToString(CultureInfo.InvariantCulture), reader.Value.ToString)
 
 							If reader.TokenType = JsonToken.PropertyName Then
 								strItemName = reader.Value.ToString
@@ -619,12 +621,13 @@ ProblemCustomer:
 	''' </summary>
 	''' <returns></returns>
 	Private Function InternalLoadPricesFromFile(pstrPathFile As String) As Boolean
+		Dim objFile As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
 
 
 		Try
 
 			'bulid a text parser to parse the info
-			Dim objFile As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
+			objFile = New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
 			Dim ArrayStr() As String
 			Dim objCmd As SQLiteCommand
 			Dim objTrans As SQLiteTransaction
@@ -722,9 +725,13 @@ ProblemCustomer:
 									If mintProblemPriceLines > 20 Then Throw New Exception("too many errors")
 								End Try
 
+							Catch ex As FileIO.MalformedLineException
+								mintProblemPriceLines += 1
+								mstrProblemPriceLines += "*** line " & ex.LineNumber & " " & vbNewLine
+								If mintProblemPriceLines > 20 Then Throw New Exception("too many errors")
 							Catch ex As Exception
 								mstrError = ex.Message
-								Exit While	' no more lines?
+								Throw
 							End Try
 
 						End While
@@ -748,6 +755,7 @@ ProblemCustomer:
 		Catch ex As Exception
 			mstrError = ex.Message
 			InternalLoadPricesFromFile = False
+			If objFile IsNot Nothing Then objFile.Dispose()
 			AddToLog("*** " & mstrError)
 		End Try
 
