@@ -471,7 +471,7 @@ Partial Public Class ClsSQLDatabase
         Dim strFields() As String
         Try
 
-            Dim objFile As New FileIO.TextFieldParser(pstrPathFile)
+            Using objFile As New FileIO.TextFieldParser(pstrPathFile)
 
 
             Dim strSQL As String
@@ -562,6 +562,7 @@ Partial Public Class ClsSQLDatabase
                 tsSQL2.Dispose()
 
                 objFile.Dispose()
+            End Using
             End Using
 
             Return True
