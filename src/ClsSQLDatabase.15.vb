@@ -159,7 +159,7 @@ Partial Public Class ClsSQLDatabase
 
                 Dim cmd As SQLiteCommand = conn.CreateCommand()
                 strSQL = "DELETE FROM FILES Where Filename = @Filename "
-                ' A failed DELETE is only logged. The method still returns True.
+                ' A failed DELETE is logged and the method returns False.
                 Try
                     cmd.CommandText = strSQL
                     cmd.Parameters.AddWithValue("@Filename", pstrFilename)
@@ -167,6 +167,8 @@ Partial Public Class ClsSQLDatabase
                 Catch ex As Exception
                     mstrError = ex.Message
                     AddToLog("*** " & mstrError)
+                    cmd.Dispose()
+                    Return False
                 End Try
                 cmd.Dispose()
             End Using
