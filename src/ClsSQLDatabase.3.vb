@@ -1,4 +1,5 @@
 Imports System.Data.SQLite
+Imports System.Globalization
 Partial Public Class ClsSQLDatabase
 
     ''' <summary>
@@ -26,20 +27,20 @@ Partial Public Class ClsSQLDatabase
                                 ' with :N or :D, so both bindings survive the Replace calls.
                                 cmd.Parameters.AddWithValue(":N", pobj.StrName.ToString.Trim)
                                 cmd.Parameters.AddWithValue(":D", pobj.StrDescription.ToString.Trim)
-                                ' Numbers are written into the SQL text through the implicit
-                                ' Single to String conversion rather than bound as parameters.
-                                strInsertSQL = strInsertSQL.Replace(":PH", (pobj.SngPgHeight))
-                                strInsertSQL = strInsertSQL.Replace(":PW", (pobj.SngPgWidth))
-                                strInsertSQL = strInsertSQL.Replace(":PT", (pobj.SngMarTop))
-                                strInsertSQL = strInsertSQL.Replace(":PB", (pobj.SngMarBottom))
-                                strInsertSQL = strInsertSQL.Replace(":PL", (pobj.SngMarLeft))
-                                strInsertSQL = strInsertSQL.Replace(":PR", (pobj.SngMarRight))
+                                ' Numbers are written into the SQL text with invariant-culture
+                                ' formatting rather than bound as parameters.
+                                strInsertSQL = strInsertSQL.Replace(":PH", pobj.SngPgHeight.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":PW", pobj.SngPgWidth.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":PT", pobj.SngMarTop.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":PB", pobj.SngMarBottom.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":PL", pobj.SngMarLeft.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":PR", pobj.SngMarRight.ToString(CultureInfo.InvariantCulture))
                                 strInsertSQL = strInsertSQL.Replace(":ROWS", (pobj.IntRows))
                                 strInsertSQL = strInsertSQL.Replace(":COLS", (pobj.IntCols))
-                                strInsertSQL = strInsertSQL.Replace(":LW", (pobj.SngLabWidth))
-                                strInsertSQL = strInsertSQL.Replace(":LH", (pobj.SngLabHeight))
-                                strInsertSQL = strInsertSQL.Replace(":CS", (pobj.SngColSpace))
-                                strInsertSQL = strInsertSQL.Replace(":RS", (pobj.SngRowSpace))
+                                strInsertSQL = strInsertSQL.Replace(":LW", pobj.SngLabWidth.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":LH", pobj.SngLabHeight.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":CS", pobj.SngColSpace.ToString(CultureInfo.InvariantCulture))
+                                strInsertSQL = strInsertSQL.Replace(":RS", pobj.SngRowSpace.ToString(CultureInfo.InvariantCulture))
                                 cmd.CommandText = strInsertSQL
                                 cmd.ExecuteNonQuery()
                                 ' The parameters are cleared so the following SELECT runs on this
@@ -256,6 +257,7 @@ Partial Public Class ClsSQLDatabase
                                 ' After the rollback, the message is kept in mstrError only. It is
                                 ' not passed to AddToLog.
                                 trans.Rollback()
+                                Return False
                             End Try
                         End Using
                     End Using
@@ -419,6 +421,7 @@ Partial Public Class ClsSQLDatabase
                                 ' After the rollback, the message is kept in mstrError only. It is
                                 ' not passed to AddToLog.
                                 trans.Rollback()
+                                Return False
                             End Try
                         End Using
                     End Using
