@@ -206,6 +206,8 @@ Partial Public Class ClsSQLDatabase
                         mstrError = ex.Message
                         'rollback the transaction
                         myTrans.Rollback()
+                        cmd.Dispose()
+                        Return False
                     End Try
                 End Using
                 '******
@@ -397,6 +399,8 @@ Partial Public Class ClsSQLDatabase
                         mstrError = ex.Message
                         'rollback the transaction
                         myTrans.Rollback()
+                        cmd.Dispose()
+                        Return False
                     End Try
                 End Using
                 '******
@@ -565,6 +569,8 @@ Partial Public Class ClsSQLDatabase
                         mstrError = ex.Message
                         'rollback the transaction
                         myTrans.Rollback()
+                        cmd.Dispose()
+                        Return False
                     End Try
                 End Using
                 '******
