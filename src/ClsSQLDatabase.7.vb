@@ -1,4 +1,5 @@
 Imports System.Data.SQLite
+Imports System.Globalization
 
 Partial Public Class ClsSQLDatabase
 
@@ -187,10 +188,11 @@ Partial Public Class ClsSQLDatabase
                         ts.Commit()
 
                     Catch e As Exception
-                        ' This catch records the message and rolls back without rethrowing, so the
-                        ' outer catch and AddToLog never see this error.
+                        ' This catch records the message, rolls back and rethrows, so the outer
+                        ' catch logs this error and returns False.
                         mstrError = e.Message
                         ts.Rollback()
+                        Throw
                     End Try
                 End Using
 
@@ -202,8 +204,8 @@ Partial Public Class ClsSQLDatabase
 
             Return True
         Catch e As Exception
-            ' Reached for errors outside the transaction block, such as a failure to open the
-            ' connection. Only these are logged and return False.
+            ' Reached for any error, such as a failure to open the connection or an error
+            ' rethrown after a rollback. These are logged and return False.
             mstrError = e.Message
             AddToLog(" *** : AddRSLVersion9 " & mstrError)
             Return False
@@ -382,6 +384,7 @@ Partial Public Class ClsSQLDatabase
                     Catch e As Exception
                         mstrError = e.Message
                         ts.Rollback()
+                        Throw
                     End Try
                 End Using
 
@@ -514,7 +517,7 @@ Partial Public Class ClsSQLDatabase
                         ' The width runs from X 105 to the label's right edge, so the
                         ' right-aligned digits end flush with it. A label 190 wide gives 190 - 105
                         ' = 85. A label narrower than 105 gives a negative width.
-                        strEachSQL = strEachSQL.Replace(":W", pintLabWidthPixels - 105)
+                        strEachSQL = strEachSQL.Replace(":W", (pintLabWidthPixels - 105).ToString(CultureInfo.InvariantCulture))
                         strEachSQL = strEachSQL.Replace(":H", "9")
                         strEachSQL = strEachSQL.Replace(":A", "R")
 
@@ -532,7 +535,7 @@ Partial Public Class ClsSQLDatabase
                         strEachSQL = strEachSQL.Replace(":Y", "50")
                         ' The same right-edge rule applies from X 5: a label 190 wide gives 190 -
                         ' 5 = 185.
-                        strEachSQL = strEachSQL.Replace(":W", pintLabWidthPixels - 5)
+                        strEachSQL = strEachSQL.Replace(":W", (pintLabWidthPixels - 5).ToString(CultureInfo.InvariantCulture))
                         strEachSQL = strEachSQL.Replace(":H", "9")
                         strEachSQL = strEachSQL.Replace(":A", "L")
 
@@ -544,6 +547,7 @@ Partial Public Class ClsSQLDatabase
                     Catch e As Exception
                         mstrError = e.Message
                         ts.Rollback()
+                        Throw
                     End Try
                 End Using
 
