@@ -197,6 +197,7 @@ Partial Public Class ClsSQLDatabase
                         ' The message is kept in mstrError but is not logged here.
                         mstrError = Ex.Message
                         lTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 ' lCMD was not created in a Using block, so it is disposed here before the
@@ -379,6 +380,7 @@ Partial Public Class ClsSQLDatabase
                     Catch Ex As Exception
                         mstrError = Ex.Message
                         lTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 lTran.Dispose()
@@ -555,6 +557,7 @@ Partial Public Class ClsSQLDatabase
                     Catch Ex As Exception
                         mstrError = Ex.Message
                         lTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 lTran.Dispose()
