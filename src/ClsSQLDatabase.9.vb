@@ -215,6 +215,7 @@ Partial Public Class ClsSQLDatabase
                             Catch ex As Exception
                                 mstrError = ex.Message
                                 objTrans.Rollback()
+                                Return False
                             End Try
                         End With
                     End Using
@@ -376,6 +377,7 @@ Partial Public Class ClsSQLDatabase
                             Catch ex As Exception
                                 mstrError = ex.Message
                                 objTrans.Rollback()
+                                Return False
                             End Try
                         End With
                     End Using
@@ -597,7 +599,7 @@ Partial Public Class ClsSQLDatabase
                 If InternalLoadClassesFromJsonFile(pstrPathFile) Then
                     Return True
                 Else
-                    pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                    pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
                 End If
             End If
 
@@ -605,10 +607,10 @@ Partial Public Class ClsSQLDatabase
 
             ' Every loader runs in turn on the same path.
             blnResult = InternalLoadCatsFromFile(pstrPathFile)
-            blnResult = InternalLoadSCsFromFile(pstrPathFile)
-            blnResult = InternalLoadPCsFromFile(pstrPathFile)
-            blnResult = InternalLoadBRsFromFile(pstrPathFile)
-            blnResult = InternalLoadPHsFromFile(pstrPathFile)
+            blnResult = InternalLoadSCsFromFile(pstrPathFile) And blnResult
+            blnResult = InternalLoadPCsFromFile(pstrPathFile) And blnResult
+            blnResult = InternalLoadBRsFromFile(pstrPathFile) And blnResult
+            blnResult = InternalLoadPHsFromFile(pstrPathFile) And blnResult
 
             ' Indexes are built only when blnResult is True once the loaders have run.
             If blnResult Then
