@@ -30,6 +30,7 @@ Public Class ClsZALVERIAOrders
                     AddToLog(" Orders Loaded: " & pdt.Rows.Count)
 
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 command.Dispose()
@@ -81,6 +82,7 @@ join items I on I.ItemNum = L.ItemNum
                     AddToLog(" Orders Loaded: " & pdt.Rows.Count)
 
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 command.Dispose()
