@@ -288,52 +288,52 @@ Public Class DiaZALVERIAQty
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn7.KeyPress
-        ' The key is added to the buffer before ProcessKeyPress checks it.
-        strData &= e.KeyChar
+        ' Only a digit key is added to the buffer before ProcessKeyPress checks it; Backspace removes one.
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn8.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn9.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn4.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn5_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn5.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn6.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn7_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn1.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn8_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn2.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn9_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn3.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn0_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn0.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnEnter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles BtnEnter.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnBack_KeyPress(sender As Object, e As KeyPressEventArgs) Handles BtnBack.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
@@ -716,10 +716,10 @@ Public Class DiaZALVERIAQty
                     End Select
                 Case 1
 
-                    ' On order type 1, a unit below the standard sell unit shows its own name even
-                    ' when not flagged "Y". These are the units PopulateUnitCBO lists for that
-                    ' type.
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    ' On order types 1 and 5, a unit below the standard sell unit shows its own name even
+                    ' when not flagged "Y". These are the units PopulateUnitCBO lists for those
+                    ' types.
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM1
                     ElseIf mobjItem.StrU1SS = "Y" Then
                         Return mobjItem.StrUM1
@@ -728,7 +728,7 @@ Public Class DiaZALVERIAQty
                     End If
 
                 Case 2
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM2
                     ElseIf mobjItem.StrU2SS = "Y" Then
                         Return mobjItem.StrUM2
@@ -736,7 +736,7 @@ Public Class DiaZALVERIAQty
                         Return "SSU"
                     End If
                 Case 3
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM3
                     ElseIf mobjItem.StrU3SS = "Y" Then
                         Return mobjItem.StrUM3
@@ -744,7 +744,7 @@ Public Class DiaZALVERIAQty
                         Return "SSU"
                     End If
                 Case 4
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM4
                     ElseIf mobjItem.StrU4SS = "Y" Then
                         Return mobjItem.StrUM4
