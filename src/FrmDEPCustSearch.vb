@@ -64,9 +64,9 @@ Public Class FrmDEPCustSearch
             ' appears. ShowDialog blocks until the dialog closes.
             If Not LoadCustomers() Then Throw New Exception(mstrError)
 
-            Me.ShowDialog()
-
             txtCustName.SelectAll()
+
+            Me.ShowDialog()
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -388,6 +388,7 @@ Public Class FrmDEPCustSearch
 
             Return True
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
             mstrError = ex.Message
             Call StrMessage(mstrError, 1)
             Return False
@@ -578,6 +579,10 @@ Public Class FrmDEPCustSearch
             Call StrMessageBox(mstrError, 1)
         End Try
 
+    End Sub
+
+    Private Sub ReleaseTabletEvents(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
     Private Sub DgCusts_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgCusts.DataError
