@@ -388,7 +388,9 @@ Public Class FrmDEPItemSearch
                 Throw New Exception("Restrict the search by entering a partial description, item# or scancode.")
             End If
             btnFind.Cursor = Cursors.WaitCursor
-            LoadGrid()
+            If Not LoadGrid() Then
+                Throw New Exception(mstrError)
+            End If
             ' Find clears these boxes, so later LoadGrid calls from AddItemLine and UpdateItemLine
             ' see no description, item# or scancode. Unless txtStatus still holds a value,
             ' StrFilter returns an empty filter, LoadGrid returns False and the current grid
