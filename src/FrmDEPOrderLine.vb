@@ -138,11 +138,19 @@ Public Class FrmDEPOrderLine
                 ' the form. After a cancel mblnSAved is False, and PerformCancel has already
                 ' restored the item's fields.
                 pobjItem = mobjItem
+            Else
+                ' Closing without a save by any route puts back the values captured at load.
+                mobjItem.StrQty = mintCurQty.ToString
+                mobjItem.StrUnit = mintCurUnit.ToString
+                mobjItem.StrPrice = msngCurPrice.ToString
+                mobjItem.StrCR = mstrCurReason
             End If
 
         Catch exException As Exception
             mstrError = exException.Message()
             lblMessage.Text = mstrError
+        Finally
+            RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
         End Try
 
     End Sub
@@ -345,17 +353,25 @@ Public Class FrmDEPOrderLine
             End If
 
             '3- check if units changed
-            mintChgUnit = Val(cboUnit.SelectedItem.ToString)
+            If cboUnit.SelectedIndex >= 0 Then
+                mintChgUnit = Val(cboUnit.SelectedItem.ToString)
+            Else
+                mintChgUnit = mintCurUnit
+            End If
             ' Val stops at the dash in the item text, so "3-BX" gives 3 and "None" gives 0. An
-            ' empty selection throws on the line above instead.
+            ' empty selection keeps the current unit.
             If mintChgUnit <> mintCurUnit Then
                 blnChanges = True
             End If
 
             'check if reasons changed
-            mstrChgReason = cboReason.SelectedItem.ToString.Substring(0, 1)
+            If cboReason.SelectedIndex >= 0 Then
+                mstrChgReason = cboReason.SelectedItem.ToString.Substring(0, 1)
+            Else
+                mstrChgReason = mstrCurReason
+            End If
             ' Only the first character of the selected item is compared. With no reason selected
-            ' the line above throws, and btnSave keeps its previous state.
+            ' the current reason is kept.
             If mstrChgReason <> mstrCurReason Then
                 blnChanges = True
             End If
@@ -958,13 +974,15 @@ Public Class FrmDEPOrderLine
             If Not ValidatePrice() Then
                 Throw New Exception(mstrError)
             Else
-                ' "N2" always gives two decimals: 12.5 becomes "12.50", and a cleared override is
-                ' stored as "0.00".
-                mobjItem.StrPrice = msngChgPrice.ToString("N2")
+                ' "F2" always gives two decimals and no group separator: 12.5 becomes "12.50", and a
+                ' cleared override is stored as "0.00".
+                mobjItem.StrPrice = msngChgPrice.ToString("F2", Globalization.CultureInfo.InvariantCulture)
             End If
 
             '5- Load reason change into orderline
-            If mstrDefReason = cboReason.SelectedItem.Substring(0, 1) Then
+            If cboReason.SelectedIndex < 0 Then
+                ' No reason selected, so the line keeps its stored reason.
+            ElseIf mstrDefReason = cboReason.SelectedItem.Substring(0, 1) Then
                 ' Choosing the default reason stores a single space rather than the code.
                 mobjItem.StrCR = " "
             Else
