@@ -255,52 +255,52 @@ Public Class FrmDEPQty
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn1.KeyPress
-        ' The key is appended before validation so that ProcessKeyPress sees the new length.
-        strData &= e.KeyChar
+        ' A digit is appended before validation so that ProcessKeyPress sees the new length; Backspace removes one.
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn2.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn3.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn4_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn4.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn5_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn5.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn6_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn6.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn7_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn7.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn8_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn8.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn9_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn9.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn0_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn0.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnEnter_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnEnter.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnBack_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnBack.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
