@@ -113,7 +113,7 @@ Public Class FrmDEPItemSearch2
                 ' scancode column. For example, "Item like 'ABC%' " becomes "(UPC1 like 'ABC%'  or
                 ' UPC2 like 'ABC%'  or UPC3 like 'ABC%'  or UPC4 like 'ABC%'  ) ". The retry
                 ' always sorts by Item.
-                Dim lstrSearch As String = mstrFilterBy.Replace("Item", "UPC1")
+                Dim lstrSearch As String = mstrFilterBy.Replace("Item like", "UPC1 like")
                 mstrFilterBy = "(" & lstrSearch
                 lstrSearch = lstrSearch.Replace("UPC1", "UPC2")
                 mstrFilterBy &= " or " & lstrSearch
@@ -434,7 +434,7 @@ Public Class FrmDEPItemSearch2
                 Throw New Exception("Restrict the search by entering a partial description, item# or scancode.")
             End If
             btnFind.Cursor = Cursors.WaitCursor
-            LoadGrid()
+            If LoadGrid() = False Then Throw New Exception(mstrError)
             txtItem.Text = ""
             txtItemNo.Text = ""
             txtUPC.Text = ""
@@ -767,72 +767,72 @@ Public Class FrmDEPItemSearch2
     End Sub
 
     Private Sub Btn1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn1.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub Btn2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn2.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn3.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn4.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn5.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn6.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn7.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn8.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn9.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn0.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub BtnEnter_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnEnter.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub BtnBack_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnBack.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
