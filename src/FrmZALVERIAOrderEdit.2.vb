@@ -10,7 +10,7 @@ Partial Public Class FrmZALVERIAOrderEdit
     End Sub
 
     ''' <summary>
-    ''' An empty or whitespace message leaves LblMessage unchanged, so StrMessage("") does not clear
+    ''' An empty or whitespace message with colour 0 clears LblMessage, so StrMessage("") removes
     ''' an earlier message. A colour greater than 0 adds the "Error : " prefix.
     ''' </summary>
     Private Sub StrMessage(pstrMessage As String, Optional pintColor As Integer = 0)
@@ -23,8 +23,11 @@ Partial Public Class FrmZALVERIAOrderEdit
         Else
             If pstrMessage.Trim.Length > 0 Then
                 LblMessage.Text = pstrMessage
+            Else
+                LblMessage.Text = ""
             End If
         End If
+        LblMessage.ForeColor = pblnColor
 
     End Sub
 
@@ -434,8 +437,8 @@ Partial Public Class FrmZALVERIAOrderEdit
         Try
             Dim pstrCustomerNum As String = TxtCustNo.Text.Trim
             Dim pstrMssg As String = "Customer Number"
-            ' The limit counts the trimmed current text, so a seventh digit is refused even while
-            ' the existing text is selected.
+            ' The limit counts the trimmed current text less any selected text, so a seventh digit
+            ' is refused unless it replaces selected text.
             Dim pintMaxCustNumLen As Integer = 6
 
             Select Case e.KeyChar
@@ -443,7 +446,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 Case vbCr
                     e.Handled = True
                 Case "0" To "9"
-                    If pstrCustomerNum.Length >= pintMaxCustNumLen Then
+                    If pstrCustomerNum.Length - TxtCustNo.SelectionLength >= pintMaxCustNumLen Then
                         PlayBeep()
                         e.Handled = True
                         StrMessage(pstrMssg & " cannot be greater than " & pintMaxCustNumLen.ToString & " numbers.")
