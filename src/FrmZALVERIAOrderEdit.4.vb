@@ -509,7 +509,7 @@ Partial Public Class FrmZALVERIAOrderEdit
 
                     DgLines.Columns("Item").Width = 60
 
-                    DgLines.Columns("Item").Width = 250
+                    DgLines.Columns("ItemDesc").Width = 250
                     DgLines.Columns("RtlPak").Width = 40
                     DgLines.Columns("RtlPak").Visible = True
                     DgLines.Columns("Unit").Width = 40
@@ -574,6 +574,8 @@ Partial Public Class FrmZALVERIAOrderEdit
             If DgLines.Rows.Count > 0 Then
                 If mintSelItemRow < 0 Then
                     mintSelItemRow = 0
+                ElseIf mintSelItemRow >= DgLines.Rows.Count Then
+                    mintSelItemRow = DgLines.Rows.Count - 1
                 End If
                 ' Moves the current cell to the Item column of the remembered row. mintSelItemRow
                 ' below 0 is first pulled up to 0.
