@@ -196,7 +196,7 @@ Public Class ClsDEPClasses
     Public Function LoadClasses() As Boolean
         Try
 
-            If mdtCategories.Rows.Count = 0 Then
+            If mdtCategories.Rows.Count = 0 AndAlso mdtCategories.Columns.Count = 0 Then
                 If Not InternalLoadClasses() Then
                     Throw New Exception(mstrError)
                 End If
@@ -217,12 +217,14 @@ Public Class ClsDEPClasses
     ''' message.
     ''' </summary>
     Private Function InternalLoadClasses() As Boolean
+        Dim blnOk As Boolean = True
         Try
             For K As Integer = 0 To 5
                 mdtCategories.Columns.Add(strCatDTColumn(K))
             Next
         Catch ex As Exception
             mstrError = "Error: InternalLoadClasses - problem with cat columns. " + ex.Message
+            blnOk = False
         End Try
 
         Try
@@ -231,6 +233,7 @@ Public Class ClsDEPClasses
             Next
         Catch ex As Exception
             mstrError = "Error: InternalLoadClasses - problem with sc columns. " + ex.Message
+            blnOk = False
         End Try
 
         Try
@@ -239,6 +242,7 @@ Public Class ClsDEPClasses
             Next
         Catch ex As Exception
             mstrError = "Error: InternalLoadClasses - problem with pc columns. " + ex.Message
+            blnOk = False
         End Try
 
         Try
@@ -247,6 +251,7 @@ Public Class ClsDEPClasses
             Next
         Catch ex As Exception
             mstrError = "Error: InternalLoadClasses - problem with brand columns. " + ex.Message
+            blnOk = False
         End Try
 
         Try
@@ -255,8 +260,9 @@ Public Class ClsDEPClasses
             Next
         Catch ex As Exception
             mstrError = "Error: InternalLoadClasses - problem with ph columns. " + ex.Message
+            blnOk = False
         End Try
-        Return True
+        Return blnOk
     End Function
 
 #End Region
