@@ -386,7 +386,7 @@ Public Class ClsDEPItem
                 mstrPCNo = pobjSrcItem.mstrPCNo
                 mstrBrand = pobjSrcItem.mstrBrand
                 mstrPHNo = pobjSrcItem.mstrPHNo
-                mblnUseVersion2 = True
+                mblnUseVersion2 = pobjSrcItem.mblnUseVersion2
             Catch ex As Exception
                 mblnUseVersion2 = False
                 mstrQOHSSU = 0
