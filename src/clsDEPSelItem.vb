@@ -385,9 +385,9 @@ Public Class ClsDEPSelItem
                 sngExtended = inteQty * sngUP
             End If
             ' All three values are stored as two-decimal strings.
-            mstrPrice = sngPrice.ToString("N2")
-            mstrUP = sngUP.ToString("N2")
-            mstrExtended = sngExtended.ToString("N2")
+            mstrPrice = sngPrice.ToString("F2", System.Globalization.CultureInfo.InvariantCulture)
+            mstrUP = sngUP.ToString("F2", System.Globalization.CultureInfo.InvariantCulture)
+            mstrExtended = sngExtended.ToString("F2", System.Globalization.CultureInfo.InvariantCulture)
             Return True
         Catch ex As Exception
             Me.mstrError = ex.Message
