@@ -363,10 +363,9 @@ Partial Public Class ClsDEPSettings
 				mstrError = "***: " & ex.Message
 				AddToLog(mstrError)
 			End Try
-			' The Boolean result is not used. A failed registry load shows up only in mstrError,
-			' while LoadAllSettings still returns True.
-			InternalLoadFromRegistry()
-			LoadAllSettings = True
+			' The Boolean result is returned. A failed registry load leaves its message in mstrError,
+			' and LoadAllSettings returns False.
+			LoadAllSettings = InternalLoadFromRegistry()
 		Catch ex As Exception
 			LoadAllSettings = False
 		End Try
