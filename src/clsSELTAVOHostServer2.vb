@@ -1669,10 +1669,10 @@ Public Class ClsSELTAVOHostServer2
                 Next
             Catch ex As Exception
                 ' A failure partway through the loop leaves the remaining order files in the
-                ' export folder. The method still returns True, because the order was already
-                ' sent.
-                mstrMessage = "Order has been sent but couldn't be saved. " & ex.Message
-                Return True
+                ' export folder. The method returns False so the caller reports that the sent
+                ' order was not saved.
+                mstrError = "Order has been sent but couldn't be saved. " & ex.Message
+                Return False
             End Try
 
             Return True
