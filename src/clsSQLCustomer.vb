@@ -683,7 +683,6 @@ Public Class ClsSQLCustomer
                             Catch ex As Exception
                             End Try
                         Next
-                        InternalFill(dr)
                         mdtDeviceHist.Rows.Add(dr)
                     End While
                     AddToLog(" Loaded: " & mdtDeviceHist.Rows.Count)
