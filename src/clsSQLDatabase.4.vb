@@ -190,6 +190,7 @@ Partial Public Class ClsSQLDatabase
                         ' it is not written by AddToLog.
                         Me.mstrError = ex.Message
                         txn.Rollback()
+                        Return False
 
                     End Try
 
@@ -397,6 +398,7 @@ Partial Public Class ClsSQLDatabase
                     Catch ex As Exception
                         Me.mstrError = ex.Message
                         txn.Rollback()
+                        Return False
 
                     End Try
 
@@ -586,6 +588,7 @@ Partial Public Class ClsSQLDatabase
                     Catch ex As Exception
                         Me.mstrError = ex.Message
                         txn.Rollback()
+                        Return False
 
                     End Try
 
