@@ -189,6 +189,7 @@ Partial Public Class ClsSQLDatabase
                         ' Rolling back also removes the LabelVersions row, so no version is left
                         ' without its fields.
                         trnSQLite.Rollback()
+                        Throw
 
                     End Try
                 End Using
@@ -205,7 +206,7 @@ Partial Public Class ClsSQLDatabase
 
         Catch ex As Exception
             mstrError = ex.Message
-            ' Only failures outside the transaction block reach this handler and the log.
+            ' Failures inside the transaction are rolled back and rethrown to this handler and the log.
             AddToLog(" *** : AddRSLVersion3 " & mstrError)
             Return False
         End Try
@@ -352,6 +353,7 @@ Partial Public Class ClsSQLDatabase
                         ' The rollback discards the version row together with any fields already
                         ' inserted.
                         trnSQLite.Rollback()
+                        Throw
 
                     End Try
                 End Using
@@ -542,6 +544,7 @@ Partial Public Class ClsSQLDatabase
                         ' The rollback discards the version row together with any fields already
                         ' inserted.
                         trnSQLite.Rollback()
+                        Throw
 
                     End Try
                 End Using
