@@ -241,7 +241,7 @@ Partial Public Class ClsSQLDatabase
                     End Try
                 End Using
             End Using
-            Return True
+            Return DeleteHistory
         Catch ex As Exception
             mstrError = ex.Message
             AddToLog(mstrError)
@@ -471,12 +471,12 @@ Partial Public Class ClsSQLDatabase
                 objCreate.CommandText += " when 1 then (case I.StdSell when 1 then P.U1Price when 2 then (P.U2Price / I.QM2) when 3 then (P.U3Price / (I.QM2*I.QM3)) when 4 then (P.U4Price / (I.QM2*I.QM3*I.QM4)) else '0.00' end)"
                 objCreate.CommandText += " when 2 then (case I.StdSell when 1 then (P.U1Price * I.QM2) when 2 then P.U2Price when 3 then (P.U3Price / I.QM3) when 4 then (P.U4Price / (I.QM3*I.QM4)) else '0.00' end)"
                 objCreate.CommandText += " when 3 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3) when 2 then (P.U2Price * I.QM3) when 3 then P.U3Price when 4 then (P.U4Price / I.QM4) else '0.00' end)"
-                objCreate.CommandText += " when 4 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3 * I.QM4) when 2 then (P.U2Price * I.QM3 * I.QM4) when 3 then (P.U3Price / I.QM4) when 4 then P.U4Price else '0.00' end) end as Price"
+                objCreate.CommandText += " when 4 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3 * I.QM4) when 2 then (P.U2Price * I.QM3 * I.QM4) when 3 then (P.U3Price * I.QM4) when 4 then P.U4Price else '0.00' end) end as Price"
                 ' Only an empty-string CR falls back to the order's DefaultCR; a NULL CR stays
                 ' NULL.
                 objCreate.CommandText += " , case L.CR when '' then O.DefaultCR else L.CR end as CR, L.Price2 as Override, 0.11 as Extended"
                 objCreate.CommandText += " FROM Orderlines L JOIN Orders O on (O.OrderID = L.OrderID) "
-                objCreate.CommandText += " LEFT JOIN Items I on (I.ItemNum = L.ItemNum ) "
+                objCreate.CommandText += " LEFT JOIN Items I on (I.ItemNum = L.ItemNum and I.Whse = IFNULL(O.Whse,'1') ) "
                 ' PRICE is keyed on (CustNum, ItemNum), so each line joins at most one price row.
                 ' A line whose item is not in ITEMS gets no price row and a NULL Price.
                 objCreate.CommandText += " LEFT JOIN PRICE P on (P.CustNum = O.CustNum and P.ItemNum = I.ItemNum) "
