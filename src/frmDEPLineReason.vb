@@ -76,17 +76,18 @@ Public Class FrmDEPLineReason
             mstrChgReason = ""
 
             ' LoadUI reports failure only through its return value and mstrError, and this handler
-            ' reads neither.
-            LoadUI()
+            ' reads both.
+            If LoadUI() = False Then btnSave.Enabled = False
+            If mstrError.Trim.Length > 0 Then StrMessage(mstrError, 1)
             If ObjSettings.BlnOrdEntryV2 Then
                 Me.Location = New Point(frmParent2.Width - 420, frmParent2.Height - 470)
                 ' This keeps a 20 pixel margin inside the parent's right and bottom edges,
-                ' measured from the parent's size. A 1000x700 parent and a 385x357 dialog give
-                ' (595, 323).
-                Me.Location = New Point(frmParent2.Width - Me.Width - 20, frmParent2.Height - Me.Height - 20)
+                ' measured from the parent's position and size. A 1000x700 parent at the origin
+                ' and a 385x357 dialog give (595, 323).
+                Me.Location = New Point(frmParent2.Left + frmParent2.Width - Me.Width - 20, frmParent2.Top + frmParent2.Height - Me.Height - 20)
             Else
                 Me.Location = New Point(frmParent.Width - 420, frmParent.Height - 470)
-                Me.Location = New Point(frmParent.Width - Me.Width - 20, frmParent.Height - Me.Height - 20)
+                Me.Location = New Point(frmParent.Left + frmParent.Width - Me.Width - 20, frmParent.Top + frmParent.Height - Me.Height - 20)
             End If
         Catch ex As Exception
             lblMessage.Text = ex.Message
