@@ -54,15 +54,15 @@ Partial Public Class frmDEPmain
                 dialog = New frmDEPOrderEdit
             End If
 
-            ' Unlike BtnEdit, this path does not call SelectOrder. It edits whatever
-            ' mstrSelOrderNo was last set to, and the LoadOrder result is not checked.
+            ' Unlike BtnEdit, this path does not call SelectOrder. It edits the order that the
+            ' right-click set in mstrSelOrderNo, and it stops if that order cannot be loaded.
             If ObjSettings.ObjSelOrder IsNot Nothing Then
                 ObjSettings.ObjSelOrder.Cleanup()
                 ObjSettings.ObjSelOrder = Nothing
             End If
             ObjSettings.ObjSelOrder = New ClsSQLOrder
 
-            ObjSettings.ObjSelOrder.LoadOrder(mstrSelOrderNo)
+            If Not ObjSettings.ObjSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(ObjSettings.ObjSelOrder.StrError)
             dialog.Dialog_Load(mstrSelOrderNo)
             dialog.Dispose()
             dialog = Nothing
