@@ -71,9 +71,13 @@ Partial Public Class frmDEPOrderEdit
             lblRtlPakDesc.Text = " "
             Me.LblQOH.Text = ""
             Me.LblQty.Text = ""
-            ' The stored audio mode must be a valid item index; otherwise the exception lands in
-            ' the empty Catch and none of the setup below runs.
-            Me.CboAudioMode.SelectedIndex = My.Settings.AudioMode
+            ' A stored audio mode outside the list falls back to the first mode, so the setup
+            ' below always runs.
+            If My.Settings.AudioMode >= 0 AndAlso My.Settings.AudioMode < Me.CboAudioMode.Items.Count Then
+                Me.CboAudioMode.SelectedIndex = My.Settings.AudioMode
+            Else
+                Me.CboAudioMode.SelectedIndex = 0
+            End If
 
 
             ' A failed list load only records a message and carries on; a later failure overwrites
@@ -138,8 +142,8 @@ Partial Public Class frmDEPOrderEdit
     Private Sub LoadMoreUIStuff()
         Try
 
-            ' These three must succeed; any failure jumps to the outer Catch, skips the rest of
-            ' the setup, and leaves mblnLoading True.
+            ' These three must succeed; any failure jumps to the outer Catch and skips the rest of
+            ' the setup.
             If LoadCustomers() = False Then
                 If ObjSettings.BlnWriteToLog = True Then StrMessageBox("*** Error Loading- customer tab", 1)
                 Throw New Exception(mstrError)
@@ -275,6 +279,7 @@ Partial Public Class frmDEPOrderEdit
 
 
         Catch ex As Exception
+            mblnLoading = False
             MsgBox(ex.Message)
         End Try
     End Sub
