@@ -235,12 +235,10 @@ Partial Public Class frmDEPOrderEdit
         ' A blank item box is skipped, so leaving an empty box does not beep or show an error.
         If txtItemNo.Text.Trim.Length = 0 Then Exit Sub
 
-        ' The quantity is checked only after the item passes.
+        ' The quantity is checked only after the item passes, by the focus step of the item check.
         If Not ValidateItem2() Then
             Return
         End If
-
-        ValidateQty()
 
     End Sub
 
@@ -631,7 +629,7 @@ Partial Public Class frmDEPOrderEdit
                 'Get item number via ItemNo.
                 '---------------------------------------------------------------------
 
-                If mobjItem2.LoadItem(txtItemNo.Text) Then
+                If mobjItem2.LoadItem(txtItemNo.Text.Trim) Then
                     lblItemDescription.Text = mobjItem2.StrItem.Trim
                     lblRtlPakDesc.Text = ("Retail: " & mobjItem2.StrRtlPak.Trim)
                     ' Not being a guaranteed return item is only a warning. The item and its units
@@ -648,7 +646,7 @@ Partial Public Class frmDEPOrderEdit
                 mobjItem2.FindViaCALRODORLogic(txtItemNo.Text, "None")
 
                 If mobjItem2.StrItem.Trim.Length > 0 Then
-                    If mobjItem2.StrItem = "Not in File" Then
+                    If (mobjItem2.StrItem = "Not in File" Or mobjItem2.StrItem = "Item Not in File") Then
                         PlayBeep()
 
                         'find in Catelog IF user allows, add to order or not
