@@ -22,9 +22,8 @@ Partial Public Class frmDEPOrderEdit
                 Case Else
                     StrMessage("Could not clear the data on the device at comm port " & lngPort)
             End Select
-            ' True is returned whatever code the device gives back. Only an exception makes this
-            ' return False.
-            Return True
+            ' True is returned only for code 0. Any other code or an exception returns False.
+            Return lngClear = 0
         Catch ex As Exception
             mstrError = ex.Message
             StrMessage(mstrError, enumMessageTypes.Error_Message)
@@ -337,6 +336,7 @@ Partial Public Class frmDEPOrderEdit
                 StrMessage("Receive complete.")
             End If
             RefreshGridNew()
+            UpdatePrices()
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -421,6 +421,7 @@ Partial Public Class frmDEPOrderEdit
                 Throw New Exception("can't load line")
             End If
             objQty.ShowDialog()
+            objQty.Dispose()
             ' The grid and prices are rebuilt after the dialog closes, whether or not the line was
             ' changed.
             RefreshGridNew()
@@ -442,6 +443,7 @@ Partial Public Class frmDEPOrderEdit
                 Throw New Exception("can't load line")
             End If
             objLineReason.ShowDialog()
+            objLineReason.Dispose()
             RefreshGridNew()
             UpdatePrices()
             StrMessage("Edited item " & mstrSelItemNo)
