@@ -118,6 +118,7 @@ Partial Public Class frmDEPOrderEdit
             ' released.
             f10key.ShowDialog()
             f10key.Close()
+            f10key.Dispose()
             f10key = Nothing
         Catch ex As Exception
             StrMessage(ex.Message, POSErrorEnum.ErrorState)
