@@ -140,6 +140,9 @@ Partial Public Class frmDEPOrderEdit
                 intDefaultGray = intDefaultBlue + intQuarter
                 intDefaultOrange = intDefaultGray + intQuarter
                 intDefaultPurple = intDefaultOrange + intQuarter
+                If intDefaultPurple >= intListCount Then
+                    intDefaultPurple = intListCount - 1
+                End If
             End If
 
             ' Setting an index outside the list raises an exception, which the Catch below
@@ -361,6 +364,7 @@ Partial Public Class frmDEPOrderEdit
             diaCatalog.ShowDialog()
 
             diaCatalog.Close()
+            diaCatalog.Dispose()
 
 
         Catch ex As Exception
