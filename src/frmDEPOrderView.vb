@@ -46,8 +46,7 @@ Public Class FrmDEPOrderView
 
     ''' <summary>
     ''' A non-numeric pstrOrderID throws in CInt, so control jumps to the catch and ShowDialog is
-    ''' never reached. If LoadOrder returns False, loading still goes on with whatever ObjSelOrder
-    ''' already holds.
+    ''' never reached. If LoadOrder returns False, loading stops and the dialog is not shown.
     ''' </summary>
     Public Sub Dialog_Load(pstrOrderID As String)
         'normal sub new() actions
@@ -70,6 +69,7 @@ Public Class FrmDEPOrderView
                 StrMessage("Order Loaded:" & pstrOrderID, 0)
             Else
                 StrMessage("*** Order Not Loaded:" & pstrOrderID, 0)
+                Throw New Exception("*** Order Not Loaded:" & pstrOrderID)
             End If
 
 
@@ -82,6 +82,8 @@ Public Class FrmDEPOrderView
         Catch ex As Exception
             mstrError = ex.Message
             lblMessage.Text = mstrError
+        Finally
+            RemoveHandler SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
         End Try
     End Sub
     ''' <summary>
@@ -305,7 +307,7 @@ Public Class FrmDEPOrderView
 
             i = 0
             For Row As Integer = 0 To dgLines.RowCount - 1 Step 1
-                If dgLines.Rows(Row).Cells("Qty").Value <> StrNull Then
+                If Not IsDBNull(dgLines.Rows(Row).Cells("Qty").Value) AndAlso dgLines.Rows(Row).Cells("Qty").Value <> StrNull Then
                     ' Val reads only a leading number, so non-numeric text adds 0. Each fractional
                     ' quantity is rounded by CInt as it is added. For example, 0 + Val("2.5")
                     ' gives CInt(2.5) = 2.
