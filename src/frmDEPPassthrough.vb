@@ -769,7 +769,7 @@ Public Class FrmDEPPassthrough
                     StrMessage("Could not clear the data on the device at comm port " & lngCommPort)
             End Select
             'check return code
-            ProcessReturnCode("C", lngRCode)
+            If Not ProcessReturnCode("C", lngRCode) Then Throw New Exception(mstrError)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -927,7 +927,7 @@ Public Class FrmDEPPassthrough
     Private Sub BtnHelp_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles btnHelp.MouseLeave
         'purpose; clear the bottom text when the mouse leavesthe botton
         Try
-            StrMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             StrMessage("")
         End Try
