@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 
 Module modDEPGlobals
     Public Const gintFormMarginX As Integer = 20
@@ -435,12 +436,12 @@ Module modDEPGlobals
             If pstrDate.Length < 6 Then
                 Return gdteNull
             ElseIf pstrDate.Length < 7 Then
-                ' CDate parses this month/day/year text using the current culture, so the result
-                ' depends on the machine's regional settings.
-                dte = CDate(Mid$(pstrDate, 3, 2) & "/" & Mid$(pstrDate, 5, 2) & "/" & Mid$(pstrDate, 1, 2))
+                ' This month/day/year text is parsed with the invariant culture, so the result
+                ' does not depend on the machine's regional settings.
+                dte = Date.ParseExact(Mid$(pstrDate, 3, 2) & "/" & Mid$(pstrDate, 5, 2) & "/" & Mid$(pstrDate, 1, 2), "M/d/yy", CultureInfo.InvariantCulture)
                 Return dte
             Else
-                dte = CDate((Mid$(pstrDate, 4, 2) & "/" & Mid$(pstrDate, 6, 2) & "/" & Mid$(pstrDate, 2, 2)))
+                dte = Date.ParseExact((Mid$(pstrDate, 4, 2) & "/" & Mid$(pstrDate, 6, 2) & "/" & Mid$(pstrDate, 2, 2)), "M/d/yy", CultureInfo.InvariantCulture)
                 Return dte
             End If
         Catch ex As Exception
@@ -713,6 +714,7 @@ Module modDEPGlobals
     Private Function FindItemInItemsFile(ByVal pstrBarcode As String, ByVal pstrUnit As String, ByRef pobjLine As ClsSQLOrderLine) As Boolean
         Dim strBarcode As String
         Dim objItem As ClsDEPItem
+        Dim blnFound As Boolean = False
         Try
             strBarcode = pstrBarcode
             objItem = New ClsDEPItem
@@ -723,13 +725,15 @@ Module modDEPGlobals
                 ' The lookup always uses the first warehouse in StrWarehouse.
                 If ObjSettings.ObjSelOrder.ObjLines.FindWhseItem(ObjSettings.StrWarehouse(0), strBarcode, pstrUnit) Then
                     pobjLine = ObjSettings.ObjSelOrder.ObjLines.ObjSelLine
+                    blnFound = ObjSettings.ObjSelOrder.ObjLines.IntSelLineNum > 0
                 End If
             Else
                 If ObjSettings.ObjSelOrder.ObjLines.FindWhseItem(ObjSettings.StrWarehouse(0), strBarcode, pstrUnit) Then
                     pobjLine = ObjSettings.ObjSelOrder.ObjLines.ObjSelLine
+                    blnFound = ObjSettings.ObjSelOrder.ObjLines.IntSelLineNum > 0
                 End If
             End If
-            If objItem.StrItemNum <> StrNull Then
+            If blnFound Then
                 Return True
             Else
                 mstrError = "Item not in items file"
