@@ -99,9 +99,8 @@ Partial Public Class FrmZALVERIAOrderEdit
     End Sub
 
     ''' <summary>
-    ''' Device status codes 1, 2 and others only set a status message; this returns False only when
-    ''' an exception is thrown. So callers that test the result still report "cleared" after a
-    ''' device-side failure.
+    ''' Device status codes 1, 2 and others set a status message and return False, as an exception
+    ''' does, so callers that test the result do not report "cleared" after a device-side failure.
     ''' </summary>
     Private Function Clear() As Boolean
         Try
@@ -121,7 +120,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 Case Else
                     StrMessage("Could not clear the data on the device at comm port " & lngComPort, 0)
             End Select
-            Clear = True
+            Clear = (lngClear = 0)
         Catch ex As Exception
             mstrError = ex.Message
             StrMessage(mstrError, 1)
