@@ -47,7 +47,7 @@ Public Class ClsDEPProductSearch
             ' applied once and does not build up across reads.
             mstrSortBy = pstrSortBy
             mblnSortDesc = pblnSortDesc
-            LoadDataTable()
+            If LoadDataTable() = False Then Throw New Exception(mstrError)
             Return mdtHistory
         End Get
     End Property

@@ -36,7 +36,7 @@ Public Class ClsDEPDeviceHistory
             mstrFilterBy = pstrFilterBy
             mintFilterBy2 = pintFilterBy2
             mstrFilterBy2 = pstrFilterBy2
-            LoadDataTable()
+            If LoadDataTable() = False Then Throw New Exception(mstrError)
             Return mdtHistory
         End Get
     End Property
