@@ -54,16 +54,17 @@ Partial Public Class ClsSQLDatabase
                 Exit Function
             Else
                 'if load from json file failed, try opening the ".DAT" file.
-                pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
             End If
         End If
 
+        Dim sr As StreamReader = Nothing
         Try
 
             mintItemLines = 0
             mintProblemItemLines = 0
 
-            Dim sr As StreamReader = File.OpenText(pstrPathFile)
+            sr = File.OpenText(pstrPathFile)
 
             Using mcnDEP As New SQLiteConnection(StrConn)
 
@@ -289,6 +290,7 @@ ProblemEnd:
                     Catch ex As Exception
 
                         mstrError = ex.Message
+                        Throw
 
                     End Try
 
@@ -317,6 +319,7 @@ ProblemEnd:
 
             mstrError = ex.Message
             InternalLoadItemsFromFile = False
+            If sr IsNot Nothing Then sr.Dispose()
             AddToLog("*** " & mstrError)
         End Try
 

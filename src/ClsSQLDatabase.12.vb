@@ -304,27 +304,28 @@ Partial Public Class ClsSQLDatabase
         Dim intWidth As Integer = 0
         Dim strUpc As String = ""
         Dim strItem As String = ""
+        Dim StrmSCans As StreamReader = Nothing
         Try
             ' Any path containing ".JS" in any case, but not at position 0, is tried as JSON
-            ' first. If that returns False, the same path with ".JS" replaced by ".DAT" is read as
+            ' first. If that returns False, the same path with the extension ".DAT" is read as
             ' fixed width.
             If pstrPathFile.ToUpper.IndexOf(".JS") > 0 Then
                 Dim scansPopulated As Boolean = InternalLoadScansFromJsonFile(pstrPathFile)
                 If scansPopulated = True Then
                     Return True
                 Else
-                    pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                    pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
                 End If
             End If
             mintScanLines = 0
             mintProblemScanLines = 0
-            Dim StrmSCans As StreamReader = File.OpenText(pstrPathFile)
+            StrmSCans = File.OpenText(pstrPathFile)
             Using conSCANS As New SQLiteConnection(StrConn)
                 conSCANS.Open()
                 Dim cmdSCANS = conSCANS.CreateCommand
                 ' All fixed-width rows share one transaction that is committed after the loop. If
                 ' an error escapes the per-row catch, Commit is skipped and disposing the
-                ' transaction rolls every row back. The method still returns True in that case.
+                ' transaction rolls every row back, and the method returns False.
                 Dim tnxSCANS = conSCANS.BeginTransaction
                 Using tnxSCANS
                     strSQL = "INSERT INTO SCANS (UPC, ItemNum, Unit, EffDt, SeqNo, Status) VALUES (@UPC, @IN, @UN, @ED, @SN, @ST); "
@@ -415,6 +416,7 @@ Partial Public Class ClsSQLDatabase
                         tnxSCANS.Commit()
                     Catch ex As Exception
                         mstrError = ex.Message
+                        Throw
                     End Try
                 End Using
                 tnxSCANS.Dispose()
@@ -432,6 +434,7 @@ Partial Public Class ClsSQLDatabase
             Return True
         Catch ex As Exception
             mstrError = ex.Message
+            If StrmSCans IsNot Nothing Then StrmSCans.Dispose()
             AddToLog("*** " & mstrError)
             Return False
         End Try
