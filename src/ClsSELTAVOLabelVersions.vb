@@ -72,7 +72,7 @@ Public Class ClsSELTAVOLabelVersions
                     mdtLabelVersions.Load(dr)
                     AddToLog(" LabelVersions Loaded: " & mdtLabelVersions.Rows.Count)
                 Catch ex As Exception
-                    'do nothing
+                    Throw
                 End Try
                 sqlcomm.Dispose() ' release command
                 sqlcomm = Nothing ' drop it
@@ -109,7 +109,7 @@ Public Class ClsSELTAVOLabelVersions
                     mdtLabelVersions.Load(dr)
                     AddToLog(" LabelVersions Loaded: " & mdtLabelVersions.Rows.Count)
                 Catch ex As Exception
-                    'do nothing
+                    Throw
                 End Try
                 sqlcomm.Dispose() ' release command
                 sqlcomm = Nothing ' drop it
@@ -148,7 +148,7 @@ Public Class ClsSELTAVOLabelVersions
                     pdt.Load(dr)
                     AddToLog(" Customers Loaded: " & pdt.Rows.Count)
                 Catch ex As Exception
-                    'do nothing
+                    Throw
                 End Try
                 sqlcomm.Dispose() ' release command
                 sqlcomm = Nothing ' drop it
@@ -185,7 +185,7 @@ Public Class ClsSELTAVOLabelVersions
                     pdt.Load(dr)
                     AddToLog(" Orders Loaded: " & pdt.Rows.Count)
                 Catch ex As Exception
-                    'do nothing
+                    Throw
                 End Try
                 sqlcomm.Dispose() ' release command
                 sqlcomm = Nothing ' drop it
@@ -587,7 +587,7 @@ Public Class ClsSELTAVOLabelVersions
 
             lstrFrom = " from orderlines L "
             lstrFrom &= " left join Orders O on (O.OrderId = L.OrderId) "
-            lstrFrom &= " left join items I on (i.itemnum = L.itemNum) "
+            lstrFrom &= " left join items I on (i.itemnum = L.itemNum and I.Whse = O.Whse) "
             ' Prices come from the customer on the order, not from a customer passed in.
             lstrFrom &= " left join price P on (P.CustNum = O.CustNum and P.ItemNum= I.ItemNum) "
 

@@ -223,7 +223,7 @@ Partial Public Class ClsSQLDatabase
                 ' are left joins, so unknown items still show, with "Item not in File" as the
                 ' description.
                 sqlcmd.CommandText += " FROM Orderlines L JOIN Orders O on (O.OrderID = L.OrderID) "
-                sqlcmd.CommandText += " LEFT JOIN Items I on (I.ItemNum = L.ItemNum ) "
+                sqlcmd.CommandText += " LEFT JOIN Items I on (I.ItemNum = L.ItemNum and I.Whse = IFNULL(O.Whse,'1') ) "
                 sqlcmd.CommandText += " LEFT JOIN PRICE P on (P.CustNum = O.CustNum and P.ItemNum = I.ItemNum) "
                 sqlcmd.CommandText += " Order by LineNum Desc "
                 rows = (sqlcmd.ExecuteNonQuery)

@@ -67,7 +67,7 @@ Public Class ClsZALVERIAOrders
  , P.SSU, P.U1Price, P.U2Price, p.U3Price, p.U4Price, p.U1Retail
  from orderlines L
  Join orders O on O.orderid = L.OrderID
-join items I on I.ItemNum = L.ItemNum
+join items I on I.ItemNum = L.ItemNum and I.Whse = O.Whse
  Left join price P on P.CustNum = O.custnum and P.ItemNum = I.ItemNum
   where L.orderid = @OrderID"
                 ' The leading space keeps this clause apart from the WHERE text it is appended to.
