@@ -693,7 +693,7 @@ Public Class FrmDEPQty
                     End Select
 
                 Case 1
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM1
                     Else
                         If mobjItem.StrU1SS = "Y" Then
@@ -704,7 +704,7 @@ Public Class FrmDEPQty
                     End If
 
                 Case 2
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM2
                     Else
                         If mobjItem.StrU2SS = "Y" Then
@@ -715,7 +715,7 @@ Public Class FrmDEPQty
                     End If
 
                 Case 3
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM3
                     Else
                         If mobjItem.StrU3SS = "Y" Then
@@ -726,7 +726,7 @@ Public Class FrmDEPQty
                     End If
 
                 Case 4
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.StrStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.StrStdSell) Then
                         Return mobjItem.StrUM4
                     Else
                         If mobjItem.StrU4SS = "Y" Then
