@@ -40,7 +40,7 @@ Public Class DiaZALVERIA10Key
             If blnTopLeft Then
                 Me.Location = New Point(0, 0)
             Else
-                Me.Location = New Point(frmParent.Width - Me.Width - 20, frmParent.Height - Me.Height - 20)
+                Me.Location = New Point(frmParent.Left + frmParent.Width - Me.Width - 20, frmParent.Top + frmParent.Height - Me.Height - 20)
             End If
         Catch ex As Exception
             mstrError = ex.Message

@@ -101,10 +101,10 @@ Public Class DiaZALVERIAQty
             LoadUI()
 
             ' frmParent must be set before the form is shown. The second assignment is the one
-            ' kept: X is the parent width minus the dialog width minus 20. For example, 1024 - 378
-            ' - 20 = 626.
+            ' kept: X is the parent's left edge plus its width minus the dialog width minus 20. For
+            ' example, a parent at 0 gives 1024 - 378 - 20 = 626.
             Me.Location = New Point(frmParent.Width - 420, frmParent.Height - 470)
-            Me.Location = New Point(frmParent.Width - Me.Width - 20, frmParent.Height - Me.Height - 20)
+            Me.Location = New Point(frmParent.Left + frmParent.Width - Me.Width - 20, frmParent.Top + frmParent.Height - Me.Height - 20)
 
         Catch ex As Exception
             LblMessage.Text = ex.Message

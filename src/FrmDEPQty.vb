@@ -85,12 +85,12 @@ Public Class FrmDEPQty
             LoadUI()
             If (ObjSettings.BlnOrdEntryV2) Then
                 Me.Location = New Point(frmParent2.Width - 420, frmParent2.Height - 470)
-                ' Puts the form's bottom-right corner 20 pixels inside the parent's width and
-                ' height. For example, a parent 1000 wide and a form 380 wide give X = 600.
-                Me.Location = New Point(frmParent2.Width - Me.Width - 20, frmParent2.Height - Me.Height - 20)
+                ' Puts the form's bottom-right corner 20 pixels inside the parent's right and
+                ' bottom edges. For example, a parent at 0, 1000 wide, and a form 380 wide give X = 600.
+                Me.Location = New Point(frmParent2.Left + frmParent2.Width - Me.Width - 20, frmParent2.Top + frmParent2.Height - Me.Height - 20)
             Else
                 Me.Location = New Point(frmParent.Width - 420, frmParent.Height - 470)
-                Me.Location = New Point(frmParent.Width - Me.Width - 20, frmParent.Height - Me.Height - 20)
+                Me.Location = New Point(frmParent.Left + frmParent.Width - Me.Width - 20, frmParent.Top + frmParent.Height - Me.Height - 20)
             End If
         Catch ex As Exception
             Me.lblMessage.Text = ex.Message
