@@ -220,6 +220,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             End If
 
         Catch ex As Exception
+            mblnLoading = False
             MsgBox(ex.Message)
         End Try
     End Sub

@@ -193,9 +193,10 @@ Partial Public Class frmDEPOrderEdit
                 ' feedback for an empty number.
                 Case ChrW(Keys.Enter)
                     e.Handled = True
-                ' Digits are refused once the trimmed text already holds six characters.
+                ' Digits are refused once the trimmed text, less any selected text, holds six
+                ' characters.
                 Case "0"c To "9"c
-                    If strCustNum.Length >= intMaxLength Then
+                    If strCustNum.Length - txtCustNo.SelectionLength >= intMaxLength Then
                         PlayBeep()
                         e.Handled = True
                         StrMessage(strHdr & " cannot be greater than " & intMaxLength.ToString & " numbers.", 0)

@@ -43,8 +43,8 @@ Partial Public Class frmDEPOrderEdit
     End Sub
 
     ''' <summary>
-    ''' A pintColor above zero adds the "Error : " prefix. A blank or whitespace message leaves the
-    ''' label as it was.
+    ''' A pintColor above zero adds the "Error : " prefix. A blank or whitespace message with colour 0
+    ''' clears the label.
     ''' </summary>
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
         Dim StrColor As Color = Color.Black
@@ -60,8 +60,11 @@ Partial Public Class frmDEPOrderEdit
             'display message
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = StrColor
     End Sub
 
     'this function will display a message in a messagebox and a status label
