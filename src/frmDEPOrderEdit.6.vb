@@ -31,7 +31,7 @@ Partial Public Class frmDEPOrderEdit
                 If mobjItem2.StrItem.Trim.Length > 0 Then
                     ' Answering No returns False. Answering Yes treats the unknown entry as a
                     ' found item and goes on to load its units.
-                    If mobjItem2.StrItem = "Not in File" Then
+                    If (mobjItem2.StrItem = "Not in File" Or mobjItem2.StrItem = "Item Not in File") Then
                         PlayBeep()
                         If MsgBox("Item not on file, Add anyway?", MsgBoxStyle.YesNo, "CALRODOR Express- Add to Order?") <> MsgBoxResult.Yes Then
                             Throw New Exception("Item not found.")
@@ -304,7 +304,7 @@ Partial Public Class frmDEPOrderEdit
                         dgLines.Columns("Whse").Visible = False
                     End If
                     dgLines.Columns("Item").Width = 60
-                    dgLines.Columns("Item").Width = 250
+                    dgLines.Columns("ItemDesc").Width = 250
                     dgLines.Columns("RtlPak").Width = 40
                     dgLines.Columns("RtlPak").Visible = True
                     dgLines.Columns("Unit").Width = 40
