@@ -357,7 +357,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 If Me.mobjItem2.StrItem.Trim.Length > 0 Then
                     ' "Not in File" comes back for an unknown code. A Yes answer lets the orphan
                     ' item continue through the same order checks.
-                    If Me.mobjItem2.StrItem = "Not in File" Then
+                    If (Me.mobjItem2.StrItem = "Not in File" Or Me.mobjItem2.StrItem = "Item Not in File") Then
                         PlaySound("NotFound")
                         'allow adding an orphan item
                         Dim intAnswer As Int32 = MsgBox("Item not on file, Add anyway?", vbYesNo, "CALRODOR Express- Add to Order?")
@@ -572,7 +572,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 Me.mobjItem2.FindViaCALRODORLogic(Me.TxtEnteredData.Text, "None")
 
                 If Me.mobjItem2.StrItem.Trim.Length > 0 Then
-                    If Me.mobjItem2.StrItem = "Not in File" Then
+                    If (Me.mobjItem2.StrItem = "Not in File" Or Me.mobjItem2.StrItem = "Item Not in File") Then
                         PlaySound("NotFound")
                         Dim intAnswer As Int32 = MsgBox("Item not on file, Add anyway?", vbYesNo, "CALRODOR Express- Add to Order?")
                         If intAnswer = vbYes Then

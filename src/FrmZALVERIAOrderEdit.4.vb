@@ -41,7 +41,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' An empty StrItem means nothing was found. Only the labels are filled and the
                 ' function returns False.
                 If mobjItem2.StrItem.Trim.Length > 0 Then
-                    If mobjItem2.StrItem = "Not in File" Then
+                    If (mobjItem2.StrItem = "Not in File" Or mobjItem2.StrItem = "Item Not in File") Then
                         PlaySound("NotFound")
                         ' Declining aborts through the catch. Accepting keeps the "Not in File"
                         ' item and goes on to load units.
