@@ -259,6 +259,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             DiaItemSearch.strData = pstrCritera
             DiaItemSearch.ShowDialog()
             DiaItemSearch.Close()
+            DiaItemSearch.Dispose()
             DiaItemSearch = Nothing
 
             TxtEnteredData.Select(0, Math.Max(0, TxtEnteredData.Text.Length - 1))

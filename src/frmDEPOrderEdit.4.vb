@@ -407,6 +407,7 @@ Partial Public Class frmDEPOrderEdit
 
             frmDeviceHistory.ShowDialog()
             frmDeviceHistory.Close()
+            frmDeviceHistory.Dispose()
             frmDeviceHistory = Nothing
 
         Catch ex As Exception
@@ -441,6 +442,7 @@ Partial Public Class frmDEPOrderEdit
 
             frmProductSearch.ShowDialog()
             frmProductSearch.Close()
+            frmProductSearch.Dispose()
             frmProductSearch = Nothing
 
         Catch ex As Exception
@@ -521,6 +523,7 @@ Partial Public Class frmDEPOrderEdit
 
             frmCustHistory.ShowDialog()
             frmCustHistory.Close()
+            frmCustHistory.Dispose()
             frmCustHistory = Nothing
 
         Catch ex As Exception
@@ -543,6 +546,7 @@ Partial Public Class frmDEPOrderEdit
 
             frmCustHistory2.ShowDialog()
             frmCustHistory2.Close()
+            frmCustHistory2.Dispose()
             frmCustHistory2 = Nothing
 
         Catch ex As Exception
@@ -784,6 +788,7 @@ Partial Public Class frmDEPOrderEdit
 
                 frmHotList.ShowDialog()
                 frmHotList.Close()
+                frmHotList.Dispose()
                 frmHotList = Nothing
 
             Catch ex As Exception

@@ -29,6 +29,7 @@ Partial Public Class frmDEPOrderEdit
                 If frmVoidsReport.frmParent Is Nothing Then frmVoidsReport.frmParent = Me
                 frmVoidsReport.ShowDialog()
                 frmVoidsReport.Close()
+                frmVoidsReport.Dispose()
                 frmVoidsReport = Nothing
 
             Catch ex As Exception

@@ -617,6 +617,7 @@ Partial Public Class frmDEPOrderEdit
             End If
             frmItemSearch2.ShowDialog()
             frmItemSearch2.Close()
+            frmItemSearch2.Dispose()
             frmItemSearch2 = Nothing
         Catch ex As Exception
 
