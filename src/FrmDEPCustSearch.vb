@@ -512,7 +512,7 @@ Public Class FrmDEPCustSearch
 
     Private Sub BtnHelp_MouseLeave(sender As Object, e As EventArgs) Handles btnHelp.MouseLeave
         Try
-            Call StrMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             Call StrMessage("")
         End Try

@@ -531,7 +531,7 @@ Public Class FrmDEPHotList
 
     Private Sub BtnHelp_MouseLeave(sender As Object, e As EventArgs) Handles btnHelp.MouseLeave
         Try
-            StrMessage("", 0)
+            lblMessage.Text = ""
         Catch ex As Exception
             StrMessage("", 0)
         End Try

@@ -807,7 +807,7 @@ Public Class FrmDEPItemSearch
 
     Private Sub BtnHelp_MouseLeave(sender As Object, e As EventArgs) Handles btnHelp.MouseLeave
         Try
-            StrMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             StrMessage("")
         End Try

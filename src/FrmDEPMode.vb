@@ -815,7 +815,7 @@ Public Class FrmDEPMode
 
     Private Sub BtnHelp_MouseLeave(sender As Object, e As EventArgs) Handles btnHelp.MouseLeave
         Try
-            StrMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             StrMessage("")
         End Try

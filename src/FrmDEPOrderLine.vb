@@ -1092,7 +1092,7 @@ Public Class FrmDEPOrderLine
     End Sub
     Private Sub BtnHelp_MouseLeave(sender As Object, e As EventArgs) Handles btnHelp.MouseLeave
         Try
-            StrMessage("")
+            lblMessage.Text = ""
         Catch exception As Exception
             StrMessage("")
         End Try

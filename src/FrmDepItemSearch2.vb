@@ -1681,7 +1681,7 @@ Public Class FrmDEPItemSearch2
 
     Private Sub BtnHelp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.MouseLeave
         Try
-            StrMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             StrMessage("")
         End Try
