@@ -269,7 +269,8 @@ Partial Public Class FrmZALVERIAOrderEdit
         Try
             ' Built from whole date fields, so the time sent to the scanner has no sub-second
             ' part.
-            intRet = Opticon.csp2.SetTime(New Date(Now.Year, Now.Month, Now.Day, Now.Hour, Now.Minute, Now.Second))
+            Dim dtNow As Date = Now
+            intRet = Opticon.csp2.SetTime(New Date(dtNow.Year, dtNow.Month, dtNow.Day, dtNow.Hour, dtNow.Minute, dtNow.Second))
             If intRet <> 0 Then Throw New Exception("Time could not set (" & intRet.ToString & ").")
 
             Return True

@@ -192,7 +192,8 @@ Partial Public Class frmDEPOrderEdit
         Try
             ' The clock is set to whole seconds, because milliseconds are not passed to the
             ' DateTime.
-            Dim intError As Integer = csp2.SetTime(New DateTime(Now.Year, Now.Month, Now.Day, Now.Hour, Now.Minute, Now.Second))
+            Dim dtNow As DateTime = Now
+            Dim intError As Integer = csp2.SetTime(New DateTime(dtNow.Year, dtNow.Month, dtNow.Day, dtNow.Hour, dtNow.Minute, dtNow.Second))
             If intError <> 0 Then
                 ' A nonzero code from csp2.SetTime counts as failure, and the code is included in
                 ' the message.
