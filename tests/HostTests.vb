@@ -165,6 +165,21 @@ Public Class HostTests
     End Sub
 
     <Fact>
+    Public Sub AMalformedPriceLineIsSkippedAndTheRestOfTheFileLoads()
+        Using host As New FtpHost(), w As New DialogWatcher()
+            Dim strPrc = Path.Combine(host.Root, "QDLS", "CALRODOREXP", "OUT", "S12.PRC")
+            Dim lstLines = File.ReadAllLines(strPrc).ToList()
+            lstLines.Insert(2, "100001,""200199""x,2,1.00,1.00,0.00,0.00,1.00")
+            File.WriteAllLines(strPrc, lstLines)
+            Dim frm = OpenMain(host)
+            frm.btnPriceUpdate.PerformClick()
+            AssertPanel(frm.lblPriceDate, frm.lblPriceCnt, "25/16")
+            Assert.Equal(8L, Count("select count(*) from price where CustNum = '100003'"))
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AFileMissingOnTheHostLeavesAMessage()
         Using host As New FtpHost(), w As New DialogWatcher()
             Dim frm = OpenMain(host)

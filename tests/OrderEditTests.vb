@@ -241,6 +241,40 @@ Public Class OrderEditTests
     End Sub
 
     <Fact>
+    Public Sub ALineInAUnitAboveTheSellingUnitIsPricedUpFromIt()
+        Dim intOrderID As Integer = 0
+        Dim frm = OpenMain(Sub()
+                               ' The candy bar sells by the BX (unit 3 here) at 58.32; a PL holds 4 of them.
+                               Scalar("UPDATE Items SET StdSell = '3', UM4 = 'PL', QM4 = '4' WHERE ItemNum = '200301'")
+                               intOrderID = MakeOrder("100001")
+                               Assert.True(ObjSettings.ObjSelOrder.ObjLines.AddItem("200301", 1, "4"))
+                           End Sub)
+        EditSelected(frm, intOrderID, Sub(ed) Assert.Equal(233.28, CDbl(ed.dgLines.Rows(RowOf(ed.dgLines, "200301")).Cells("Price").Value), 2))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LeavingTheItemBoxAddsTheLineWithoutAskingForAnItemAgain()
+        Dim intOrderID As Integer = 0
+        Dim frm = OpenMain(Sub() intOrderID = MakeOrder("100001"))
+        Dim lstSeen As New List(Of String)
+        EditSelected(frm, intOrderID,
+            Sub(ed)
+                ' Quantity entry is off, so the quantity in the box goes with the item.
+                ed.txtQty.Text = "2"
+                ed.txtItemNo.Text = "200101"
+                Raise(ed.txtItemNo, "OnValidated", EventArgs.Empty)
+                Assert.Equal("200101/0/2", Lines(ed.dgLines))
+            End Sub,
+            Function(f)
+                lstSeen.Add(f.Text & ": " & String.Join(" ", DialogWatcher.AllText(f)))
+                Return Nothing
+            End Function)
+        Assert.Empty(lstSeen)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ItemSearchSetsTheKeyedQuantityOfALineInTheSellingUnit()
         Dim intOrderID As Integer = 0
         Dim frm = OpenMain(Sub() intOrderID = MakeOrder("100001", "200201:3"))
