@@ -22,6 +22,7 @@ Public Class DiaZALVERIAOverridePrc
 
     Private Sub StrMessage(ByVal pstrMessage As String, Optional pintColor As Integer = 0)
         Dim Blue As Color = Color.Black
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, Blue)
         If pintColor > 0 Then
             Dim Red As Color = Color.Red
             If pstrMessage.Trim.Length > 0 Then

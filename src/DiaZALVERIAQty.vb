@@ -42,6 +42,7 @@ Public Class DiaZALVERIAQty
             End If
 
         End If
+        LblMessage.ForeColor = lclrColor
 
     End Sub
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)

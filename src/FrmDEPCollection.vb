@@ -83,7 +83,7 @@ Public Class FrmDEPCollection
 #Region "String Messages (StrMessage/StrMessage Box)"
 
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        If pstrMessage.Trim.Length = 0 Then Exit Sub
+        If pstrMessage.Trim.Length = 0 Then lblMessage.Text = "" : Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
         Else

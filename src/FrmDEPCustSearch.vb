@@ -533,8 +533,11 @@ Public Class FrmDEPCustSearch
         Else
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, colBlack)
     End Sub
 
     ''' <summary>

@@ -532,6 +532,7 @@ Public Class FrmDEPDeviceHistory
                 lblMessage.Text = pstrMessage
             End If
         End If
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, fBlk)
 
     End Sub
 

@@ -551,8 +551,11 @@ Public Class FrmDEPHotList
         Else
             If (pstrMessage.Trim.Length > 0) Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = If(pintColor > 0, clrError, clrNormal)
     End Sub
 
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)

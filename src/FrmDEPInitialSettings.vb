@@ -97,7 +97,7 @@ Public Class FrmDEPInitialSettings
 #Region "String Messages (StrMessage/StrMessage Box)"
 
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        If pstrMessage.Trim.Length = 0 Then Exit Sub
+        If pstrMessage.Trim.Length = 0 Then lblMessage.Text = "" : Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
         Else

@@ -816,8 +816,8 @@ Public Class FrmDEPItemSearch
     Private Sub StrMessage(pstrMessage As String, Optional pintColor As Integer = 0)
         Dim clrMessage As Color = Color.Black
 
-        ' A pintColor above 0 shows the message with an "Error : " prefix. A blank message leaves
-        ' the label as it was, so StrMessage("") does not clear it.
+        ' A pintColor above 0 shows the message with an "Error : " prefix. A blank message with
+        ' pintColor 0 clears the label, so StrMessage("") removes an earlier message.
         If pintColor > 0 Then 'This is an error message
             clrMessage = Color.Red
             If pstrMessage.Trim.Length > 0 Then
@@ -826,8 +826,11 @@ Public Class FrmDEPItemSearch
         Else
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = clrMessage
     End Sub
 
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)

@@ -836,12 +836,16 @@ Public Class FrmDEPMode
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
+            lblMessage.ForeColor = oColor
             Exit Sub
         End If
 
         If pstrMessage.Trim.Length > 0 Then
             lblMessage.Text = pstrMessage
+        Else
+            lblMessage.Text = ""
         End If
+        lblMessage.ForeColor = oColor
     End Sub
 
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)

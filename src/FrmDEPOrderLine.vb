@@ -1099,8 +1099,7 @@ Public Class FrmDEPOrderLine
     End Sub
     '----------Message Handling--------------------------
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        ' Blank messages leave lblMessage unchanged, so passing "" does not clear it. Code that
-        ' needs the label cleared sets lblMessage.Text directly. A positive pintColor adds the
+        ' A blank message with pintColor 0 clears lblMessage. A positive pintColor adds the
         ' "Error : " prefix.
         Dim clrNormal As Color = Color.Black
         Dim clrError As Color = Color.Red
@@ -1114,7 +1113,10 @@ Public Class FrmDEPOrderLine
             End If
         ElseIf pstrMessage.Trim.Length > 0 Then
             lblMessage.Text = pstrMessage
+        Else
+            lblMessage.Text = ""
         End If
+        lblMessage.ForeColor = If(pintColor > 0, clrError, clrNormal)
 
     End Sub
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)

@@ -43,6 +43,7 @@ Public Class FrmDEPQty
                 Me.lblMessage.Text = pstrMessage
             End If
         End If
+        Me.lblMessage.ForeColor = fclrFore
     End Sub
     ''' <summary>
     ''' Like StrMessage, but also shows a modal box. Nothing is shown for a blank message.

@@ -689,6 +689,7 @@ Public Class FrmDEPTelxonImport
                 lblMessage.Text = pstrMessage
             End If
         End If
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, colorBlack)
     End Sub
     ''' <summary>
     ''' A blank message is ignored; otherwise the label is set and a message box is shown.

@@ -1701,8 +1701,11 @@ Public Class FrmDEPItemSearch2
         Else
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = If(pintColor > 0, lcolRed, lcolBlack)
 
     End Sub
 

@@ -38,6 +38,7 @@ Public Class FrmDEPLineReason
         Else
             If pstrMessage.Trim.Length > 0 Then lblMessage.Text = pstrMessage
         End If
+        lblMessage.ForeColor = ForeColor
 
         Exit Sub
     End Sub

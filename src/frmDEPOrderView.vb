@@ -22,8 +22,11 @@ Public Class FrmDEPOrderView
         Else
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
         End If
+        lblMessage.ForeColor = objColor
     End Sub
 
     ''' <summary>

@@ -952,9 +952,12 @@ Public Class FrmDEPPassthrough
         Else 'Normal case
             If pstrMessage.Trim.Length > 0 Then  'blank message case
                 lblMessage.Text = pstrMessage
+            Else
+                lblMessage.Text = ""
             End If
 
         End If
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, clrNormal)
 
 
     End Sub

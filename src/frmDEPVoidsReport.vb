@@ -421,6 +421,7 @@ Public Class FrmDEPVoidsReport
         Else
             If pstrMessage.Trim().Length > 0 Then lblMessage.Text = pstrMessage
         End If
+        lblMessage.ForeColor = mobjColor
     End Sub
     ''' <summary>
     ''' Like StrMessage, but also shows a message box; blank messages are ignored.

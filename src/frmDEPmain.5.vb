@@ -400,6 +400,7 @@ ResetCursor:
                 End Try
             End If
         End If
+        lblInst.ForeColor = vColor
     End Sub
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
 
