@@ -21,10 +21,9 @@ Public Class DiaZALVERIAOverridePrc
     'FORM CONTROL SUBS
 
     Private Sub StrMessage(ByVal pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim Blue As Color = Color.Black
-        lblMessage.ForeColor = If(pintColor > 0, Color.Red, Blue)
+        Dim clrMessage As Color = Color.Black
+        lblMessage.ForeColor = If(pintColor > 0, Color.Red, clrMessage)
         If pintColor > 0 Then
-            Dim Red As Color = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " + pstrMessage
                 Exit Sub
@@ -39,7 +38,6 @@ Public Class DiaZALVERIAOverridePrc
     ''' Works like StrMessage but also shows a message box titled with gstrAppName.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim Blue As Color = Color.Black
         If pstrMessage.Trim.Length > 0 Then
             If pintColor > 0 Then
                 lblMessage.Text = "Error : " + pstrMessage

@@ -47,9 +47,7 @@ Public Class DiaZALVERIAQty
     End Sub
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
 
-        Dim lclrColor As Color
 
-        lclrColor = Color.Black
 
         ' A blank message shows nothing. Otherwise the label and a modal box both show the text.
         If pstrMessage.Trim.Length = 0 Then Exit Sub

@@ -526,7 +526,6 @@ Public Class FrmDEPCustSearch
         Dim colBlack As Color = Color.Black
 
         If pintColor > 0 Then
-            Dim colRed As Color = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -544,7 +543,6 @@ Public Class FrmDEPCustSearch
     ''' Also shows a message box with the text. Blank text does nothing.
     ''' </summary>
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim colBlack As Color = Color.Black
 
         If pstrMessage.Trim.Length <> 0 Then
             If pintColor > 0 Then

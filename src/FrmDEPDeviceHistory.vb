@@ -523,7 +523,6 @@ Public Class FrmDEPDeviceHistory
         Dim fBlk As Color = Color.Black
 
         If pintColor > 0 Then
-            Dim fRed As Color = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -541,7 +540,6 @@ Public Class FrmDEPDeviceHistory
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim fBlk As Color = Color.Black
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage

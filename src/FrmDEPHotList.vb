@@ -559,8 +559,6 @@ Public Class FrmDEPHotList
     End Sub
 
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim clrNormal As Color = Color.Black
-        Dim clrError As Color = Color.Red
         If pstrMessage.Trim.Length = 0 Then Exit Sub
 
         If pintColor > 0 Then

@@ -834,7 +834,6 @@ Public Class FrmDEPItemSearch
     End Sub
 
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim clrMessage As Color = Color.Black
 
         ' Blank messages are ignored; others go to both the label and a message box.
         If pstrMessage.Trim.Length = 0 Then Exit Sub

@@ -849,7 +849,6 @@ Public Class FrmDEPMode
     End Sub
 
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim oColor As Color = Color.Black
 
         ' A blank message shows no box and leaves the label unchanged.
         If pstrMessage.Trim.Length = 0 Then Exit Sub

@@ -1103,11 +1103,9 @@ Public Class FrmDEPOrderLine
         ' "Error : " prefix.
         Dim clrNormal As Color = Color.Black
         Dim clrError As Color = Color.Red
-        Dim clrMessage As Color
 
         'Set color for message
         If pintColor > 0 Then
-            clrMessage = clrError
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " + pstrMessage
             End If
@@ -1121,7 +1119,6 @@ Public Class FrmDEPOrderLine
     End Sub
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim clrNormal As Color = Color.Black
 
         ' A blank message shows nothing, neither in the label nor as a message box.
         If pstrMessage.Trim.Length = 0 Then Exit Sub

@@ -49,7 +49,6 @@ Public Class FrmDEPQty
     ''' Like StrMessage, but also shows a modal box. Nothing is shown for a blank message.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim fclrFore As Color = Color.Black
         If pstrMessage.Trim.Length <> 0 Then
             If pintColor > 0 Then
                 Me.lblMessage.Text = "Error : " & pstrMessage

@@ -680,7 +680,6 @@ Public Class FrmDEPTelxonImport
         Dim colorBlack As Color = Color.Black
 
         If pintColor > 0 Then
-            Dim colorRed As Color = Color.Red
             If (pstrMessage.Trim.Length > 0) Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -695,7 +694,6 @@ Public Class FrmDEPTelxonImport
     ''' A blank message is ignored; otherwise the label is set and a message box is shown.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim colorBlack As Color = Color.Black
 
         If pstrMessage.Trim.Length = 0 Then
             Exit Sub

@@ -1713,7 +1713,6 @@ Public Class FrmDEPItemSearch2
     ''' Shows the message in the label and in a modal box; blank messages do nothing.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim lcolBlack As Color : lcolBlack = Color.Black
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage

@@ -14,9 +14,9 @@ Partial Public Class FrmZALVERIAOrderEdit
     ''' an earlier message. A colour greater than 0 adds the "Error : " prefix.
     ''' </summary>
     Private Sub StrMessage(pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim pblnColor As Drawing.Color = Color.Black
+        Dim clrMessage As Drawing.Color = Color.Black
         If pintColor > 0 Then
-            pblnColor = Color.Red
+            clrMessage = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 LblMessage.Text = "Error : " & pstrMessage
             End If
@@ -27,12 +27,11 @@ Partial Public Class FrmZALVERIAOrderEdit
                 LblMessage.Text = ""
             End If
         End If
-        LblMessage.ForeColor = pblnColor
+        LblMessage.ForeColor = clrMessage
 
     End Sub
 
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
-        Dim pblnColor As Color = Color.Black
         If pstrMessage.Trim.Length > 0 Then
             If pintColor > 0 Then
                 LblMessage.Text = "Error : " & pstrMessage

@@ -28,22 +28,21 @@ Public Class FrmDEPLineReason
     Private Sub StrMessage(
             ByVal pstrMessage As String,
             Optional ByVal pintColor As Integer = 0)
-        Dim ForeColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
 
         ' A positive pintColor marks an error and adds the prefix. A blank or whitespace message
         ' leaves the label as it was.
         If pintColor > 0 Then
-            ForeColor = Color.Red
+            clrMessage = Color.Red
             If pstrMessage.Trim.Length > 0 Then lblMessage.Text = "Error : " & pstrMessage
         Else
             If pstrMessage.Trim.Length > 0 Then lblMessage.Text = pstrMessage
         End If
-        lblMessage.ForeColor = ForeColor
+        lblMessage.ForeColor = clrMessage
 
         Exit Sub
     End Sub
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim ForeColor As Color = Color.Black
 
         ' Blank text shows nothing, neither in the label nor in a box.
         If pstrMessage.Trim.Length = 0 Then

@@ -47,10 +47,10 @@ Partial Public Class frmDEPOrderEdit
     ''' clears the label.
     ''' </summary>
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim StrColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
 
         If pintColor > 0 Then
-            StrColor = Color.Red
+            clrMessage = Color.Red
             'display message
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
@@ -64,12 +64,11 @@ Partial Public Class frmDEPOrderEdit
                 lblMessage.Text = ""
             End If
         End If
-        lblMessage.ForeColor = StrColor
+        lblMessage.ForeColor = clrMessage
     End Sub
 
     'this function will display a message in a messagebox and a status label
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim StrColor As Color = Color.Black
 
         ' A blank or whitespace message shows neither a box nor a label change.
         If pstrMessage.Trim.Length <> 0 Then

@@ -33,7 +33,6 @@ Public Class FrmDEPOrderView
     ''' Blank text returns at once, with no label change and no popup.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim objColor As System.Drawing.Color = Drawing.Color.Black
 
         If pstrMessage.Trim.Length = 0 Then Exit Sub
 

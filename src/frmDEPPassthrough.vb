@@ -945,7 +945,6 @@ Public Class FrmDEPPassthrough
         Dim clrNormal As Color = Color.Black
         'purpose; to show a message on the bottom line of the screen
         If pintColor > 0 Then  'error case
-            Dim clrError As Color = Color.Red
             If pstrMessage.Trim.Length > 0 Then   'blank message case
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -967,7 +966,6 @@ Public Class FrmDEPPassthrough
     ''' </summary>
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
         'purpose; show the main message
-        Dim clrNormal As Color = Color.Black
 
         'purpose; to show a message on the bottom line of the screen
         If pstrMessage.Trim.Length = 0 Then Exit Sub

@@ -412,22 +412,21 @@ Public Class FrmDEPVoidsReport
     ''' label as it was.
     ''' </summary>
     Private Sub StrMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim mobjColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
         If pintColor > 0 Then
-            mobjColor = Color.Red
+            clrMessage = Color.Red
             If pstrMessage.Trim().Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
         Else
             If pstrMessage.Trim().Length > 0 Then lblMessage.Text = pstrMessage
         End If
-        lblMessage.ForeColor = mobjColor
+        lblMessage.ForeColor = clrMessage
     End Sub
     ''' <summary>
     ''' Like StrMessage, but also shows a message box; blank messages are ignored.
     ''' </summary>
     Private Sub StrMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
-        Dim mobjColor As Color = Color.Black
         If pstrMessage.Trim().Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage

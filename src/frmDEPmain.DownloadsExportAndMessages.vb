@@ -404,15 +404,12 @@ ResetCursor:
     End Sub
     Private Sub StrMessageBox(pstrMessage As String, Optional pintColor As Integer = 0)
 
-        Dim vColor As Color
 
-        vColor = Color.Black
         ' A blank message shows no box and writes nothing to the log.
         If pstrMessage.Trim().Length <= 0 Then
             Exit Sub
         End If
         If pintColor > 0 Then
-            vColor = Color.Red
             MsgBox(pstrMessage, vbInformation, "CALRODOR Express - Error")
             Try
                 rtbNotes.Text += "Error : " & pstrMessage & vbNewLine
