@@ -107,7 +107,7 @@ Partial Public Class ClsSQLDatabase
 		End Try
 	End Function
 
-	Function PopulateClassesDataTable(ByVal json As String, ByVal target As DataTable, Optional ByVal settings As JsonSerializerSettings = Nothing) As Boolean
+	Function PopulateClassesDataTable(ByVal pstrPathFile As String, ByVal target As DataTable, Optional ByVal settings As JsonSerializerSettings = Nothing) As Boolean
 		Try
 
 			Dim strInsert, strInsertTemplate As String
@@ -117,7 +117,7 @@ Partial Public Class ClsSQLDatabase
 			Dim strType As String = ""
 			Dim strClassNumber As String = ""
 
-			Dim objStreamReader As New StreamReader(json)
+			Dim objStreamReader As New StreamReader(pstrPathFile)
 			Dim strContent As String = objStreamReader.ReadToEnd
 			objStreamReader.Close()
 

@@ -281,7 +281,7 @@ ProblemCustomer:
 	End Function
 
 
-	Public Function PopulateCustDataTable(json As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
+	Public Function PopulateCustDataTable(pstrPathFile As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
 
 		Dim strSQL As String
 		Dim strCustName As String = ""
@@ -289,7 +289,7 @@ ProblemCustomer:
 
 		Try
 
-			Dim objReader As New System.IO.StreamReader(json)
+			Dim objReader As New System.IO.StreamReader(pstrPathFile)
 			Dim jsonFile As String = objReader.ReadToEnd()
 			objReader.Close()
 

@@ -338,7 +338,7 @@ ProblemEnd:
     End Function
 
 
-    Public Function PopulateItemDataTable(ByVal json As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
+    Public Function PopulateItemDataTable(ByVal pstrPathFile As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
 
         'get a number of records (JSON objects) from a JSON file.   Don't build a dataTable because items and merch have to arrive and be inserted
         'in the DB at the same time
@@ -350,7 +350,7 @@ ProblemEnd:
             Dim mstrLastSQL As String
             Dim mstrCurrentSQL As String
 
-            Dim sr As New StreamReader(json)
+            Dim sr As New StreamReader(pstrPathFile)
 
                 Dim jFileContents As String = sr.ReadToEnd()
                 sr.Close()

@@ -453,15 +453,15 @@ Partial Public Class ClsSQLDatabase
 
     End Function
     ''' <summary>
-    ''' The json parameter is a file path, and its whole content is read and parsed. The file must
+    ''' The whole content of the file at pstrPathFile is read and parsed. The file must
     ''' be an object with an "items" array; without it the loop throws and the method returns False.
     ''' </summary>
-    Function PopulateScanDataTable(json As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
+    Function PopulateScanDataTable(pstrPathFile As String, target As DataTable, Optional settings As JsonSerializerSettings = Nothing) As Boolean
         Dim strSQL As String = ""
         Dim upc As String = ""
         Dim itm As String = ""
         Try
-            Dim reader As StreamReader = New StreamReader(json)
+            Dim reader As StreamReader = New StreamReader(pstrPathFile)
             Dim requestOutput As String = reader.ReadToEnd()
             reader.Close()
 
