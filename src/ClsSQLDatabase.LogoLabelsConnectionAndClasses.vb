@@ -415,10 +415,10 @@ Partial Public Class ClsSQLDatabase
         Get
             ' Created once and not opened here. It keeps the connection string from its first
             ' read, so a later change of database path does not reach it.
-            If tobjConn2 Is Nothing Then
-                tobjConn2 = New SQLiteConnection(StrConn)
+            If mobjConn Is Nothing Then
+                mobjConn = New SQLiteConnection(StrConn)
             End If
-            Return tobjConn2
+            Return mobjConn
         End Get
     End Property
 
@@ -430,7 +430,7 @@ Partial Public Class ClsSQLDatabase
     Public Function DoesTableExist(ByVal pstrTableName) As Integer
         Dim intResult As Integer = -1
         Dim strSQL As String
-        Dim dtBrands = New DataTable
+        Dim dtRows = New DataTable
 
         Try
             Using objConn As New SQLiteConnection(StrConn)
@@ -444,14 +444,14 @@ Partial Public Class ClsSQLDatabase
                         Try
                             ' Load errors are swallowed here, so the count reflects the rows
                             ' loaded before the error rather than -1.
-                            dtBrands.Load(objdr)
+                            dtRows.Load(objdr)
                         Catch e As Exception
                         End Try
-                        intResult = dtBrands.Rows.Count
+                        intResult = dtRows.Rows.Count
                         AddToLog(pstrTableName & " Loaded: " & intResult)
                     End Using
                 End Using
-                dtBrands = Nothing
+                dtRows = Nothing
             End Using
         Catch ex As Exception
             mstrError = ex.Message

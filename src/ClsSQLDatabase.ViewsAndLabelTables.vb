@@ -377,11 +377,11 @@ Partial Public Class ClsSQLDatabase
     Public Function InitLabelSheetsAndVersions() As Boolean
         '---
         Try
-            Dim theExists As Integer = DoesTableExist("LabelSheets")
+            Dim intRows As Integer = DoesTableExist("LabelSheets")
             ' A result of -1 creates the three tables and then adds the defaults. A result of 0
             ' only adds the defaults. Any other result leaves the label tables as they are and
             ' still returns True.
-            If theExists = CInt("-1") Then
+            If intRows = -1 Then
                 If CreateLabelSheetsAndVersions() = False Then
                     Throw New Exception("Could not create label sheets and versions.")
                 End If
@@ -389,7 +389,7 @@ Partial Public Class ClsSQLDatabase
                     Throw New Exception("Could not add defaults.")
                 End If
                 Return True
-            ElseIf theExists = 0 Then
+            ElseIf intRows = 0 Then
                 'add the defaults
                 If AddDefaultLabelSheetsAndVersions() = False Then
                     Throw New Exception("Could not add defaults.")

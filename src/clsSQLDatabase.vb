@@ -71,7 +71,7 @@ Partial Public Class ClsSQLDatabase
     ' password for sqlitedb
     Dim mstrDBPass As String = "<db-password>"
 
-    Dim tobjConn2 As SQLiteConnection
+    Dim mobjConn As SQLiteConnection
 
     Dim mdtClasses As DataTable
     Dim mintClassLines As Integer = 0
@@ -382,7 +382,7 @@ Partial Public Class ClsSQLDatabase
     Public Function CreateNewDatabase() As Boolean
         Try
 
-            tobjConn2 = Nothing
+            mobjConn = Nothing
             Using objConn As New SQLiteConnection(Me.StrConnNew)
                 objConn.Open()
                 Dim objCreate As SQLiteCommand = objConn.CreateCommand
