@@ -214,11 +214,11 @@ Partial Public Class frmDEPOrderEdit
 
         Dim intPieceCnt As Integer = 0
         Dim intCnt As Integer
-        Dim lngPrice As Single = 0
+        Dim sngPriceTotal As Single = 0
 
         Try
             'Initialize
-            Dim intability As Integer = 0
+            Dim intUnpricedLines As Integer = 0
             StrMessage("", POSErrorEnum.ErrorState)
             ' The item count is the grid's row count, so every line counts whether or not it has a
             ' quantity.
@@ -238,14 +238,14 @@ Partial Public Class frmDEPOrderEdit
                     'retail inventory lines are priced at retail and have no Price column
                 ElseIf Me.dgLines.Rows(intCnt).Cells("Price").Value Is System.DBNull.Value Then
                     'Add a count for 0 price item
-                    intability = intability + 1
+                    intUnpricedLines = intUnpricedLines + 1
                 Else
                     If Val(Me.dgLines.Rows(intCnt).Cells("Price").Value) = 0 Then
                         'Add a count for 0 price item
-                        intability = intability + 1
+                        intUnpricedLines = intUnpricedLines + 1
                     Else
                         'Total the price for all the line items
-                        lngPrice = lngPrice + Me.dgLines.Rows(intCnt).Cells("Price").Value
+                        sngPriceTotal = sngPriceTotal + Me.dgLines.Rows(intCnt).Cells("Price").Value
                     End If
                 End If
             Next intCnt
@@ -254,8 +254,8 @@ Partial Public Class frmDEPOrderEdit
             lblPieceCnt.Text = intPieceCnt.ToString
 
             'Show warning if line items don't have price
-            If intability > 0 Then
-                lblProblemItems.Text = "Lines without pricing: " & intability
+            If intUnpricedLines > 0 Then
+                lblProblemItems.Text = "Lines without pricing: " & intUnpricedLines
                 lblProblemItems.Visible = True
             Else
                 lblProblemItems.Text = "Lines without pricing: "
@@ -324,13 +324,13 @@ Partial Public Class frmDEPOrderEdit
                     ObjSettings.ObjSelOrder.IntType = 3
                     ' The route and ship date become month and day of month, each padded to two
                     ' digits, then the last two digits of the year. For example, month 3 and day 7
-                    ' give "0307" followed by those two year digits. strWeek holds DatePart with
+                    ' give "0307" followed by those two year digits. strDay holds DatePart with
                     ' DateInterval.Day, so it is the day of the month.
                     Dim strShipdate As String = dtpShipDate.Value
                     Dim strYear As String = Year(dtpShipDate.Value)
                     Dim strMonth As String = [Month](dtpShipDate.Value)
-                    Dim strWeek As String = DatePart(DateInterval.Day, dtpShipDate.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-                    strShipdate = strMonth.PadLeft(2, "0") & strWeek.PadLeft(2, "0") & strYear.Substring(2, 2)
+                    Dim strDay As String = DatePart(DateInterval.Day, dtpShipDate.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+                    strShipdate = strMonth.PadLeft(2, "0") & strDay.PadLeft(2, "0") & strYear.Substring(2, 2)
                     ObjSettings.ObjSelOrder.StrRoute = strShipdate
                     ObjSettings.ObjSelOrder.StrShipDate = strShipdate
 
