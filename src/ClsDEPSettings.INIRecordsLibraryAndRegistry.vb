@@ -216,26 +216,22 @@ Partial Public Class ClsDEPSettings
 #Region "Keying Info"
     Public ReadOnly Property StrPathFileLoadText() As String
         Get
-            Dim strValue As String = mstrPathFileLoadText
-            Return strValue
+            Return mstrPathFileLoadText
         End Get
     End Property
     Public ReadOnly Property StrPathFileLoadCSV() As String
         Get
-            Dim strValue As String = mstrPathFileLoadCSV
-            Return strValue
+            Return mstrPathFileLoadCSV
         End Get
     End Property
     Public ReadOnly Property StrPathFileLoadOPL9728CSV() As String
         Get
-            Dim strValue As String = mstrPathFileLoadOPL9728CSV
-            Return strValue
+            Return mstrPathFileLoadOPL9728CSV
         End Get
     End Property
     Public Property StrPathFileLoadCS3070() As String
         Get
-            Dim strValue As String = mstrPathFileLoadCS3070
-            Return strValue
+            Return mstrPathFileLoadCS3070
         End Get
         Set(ByVal value As String)
             mstrPathFileLoadCS3070 = value
@@ -243,8 +239,7 @@ Partial Public Class ClsDEPSettings
     End Property
     Public Property StrMultItemAdd() As String
         Get
-            Dim strValue As String = mstrMultItemAdd
-            Return strValue
+            Return mstrMultItemAdd
         End Get
         Set(ByVal value As String)
             mstrMultItemAdd = value
