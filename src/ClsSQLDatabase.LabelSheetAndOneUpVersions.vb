@@ -11,7 +11,6 @@ Partial Public Class ClsSQLDatabase
 
         Try
             Dim strInsertSQL As String
-            Dim strRetVal As String = ""
             Using conn As New SQLite.SQLiteConnection(Me.StrConn)
                 conn.Open()
                 Using cmd As SQLiteCommand = conn.CreateCommand
@@ -19,9 +18,7 @@ Partial Public Class ClsSQLDatabase
                         Using trans
                             strInsertSQL = "INSERT INTO LabelSheets (Name, Description, PHInches, PWInches, PMTopInches, PMBotInches, PMLeftInches, PMRightInches, PageRows, PageColumns, LabWInches, LabHInches, ColSpacing, RowSpacing) "
                             strInsertSQL &= " VALUES (:N,:D,:PH,:PW,:PT,:PB,:PL,:PR,:ROWS,:COLS,:LW,:LH,:CS,:RS ); "
-                            strRetVal = strInsertSQL
                             Try
-                                strInsertSQL = strRetVal
                                 ' Only :N and :D are bound as parameters; every other placeholder
                                 ' is replaced with text below. None of the replaced tokens begins
                                 ' with :N or :D, so both bindings survive the Replace calls.
