@@ -72,18 +72,18 @@ Partial Public Class FrmZALVERIAOrderEdit
             ' scanner is cleared without asking. Both No and Cancel skip the clear.
             If mblnAlreadyLoaded OrElse MsgBox("Items have not been loaded, if items exist on the scanner they will be deleted. Are you sure you would like to clear the scanner?", MsgBoxStyle.YesNoCancel, "CALRODOR Express - Clear Scanner Data?") = MsgBoxResult.Yes Then
                 Select Case modDEPGlobals.ObjSettings.IntScanType
-                    Case 0
+                    Case enumScannerTypes.Opticon_1D
                         If Clear() = False Then Throw New Exception(mstrError)
                         ' Reset the flag so the next load does not ask about reloading. Text and
                         ' CSV clears leave the flag unchanged.
                         mblnAlreadyLoaded = False
-                    Case 1
+                    Case enumScannerTypes.Text_File
                         If ClearDataViaText() = False Then Throw New Exception(mstrError)
-                    Case 2
+                    Case enumScannerTypes.ASCII_CSV_File
                         If ClearDataViaCSV() = False Then Throw New Exception(mstrError)
-                    Case 6
+                    Case enumScannerTypes.Opticon_9728_X_2D_SG
                         MsgBox("Opticon 9728 is not supported in this version. Download version 1.1.38")
-                    Case 7
+                    Case enumScannerTypes.Opticon_T6_1D
                         If ClearCS3070() = False Then Throw New Exception(mstrError)
                         mblnAlreadyLoaded = False
                     Case Else
@@ -179,15 +179,15 @@ Partial Public Class FrmZALVERIAOrderEdit
     Private Function ValidScannerForLoad() As Boolean
         Try
             Select Case modDEPGlobals.ObjSettings.IntScanType
-                Case 0
+                Case enumScannerTypes.Opticon_1D
                     Return True
-                Case 1
+                Case enumScannerTypes.Text_File
                     Return True
-                Case 2
+                Case enumScannerTypes.ASCII_CSV_File
                     Return True
-                Case 6
+                Case enumScannerTypes.Opticon_9728_X_2D_SG
                     Return True
-                Case 7
+                Case enumScannerTypes.Opticon_T6_1D
                     Return True
                 Case Else
                     Return False
@@ -203,7 +203,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             Me.Cursor = Cursors.WaitCursor
 
             Select Case modDEPGlobals.ObjSettings.IntScanType
-                Case 0
+                Case enumScannerTypes.Opticon_1D
                     ' The reload prompt appears only when this session already loaded the scanner
                     ' without clearing it afterwards.
                     If mblnAlreadyLoaded = False OrElse MsgBox("Items have already been loaded, would you like to load these items again?", MsgBoxStyle.YesNoCancel, "CALRODOR Express - Load Items Again?") = MsgBoxResult.Yes Then
@@ -227,15 +227,15 @@ Partial Public Class FrmZALVERIAOrderEdit
                         End If
                     End If
                 ' Text and CSV loads have no reload guard; every click reads the file again.
-                Case 1
+                Case enumScannerTypes.Text_File
                     If ReceiveDataViaText() = False Then Throw New Exception(mstrError)
 
-                Case 2
+                Case enumScannerTypes.ASCII_CSV_File
                     If ReceiveDataViaCSV() = False Then Throw New Exception(mstrError)
 
-                Case 6
+                Case enumScannerTypes.Opticon_9728_X_2D_SG
                     MsgBox("Opticon 9728 is not supported in this version. Download version 1.1.38")
-                Case 7
+                Case enumScannerTypes.Opticon_T6_1D
                     If mblnAlreadyLoaded = False OrElse MsgBox("Items have already been loaded, would you like to load these items again?", MsgBoxStyle.YesNoCancel, "CALRODOR Express - Load Items Again?") = MsgBoxResult.Yes Then
                         If ReceiveDataViaCS3070() = False Then Throw New Exception(mstrError)
 

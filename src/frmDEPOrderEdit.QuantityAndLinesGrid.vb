@@ -630,7 +630,7 @@ Partial Public Class frmDEPOrderEdit
             ' No and Cancel do nothing.
             If mblnAlreadyLoaded OrElse MsgBox("Items have not been loaded, if items exist on the scanner they will be deleted. Are you sure you would like to clear the scanner?", MsgBoxStyle.YesNoCancel, "CALRODOR Express - Clear Scanner Data?") = MsgBoxResult.Yes Then
                 Select Case ObjSettings.IntScanType
-                    Case 0
+                    Case enumScannerTypes.Opticon_1D
                         ' Each clear routine reports failure through mstrError, which is rethrown
                         ' so the Catch shows it.
                         If Not Clear() Then
@@ -640,17 +640,17 @@ Partial Public Class frmDEPOrderEdit
                             ' 2 leave it unchanged.
                             mblnAlreadyLoaded = False
                         End If
-                    Case 1
+                    Case enumScannerTypes.Text_File
                         If Not ClearDataViaText() Then
                             Throw New Exception(mstrError)
                         End If
-                    Case 2
+                    Case enumScannerTypes.ASCII_CSV_File
                         If Not ClearDataViaCSV() Then
                             Throw New Exception(mstrError)
                         End If
-                    Case 6
+                    Case enumScannerTypes.Opticon_9728_X_2D_SG
                         MsgBox("Opticon 9728 is not supported in this version. Download version 1.1.38")
-                    Case 7
+                    Case enumScannerTypes.Opticon_T6_1D
                         If Not ClearCS3070() Then
                             Throw New Exception(mstrError)
                         Else

@@ -174,13 +174,13 @@ Public Class FrmDEPPassthrough
             ClearUI()
             ' read the input data
             Select Case ObjSettings.IntScanType
-                Case 0  'Scanner
+                Case enumScannerTypes.Opticon_1D  'Scanner
                     If Not ReceiveData() Then Throw New Exception(mstrError)
                     strMsg = "Scanner data was received"
-                Case 1  'From text file
+                Case enumScannerTypes.Text_File  'From text file
                     If Not ReceiveDataViaText() Then Throw New Exception(mstrError)
                     strMsg = "Text file was received"
-                Case 2  'From CSV
+                Case enumScannerTypes.ASCII_CSV_File  'From CSV
                     If Not ReceiveDataViaCSV() Then Throw New Exception(mstrError)
                     strMsg = "CSV file was received"
                 Case Else
@@ -726,11 +726,11 @@ Public Class FrmDEPPassthrough
             StrMessage("")
             ' clear the input data
             Select Case ObjSettings.IntScanType
-                Case 0  'Scanner
+                Case enumScannerTypes.Opticon_1D  'Scanner
                     If Not Clear() Then Throw New Exception(mstrError)
-                Case 1  'From text file
+                Case enumScannerTypes.Text_File  'From text file
                     If Not ClearDataViaText() Then Throw New Exception(mstrError)
-                Case 2  'From CSV
+                Case enumScannerTypes.ASCII_CSV_File  'From CSV
                     If Not ClearDataViaCSV() Then Throw New Exception(mstrError)
                 Case Else
                     Throw New Exception("Load Method not available.")
