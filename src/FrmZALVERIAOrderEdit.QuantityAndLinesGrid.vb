@@ -583,7 +583,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' The order type is locked once the order has any line, whatever IntType is.
                 If ObjSettings.ObjSelOrder.IntType = 1 Then
                     CboOrderType.Enabled = False
-                ElseIf ObjSettings.ObjSelOrder.IntType = 2 Then
+                ElseIf ObjSettings.ObjSelOrder.IntType = EnumOrderType.DE Then
                     CboOrderType.Enabled = False
                 Else
                     CboOrderType.Enabled = False

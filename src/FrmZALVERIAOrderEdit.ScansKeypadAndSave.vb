@@ -603,11 +603,11 @@ Partial Public Class FrmZALVERIAOrderEdit
                     ObjSettings.ObjSelOrder.IntType = 1
                     ObjSettings.ObjSelOrder.StrRoute = "CR"
                 Case "3-Pre-book"
-                    ObjSettings.ObjSelOrder.IntType = 3
+                    ObjSettings.ObjSelOrder.IntType = ENUM_ORDER_TYPE.DO_NEW
                 Case "2-Labels"
-                    ObjSettings.ObjSelOrder.IntType = 2
+                    ObjSettings.ObjSelOrder.IntType = EnumOrderType.DE
                 Case "4-Retail Inventory"
-                    ObjSettings.ObjSelOrder.IntType = 4
+                    ObjSettings.ObjSelOrder.IntType = EnumOrderType.DI
             End Select
 
             ' Checking export saves the order with status 1, otherwise 0.

@@ -321,7 +321,7 @@ Partial Public Class frmDEPOrderEdit
                     ObjSettings.ObjSelOrder.StrRoute = "CR" & cboDefReason.Text.Substring(0, 1)
 
                 Case "3-Pre-book"
-                    ObjSettings.ObjSelOrder.IntType = 3
+                    ObjSettings.ObjSelOrder.IntType = ENUM_ORDER_TYPE.DO_NEW
                     ' The route and ship date become month and day of month, each padded to two
                     ' digits, then the last two digits of the year. For example, month 3 and day 7
                     ' give "0307" followed by those two year digits. strDay holds DatePart with
@@ -335,12 +335,12 @@ Partial Public Class frmDEPOrderEdit
                     ObjSettings.ObjSelOrder.StrShipDate = strShipdate
 
                 Case "2-Labels"
-                    ObjSettings.ObjSelOrder.IntType = 2
+                    ObjSettings.ObjSelOrder.IntType = EnumOrderType.DE
                     ObjSettings.ObjSelOrder.StrRoute = txtRoute.Text
 
                 Case "4-Retail Inventory"
                     'Retail'
-                    ObjSettings.ObjSelOrder.IntType = 4
+                    ObjSettings.ObjSelOrder.IntType = EnumOrderType.DI
                     ObjSettings.ObjSelOrder.StrRoute = txtRoute.Text
 
                 ' A template is saved with type 0, the same as a normal order. Any order type text

@@ -370,7 +370,7 @@ Partial Public Class frmDEPOrderEdit
                 ' line exists.
                 If ObjSettings.ObjSelOrder.IntType = 1 Then
                     cboOrderType.Enabled = False
-                ElseIf ObjSettings.ObjSelOrder.IntType = 2 Then
+                ElseIf ObjSettings.ObjSelOrder.IntType = EnumOrderType.DE Then
                     cboOrderType.Enabled = False
                 Else
                     cboOrderType.Enabled = False

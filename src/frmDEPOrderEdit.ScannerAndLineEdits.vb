@@ -404,12 +404,12 @@ Partial Public Class frmDEPOrderEdit
             ' Order type 2 (retail label batch) and type 4 (retail inventory batch) lock quantity
             ' and unit. The message box is shown, and the throw then stops the dialog from
             ' opening.
-            If ObjSettings.ObjSelOrder.IntType = 2 Then
+            If ObjSettings.ObjSelOrder.IntType = EnumOrderType.DE Then
                 Beep()
                 MsgBox("You can't change the quantity or unit on a retail label batch.")
                 Throw New Exception("You can't change the quantity or unit on a retail label batch.")
             End If
-            If ObjSettings.ObjSelOrder.IntType = 4 Then
+            If ObjSettings.ObjSelOrder.IntType = EnumOrderType.DI Then
                 Beep()
                 MsgBox("You can't change the quantity or unit on a retail inventory batch.")
                 Throw New Exception("You can't change the quantity or unit on a retail inventory batch.")
