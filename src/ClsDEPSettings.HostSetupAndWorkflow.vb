@@ -335,7 +335,7 @@ Partial Public Class ClsDEPSettings
             Dim strCode As String = ""
             Dim strRec As String = "Device Code Data File " & vbCrLf
 
-            If IntModeIndex = 0 Then      'Salesman Mode
+            If IntModeIndex = EnumMode.inteSalesman Then      'Salesman Mode
                 ' PadLeft then Replace turns "123" into "000123". Spaces inside the number also
                 ' become zeros, and numbers longer than six characters are kept whole.
                 strCode = mstrSlsmnNo.PadLeft(6)

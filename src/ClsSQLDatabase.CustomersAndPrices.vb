@@ -207,7 +207,7 @@ ProblemProduct:
 									objCmd.CommandText = strSQL
 									objCmd.ExecuteNonQuery()
 									mintCustLines += 1
-									If ObjSettings.IntModeIndex = 1 Then	'update the lines count to show the number of customers (not for I1/corporate
+									If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteCustomer Then	'update the lines count to show the number of customers (not for I1/corporate
 										objCmd.CommandText = "Update Files Set Lines = 1 where Filename = 'CUSTS.DAT'"
 										objCmd.ExecuteNonQuery()
 										Exit Do

@@ -453,7 +453,7 @@ Public Class ClsSQLOrder
     Private Function ValidateSlsrep() As String
         Try
             'Mode: RFID = 0, Scanner = 1, Touch = 2
-            If ObjSettings.IntModeIndex = 0 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteSalesman Then
                 If mstrSlsrep = StrNull Then
                     mstrSlsrep = ObjSettings.StrSlsmnNo
                 ElseIf mstrSlsrep.Trim.Length = 0 Then

@@ -131,7 +131,7 @@ Public Class FrmDEPCustSearch
             ' In mode 0 a search with every box empty is refused. SetDefaultSearch refills the
             ' sales rep box first, so the next Find has a criterion unless all customers were
             ' requested. Modes 1 and 2 skip this check.
-            If ObjSettings.IntModeIndex = 0 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteSalesman Then
                 If txtSlsrep.Text.Trim.Length = 0 AndAlso
                     txtCustNo.Text.Trim.Length = 0 AndAlso
                     txtCustName.Text.Trim.Length = 0 AndAlso

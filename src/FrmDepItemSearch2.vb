@@ -1491,7 +1491,7 @@ Public Class FrmDEPItemSearch2
         Try
             Dim lobjItem As New ClsSQLItem
             lobjItem.LoadItem(pstrItemNo)
-            If ObjSettings.IntModeIndex = 0 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteSalesman Then
                 If lobjItem.StrBkExclude = "Y" Then
                     pstrMessage = "Are you sure you want to order this BOOK EXCLUDE item?"
                     If MsgBox(pstrMessage, MsgBoxStyle.YesNo, "Book Exclude Item") = vbNo Then

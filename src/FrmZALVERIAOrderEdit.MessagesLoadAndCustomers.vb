@@ -199,7 +199,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             ' then locks the screen to the first customer in the list.
             mblnLoading = False
 
-            If ObjSettings.IntModeIndex = 1 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteCustomer Then
                 CboCustomer.SelectedIndex = 0
                 ChkShowAll.Visible = False
                 BtnCustSearch.Visible = False

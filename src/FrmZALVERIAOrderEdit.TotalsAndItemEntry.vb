@@ -421,7 +421,7 @@ Partial Public Class FrmZALVERIAOrderEdit
     Private Function CanItemBeOrdered(ByRef pstrMessage As String) As Boolean
         Try
             'CALRODOR users are asked to confirm, all others can't order these items
-            If ObjSettings.IntModeIndex = 0 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteSalesman Then
                 If Me.mobjItem2.StrBkExclude = "Y" Then
                     PlayBeep()
                     pstrMessage = "Are you sure you want to order this BOOK EXCLUDE item?"

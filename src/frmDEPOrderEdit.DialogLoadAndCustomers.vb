@@ -164,7 +164,7 @@ Partial Public Class frmDEPOrderEdit
 
             ' In mode 1 the customer is fixed to the first list entry and every way of changing it
             ' is hidden or disabled.
-            If ObjSettings.IntModeIndex = 1 Then
+            If ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteCustomer Then
                 cboCustomer.SelectedIndex = 0
                 chkShowAll.Visible = False
                 btnCustSearch.Visible = False

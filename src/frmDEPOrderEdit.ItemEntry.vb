@@ -451,7 +451,7 @@ Partial Public Class frmDEPOrderEdit
 
         Try
             'Make sure item can be ordered.
-            If (ObjSettings.IntModeIndex = 0) Then 'Master
+            If (ObjSettings.IntModeIndex = ClsDEPSettings.EnumMode.inteSalesman) Then 'Master
 
                 If mobjItem2.StrBkExclude = "Y" Then
                     PlayBeep()
