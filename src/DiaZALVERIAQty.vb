@@ -286,53 +286,64 @@ Public Class DiaZALVERIAQty
     Private Sub DiaZALVERIAQty_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
+    ''' <summary>
+    ''' A digit pressed on a keypad button is added to strData before ProcessKeyPress checks it,
+    ''' so the length check sees the new length; Backspace removes the last one, and any other
+    ''' key adds nothing.
+    ''' </summary>
+    Private Sub AddKeyToData(ByVal pchrKey As Char)
+        If pchrKey >= "0"c AndAlso pchrKey <= "9"c Then
+            strData &= pchrKey
+        ElseIf pchrKey = ChrW(Keys.Back) Then
+            ProcessBack()
+        End If
+    End Sub
     Private Sub Btn1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn7.KeyPress
-        ' Only a digit key is added to the buffer before ProcessKeyPress checks it; Backspace removes one.
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn8.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn9.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn4.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn5_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn5.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn6.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn7_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn1.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn8_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn2.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn9_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn3.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn0_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Btn0.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnEnter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles BtnEnter.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnBack_KeyPress(sender As Object, e As KeyPressEventArgs) Handles BtnBack.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 

@@ -766,73 +766,85 @@ Public Class FrmDEPItemSearch2
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
+    ''' <summary>
+    ''' A digit pressed on a keypad button is added to strData before ProcessKeyPress checks it,
+    ''' so the length check sees the new length; Backspace removes the last one, and any other
+    ''' key adds nothing.
+    ''' </summary>
+    Private Sub AddKeyToData(ByVal pchrKey As Char)
+        If pchrKey >= "0"c AndAlso pchrKey <= "9"c Then
+            strData &= pchrKey
+        ElseIf pchrKey = ChrW(Keys.Back) Then
+            ProcessBack()
+        End If
+    End Sub
     Private Sub Btn1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn1.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub Btn2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn2.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn3.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn4.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn5.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn6.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn7.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn8.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn9.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub Btn0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn0.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub BtnEnter_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnEnter.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
 
     Private Sub BtnBack_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnBack.KeyPress
-        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar Else If e.KeyChar = ChrW(Keys.Back) Then ProcessBack()
+        AddKeyToData(e.KeyChar)
         e.Handled = ProcessKeyPress(e.KeyChar)
 
     End Sub
