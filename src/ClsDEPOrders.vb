@@ -478,6 +478,15 @@ Public Class ClsDEPOrders
 
     Public Function SaveOrder(ByRef pobjItems As ClsDEPSelItems) As Boolean
         Try
+            ' The items are this order's lines, so the name's counts are taken from them.
+            If Me.mstrOrderItemCnt = StrNull Then Me.mstrOrderItemCnt = pobjItems.IntCount
+            If Me.mstrOrderPieceCnt = StrNull Then
+                Dim intTempQty As Integer = 0
+                For intCntr As Integer = 0 To pobjItems.IntCount - 1
+                    intTempQty += Val(pobjItems.Item(intCntr).StrQty)
+                Next
+                Me.mstrOrderPieceCnt = intTempQty
+            End If
             Me.mstrNewFileName = Me.CreateNewOrderFilename()
 
             Dim strPath As String = ObjSettings.StrLocalExportPath
