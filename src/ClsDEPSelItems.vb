@@ -1015,7 +1015,8 @@ Public Class ClsDEPSelItems
                     If objPrice.sngU1Price <> 0 Then
                         Return objPrice.sngU1Price
                     Else
-                        Dim objItem As New ClsDEPItem
+                        Dim objItem As New ClsSQLItem
+                        objItem.LoadItem(pstrCustItem.Split(","c)(1).Trim)
                         Select Case objPrice.intSSUnit
                             Case 1
                                 Return objPrice.sngU1Price

@@ -412,7 +412,8 @@ Public Class ClsDEPSelItem
                 If objPriceLine.sngU1Price <> 0 Then
                     Return objPriceLine.sngU1Price
                 Else
-                    Dim objItem As New ClsDEPItem
+                    Dim objItem As New ClsSQLItem
+                    objItem.LoadItem(mstrItemNumber.Trim)
                     Select Case objPriceLine.intSSUnit
                         Case 1
                             Return objPriceLine.sngU1Price
