@@ -142,7 +142,7 @@ Public Class ClsSQLScanner
 
                 ' The left join keeps scans that have no line on the selected order. The order ID
                 ' is an Integer, so the concatenated text is always a number.
-                mstrSQL = "Select * from Scanner S left Join orderlines L on (L.OrderID = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L.ItemNum =S.ItemNum)" & " Where I.Whse = @Whse "
+                mstrSQL = "Select * from Scanner S left Join orderlines L on (L.OrderID = " & objSettings.ObjSelOrder.IntOrderID.ToString & " and L.ItemNum =S.ItemNum) Join Items I on (I.ItemNum =S.ItemNum)" & " Where I.Whse = @Whse "
 
                 ' pstrFilter is appended verbatim as an extra AND condition, so it must be a
                 ' complete SQL predicate. A blank or whitespace filter adds nothing.
@@ -375,8 +375,8 @@ Public Class ClsSQLScanner
     Private mstrBarcodeNotes As String = ""
     Private mstrValidationMessage As String = ""
     ''' <summary>
-    ''' The result is read from mobjItem, not from the return value. A blank barcode only appends to
-    ''' mstrValidationMessage and leaves mobjItem unchanged.
+    ''' The result is read from mobjItem, not from the return value. A blank barcode appends to
+    ''' mstrValidationMessage and leaves mobjItem with no item.
     ''' </summary>
     Public Function ValidateItem(ByVal pstrBarcode As String) As Boolean
         Try
@@ -385,6 +385,7 @@ Public Class ClsSQLScanner
             pstrBarcode = pstrBarcode.Trim
             If pstrBarcode.Length = 0 Then
                 ValidateItem = False
+                mobjItem = New ClsSQLItem
                 Throw New Exception("Barcode invalid: length zero.")
             End If
 

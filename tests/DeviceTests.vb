@@ -199,6 +199,22 @@ Public Class DeviceTests
         Assert.Equal({"ABCDEFGHIJ:1", "KLMNOPQRST:1"}, Lines(ObjSettings.ObjSelOrder.IntOrderID))
     End Sub
 
+    <Fact>
+    Public Sub StoredScansFindTheirItemsAndLoadWithThem()
+        LoadSamples()
+        ObjSettings.ObjSelOrder = New ClsSQLOrder With {.StrCustNum = "100001"}
+        Assert.True(ObjSettings.ObjSelOrder.SaveOrder())
+        Dim objScan As New ClsSQLScanner
+        Assert.True(objScan.AddScan(1, "200101", "UPC-A"))
+        Assert.True(objScan.AddScan(2, "", "UPC-A"))
+        Assert.True(objScan.FindItems(ObjSettings.ObjSelOrder.IntOrderID), objScan.StrError)
+        ' The blank scan finds no item; it does not take the item found before it.
+        Assert.Contains("Invalid UPC", objScan.StrInvalidItems)
+        Assert.True(objScan.AddToOrder(ObjSettings.ObjSelOrder.IntOrderID, 0), objScan.StrError)
+        Assert.True(objScan.LoadScanner("S.OrderID = " & ObjSettings.ObjSelOrder.IntOrderID), objScan.StrError)
+        Assert.Equal(1, objScan.IntCount)
+    End Sub
+
     ''' <summary>
     ''' The main grid's orders, newest first, as "OrderID CustNum SR LineCnt/QtyCnt", then the order's
     ''' route and message and its lines from the database.
