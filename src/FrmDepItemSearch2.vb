@@ -1497,9 +1497,9 @@ Public Class FrmDEPItemSearch2
     ''' Returns False with the reason in pstrMessage when the item may not be added. Mode index 0
     ''' only asks for confirmation; every other mode refuses outright. Book exclude is checked
     ''' before retail book exclude and only one of the two applies. Authorisation is checked in
-    ''' every mode.
+    ''' every mode. A Yes to an inactive item's substitute puts the substitute's number in pstrItemNo.
     ''' </summary>
-    Private Function CanItemBeOrdered(ByVal pstrItemNo As String, ByRef pstrMessage As String) As Boolean
+    Private Function CanItemBeOrdered(ByRef pstrItemNo As String, ByRef pstrMessage As String) As Boolean
         Try
             Dim lobjItem As New ClsSQLItem
             lobjItem.LoadItem(pstrItemNo)
@@ -1547,6 +1547,7 @@ Public Class FrmDEPItemSearch2
                         'No added Substitute Item
                         Throw New Exception("Substitute item has not been added.")
                     End If
+                    pstrItemNo = lobjItem.StrSubItem.Trim
                 Else 'If substitute items is not in the list !!
                     pstrMessage = "This is an inactive item and can't be ordered."
                     MsgBox(pstrMessage, MsgBoxStyle.Exclamation, "Inactive Item")

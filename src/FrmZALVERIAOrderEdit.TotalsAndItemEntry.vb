@@ -476,6 +476,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     If intAnswer = vbNo Then
                         Throw New Exception("Substitute item has not been added.")
                     End If
+                    Me.mobjItem2.LoadItem(Me.mobjItem2.StrSubItem.Trim)
                 Else
                     PlayBeep()
                     pstrMessage = "This is an inactive item and can't be ordered."

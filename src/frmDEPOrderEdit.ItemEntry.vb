@@ -506,6 +506,8 @@ Partial Public Class frmDEPOrderEdit
                     If MsgBox(pstrMessage, MsgBoxStyle.YesNo, "Substitute Item") = MsgBoxResult.No Then
                         Throw New Exception("Substitute item has not been added.")
                     End If
+                    mobjItem2.LoadItem(mobjItem2.StrSubItem.Trim)
+                    txtItemNo.Text = mobjItem2.StrItemNum
                 Else
                     PlayBeep()
                     pstrMessage = "This is an inactive item and can't be ordered."

@@ -365,6 +365,36 @@ Public Class OrderEditTests
         frm.Close()
     End Sub
 
+    ' Slip: Yes to an inactive item's substitute added the inactive item, in the item box and in the item search.
+    <Fact>
+    Public Sub InactiveItemTakesItsSubstituteOnYes()
+        Dim intOrderID As Integer = 0
+        Dim frm = OpenMain(Sub()
+                               Scalar("UPDATE Items SET Status = 'D', SubItem = '200102' WHERE ItemNum = '200101'")
+                               Scalar("UPDATE Items SET Status = 'I', SubItem = '200202' WHERE ItemNum = '200201'")
+                               intOrderID = MakeOrder("100001")
+                           End Sub)
+        EditSelected(frm, intOrderID,
+            Sub(ed)
+                ed.txtItemNo.Text = "200101"
+                Raise(ed.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                ed.btnItemSearch.PerformClick()
+                Assert.Equal("200102/0/1,200202/0/2", Lines(ed.dgLines))
+            End Sub,
+            Function(f)
+                Dim fs = TryCast(f, FrmDEPItemSearch2)
+                If fs Is Nothing Then Return Sub() CType(f.Controls.Cast(Of Control).First(Function(c) c.Text = "Yes"), Button).PerformClick()
+                Return Sub()
+                           fs.txtItem.Text = "CRUNCHY POTATO"
+                           fs.btnFind.PerformClick()
+                           fs.dg.CurrentCell = fs.dg.Rows(0).Cells("Item")
+                           fs.btn2.PerformClick()
+                           fs.btnEnter.PerformClick()
+                       End Sub
+            End Function)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub CustomerNumberOutsideTheListStartsTheOrder()
         Dim frm = OpenMain()

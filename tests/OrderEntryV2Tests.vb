@@ -219,6 +219,21 @@ Public Class OrderEntryV2Tests
         frm.Close()
     End Sub
 
+    ' Slip: Yes to a discontinued item's substitute added the discontinued item.
+    <Fact>
+    Public Sub DiscontinuedItemTakesItsSubstituteOnYes()
+        Dim frm As frmDEPmain = OpenMain()
+        Query("update ITEMS set Status = 'D', SubItem = '200102' where ItemNum = '200101'")
+        Edit(frm.btnNew, Sub(ed)
+                              Assert.True(ed.UpdateCustBox("100001"))
+                              EnterData(ed, "200101")
+                              Assert.Equal("1", Cell(ed.DgLines, "200102", "Qty"))
+                              Assert.Equal(1, ed.DgLines.RowCount)
+                          End Sub,
+              Function(f) ClickButton(f, "Yes"))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub PriceOverrideSetsTheLinePrice()
         Dim frm As frmDEPmain = OpenMain()
