@@ -463,9 +463,12 @@ Partial Public Class frmDEPOrderEdit
                     ObjSettings.ObjSelOrder.LoadOrder(intOrderID)
                 End If
             End If
-            ' The quantity is cleared on every type change. The label types then set it back to
-            ' "1".
+            ' Every type change clears the quantity and enables the quantity box (as Qty Entry
+            ' says) and the unit box. The label types then set the quantity back to "1" and
+            ' disable its box again.
             txtQty.Text = ""
+            txtQty.Enabled = chkQtyEntry.Checked
+            cboUnit.Enabled = True
 
             ' The in-memory type is made to match the combo's number. This also runs when
             ' ChangeOrderType returned False above.

@@ -365,6 +365,26 @@ Public Class OrderEditTests
         frm.Close()
     End Sub
 
+    ' Slip: after Labels, a plain order kept the quantity and unit boxes disabled.
+    <Fact>
+    Public Sub OrderAfterLabelsTakesQuantitiesAgain()
+        Dim frm = OpenMain(Sub()
+                               ObjSettings.BlnAllowLabels = True
+                               ObjSettings.BlnQtyEntry = True
+                           End Sub)
+        Drive(Of frmDEPOrderEdit)(AddressOf frm.btnNew.PerformClick,
+            Sub(ed)
+                Assert.True(ed.UpdateCustBox("100001"))
+                ed.cboOrderType.SelectedItem = "2-Labels"
+                ed.cboOrderType.SelectedItem = "0-Order"
+                Assert.True(ed.txtQty.Enabled)
+                Assert.True(ed.cboUnit.Enabled)
+                ed.btnExit.PerformClick()
+            End Sub)
+        ObjSettings.BlnQtyEntry = False
+        frm.Close()
+    End Sub
+
     ' Slip: Yes to an inactive item's substitute added the inactive item, in the item box and in the item search.
     <Fact>
     Public Sub InactiveItemTakesItsSubstituteOnYes()
