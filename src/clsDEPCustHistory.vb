@@ -1065,18 +1065,18 @@ Public Class ClsDEPCustHistory
                     com.Parameters.AddWithValue(":Filter2", strFilterBy2)
                 End If
 
+                Dim strDesc As String = If(mblnSortDesc, " DESC", "")
                 ' "Item" and "ItemNo" become two-key sorts with unit as the second key. Any other
                 ' name is quoted as an identifier, so it must name a result column or alias. A
                 ' sort name of Nothing makes QuoteSortColumn throw, and the load returns False.
                 Select Case mstrSortBy
                     Case "Item"
-                        strSql += " ORDER BY I.Item, H.Unit "
+                        strSql += " ORDER BY I.Item" & strDesc & ", H.Unit" & strDesc & " "
                     Case "ItemNo"
-                        strSql += " ORDER BY H.ItemNo, H.Unit "
+                        strSql += " ORDER BY H.ItemNo" & strDesc & ", H.Unit" & strDesc & " "
                     Case Else
-                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy)
+                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy) & strDesc
                 End Select
-                If mblnSortDesc Then mstrSortBy += " DESC "
 
                 com.CommandText = strSql
                 dr = com.ExecuteReader()
@@ -1126,15 +1126,15 @@ Public Class ClsDEPCustHistory
                 strSql += " Left Join Price P on (P.CustNum = H.CUSTNUM and P.ItemNum = H.ITEMNO ) "
                 strSql += " WHERE H.CustNum = :CustNum "
                 com.Parameters.AddWithValue(":CustNum", StrCustNum.Trim)
+                Dim strDesc As String = If(mblnSortDesc, " DESC", "")
                 Select Case mstrSortBy
                     Case "Item"
-                        strSql += " ORDER BY I.Item, H.Unit "
+                        strSql += " ORDER BY I.Item" & strDesc & ", H.Unit" & strDesc & " "
                     Case "ItemNo"
-                        strSql += " ORDER BY H.ItemNo, H.Unit "
+                        strSql += " ORDER BY H.ItemNo" & strDesc & ", H.Unit" & strDesc & " "
                     Case Else
-                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy)
+                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy) & strDesc
                 End Select
-                If mblnSortDesc Then mstrSortBy += " DESC "
 
                 com.CommandText = strSql
                 dr = com.ExecuteReader()
@@ -1267,15 +1267,15 @@ Public Class ClsDEPCustHistory
                     com.Parameters.AddWithValue(":Filter2", strFilterBy2)
                 End If
 
+                Dim strDesc As String = If(mblnSortDesc, " DESC", "")
                 Select Case mstrSortBy
                     Case "Item"
-                        strSql += " ORDER BY I.Item, H.Unit "
+                        strSql += " ORDER BY I.Item" & strDesc & ", H.Unit" & strDesc & " "
                     Case "ItemNo"
-                        strSql += " ORDER BY H.ItemNo, H.Unit "
+                        strSql += " ORDER BY H.ItemNo" & strDesc & ", H.Unit" & strDesc & " "
                     Case Else
-                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy)
+                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy) & strDesc
                 End Select
-                If mblnSortDesc Then mstrSortBy += " DESC "
 
                 com.CommandText = strSql
                 dr = com.ExecuteReader()
@@ -1340,15 +1340,15 @@ Public Class ClsDEPCustHistory
                 strSql += " AND I.Whse = :Whse "
                 com.Parameters.AddWithValue(":CustNum", StrCustNum.Trim)
                 com.Parameters.AddWithValue(":Whse", ObjSettings.ObjSelOrder.StrWhse)
+                Dim strDesc As String = If(mblnSortDesc, " DESC", "")
                 Select Case mstrSortBy
                     Case "Item"
-                        strSql += " ORDER BY I.Item, H.Unit "
+                        strSql += " ORDER BY I.Item" & strDesc & ", H.Unit" & strDesc & " "
                     Case "ItemNo"
-                        strSql += " ORDER BY H.ItemNo, H.Unit "
+                        strSql += " ORDER BY H.ItemNo" & strDesc & ", H.Unit" & strDesc & " "
                     Case Else
-                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy)
+                        strSql = strSql + " ORDER BY " & QuoteSortColumn(mstrSortBy) & strDesc
                 End Select
-                If mblnSortDesc Then mstrSortBy += " DESC "
 
                 com.CommandText = strSql
                 dr = com.ExecuteReader()
