@@ -133,11 +133,12 @@ Partial Public Class ClsDEPSettings
                     ' the method returns False.
                     If SetRegistryValueWithEncryption(mstrRegNmDefaultWarehouse, strValue, mstrError) Then
                         mstrDefaultWarehouse = strValue
-                        ' Val reads only the leading number, so "0", "1", blank or non-numeric
-                        ' values leave ImportItemFile at its previous value. For example, "3"
-                        ' gives "ITEMS3", " 2 " gives "ITEMS2", and "3A" gives "ITEMS3A".
-                        If Val(mstrDefaultWarehouse) > 1 Then
-                            strValue = "ITEMS" & mstrDefaultWarehouse.Trim
+                        ' Val reads only the leading number, so "0", blank or non-numeric
+                        ' values leave ImportItemFile at its previous value. For example, "1"
+                        ' gives the base "ITEMS", "3" gives "ITEMS3", " 2 " gives "ITEMS2", and
+                        ' "3A" gives "ITEMS3A".
+                        If Val(mstrDefaultWarehouse) >= 1 Then
+                            strValue = "ITEMS" & If(Val(mstrDefaultWarehouse) > 1, mstrDefaultWarehouse.Trim, "")
                             ' This registry name is a literal, not one of the mstrRegNm fields.
                             If SetRegistryValueWithEncryption("ImportItemFile", strValue, mstrError) Then
                                 mstrImportItemFile = strValue

@@ -55,6 +55,28 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub InitialSettingsImportBackToWarehouse1UsesTheBaseItemFile()
+        Using host As New FtpHost(), w As New DialogWatcher()
+            host.UseInSettings()
+            Dim strINI As String = Path.Combine(host.Root, "QDLS", "CALRODOREXP", "DEVICES", "Customer.INI")
+            Dim frm = OpenForm(Of FrmDEPInitialSettings)()
+            frm.cboMode.SelectedIndex = 1
+            frm.txtCustNo.Text = "100001"
+            frm.txtSlsmnNo.Text = "None"
+            File.WriteAllText(strINI, "[Mode Settings]" & vbCrLf & "DefaultWarehouse^3" & vbCrLf)
+            frm.btnImport.PerformClick()
+            Assert.Equal("ITEMS3", ObjSettings.StrImportItemFile)
+            File.WriteAllText(strINI, "[Mode Settings]" & vbCrLf & "DefaultWarehouse^1" & vbCrLf)
+            frm.btnImport.PerformClick()
+            Assert.Equal("ITEMS", ObjSettings.StrImportItemFile)
+            frm.Close()
+        End Using
+        Dim objRestart As New ClsDEPSettings
+        Assert.True(objRestart.LoadHostSettings(), objRestart.StrError)
+        Assert.Equal("ITEMS", objRestart.StrImportItemFile)
+    End Sub
+
+    <Fact>
     Public Sub CollectionDeviceSavesScanTypePortAndFileForTheNextStart()
         Using w As New DialogWatcher()
             Dim frm = OpenForm(Of FrmDEPCollection)()
