@@ -1036,28 +1036,30 @@ Public Class ClsSQLOrder
 
             '5. 23 char message
             Try
-                ' For type 3, the prefix is written back into mstrMessage itself, so every call
-                ' adds it again. When there is no 6-character ship date, "SHIP 000000" takes 11 of
-                ' the 23 characters, which leaves 12 for the message text.
+                ' For type 3, the prefix goes only into the record, not into mstrMessage, so
+                ' building the header again does not add it twice. When there is no 6-character
+                ' ship date, "SHIP 000000" takes 11 of the 23 characters, which leaves 12 for the
+                ' message text.
+                Dim lstrMessage As String = mstrMessage
                 Select Case mintType
-                    Case 3   'Retail Inventory
+                    Case 3   'Prebook
                         If StrShipDate.Trim.Length = 6 Then
-                            mstrMessage = "SHIP " & StrShipDate & mstrMessage
+                            lstrMessage = "SHIP " & StrShipDate & mstrMessage
                         Else
-                            mstrMessage = "SHIP 000000" & mstrMessage
+                            lstrMessage = "SHIP 000000" & mstrMessage
                         End If
                     Case 0   'Order
                     Case 1   'Credit
                     Case 2   'Labels
-                    Case 4   'Prebook
+                    Case 4   'Retail Inventory
                     Case 5   'Template
                     Case Else
                         'no action - message unchanged.
                 End Select
-                If mstrMessage.Length > mintMessageLength Then
-                    lstrPiece = mstrMessage.Substring(0, mintMessageLength)
+                If lstrMessage.Length > mintMessageLength Then
+                    lstrPiece = lstrMessage.Substring(0, mintMessageLength)
                 Else
-                    lstrPiece = mstrMessage
+                    lstrPiece = lstrMessage
                 End If
                 lstrPiece = lstrPiece.PadRight(mintMessageLength)
                 lstrRecord += lstrPiece

@@ -333,6 +333,25 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ' Slip: sending a pre-book again after a failed upload wrote its ship prefix twice.
+    <Fact>
+    Public Sub PrebookSentAgainAfterAFailedUploadHasOneShipPrefix()
+        Using host As New FtpHost(), w = Watch()
+            UseExportSettings()
+            host.UseInSettings("wrong")
+            NewOrder("100001", 0, "200101:3:0")
+            ObjSettings.ObjSelOrder.IntType = 3
+            ObjSettings.ObjSelOrder.StrShipDate = "030799"
+            ObjSettings.ObjSelOrder.StrMessage = "CALL FIRST"
+            ObjSettings.ObjSelOrder.ObjLines.LoadLines()
+            Assert.False(ObjSettings.ObjSelOrder.SendCurrentOrder())
+            host.UseInSettings()
+            Assert.True(ObjSettings.ObjSelOrder.SendCurrentOrder(), ObjSettings.ObjSelOrder.StrError)
+            Assert.StartsWith("H12    00100001  " & "SHIP 030799CALL FIRST  " & Today.ToString("MMddyy") & "PREBOK",
+                              File.ReadAllText(Path.Combine(host.Root, "QDLS", "CALRODOREXP", "IN", RCV)))
+        End Using
+    End Sub
+
     ' Slips: price cents lost a leading zero (2.05 written as 2.50); an item longer than 13
     ' characters lost its first character.
     <Fact>
