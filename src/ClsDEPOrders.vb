@@ -747,9 +747,9 @@ Public Class ClsDEPOrders
                         ' The prefix uses the route as it stands here; the route section below
                         ' replaces it with "PREBOK" only afterwards. "SHIP " plus a six-character
                         ' route takes 11 of the 23 message characters, leaving 12 for the original
-                        ' text.
+                        ' text. A message reloaded with the prefix already on it is kept as it is.
                         If Me.mstrMessage.IndexOf("SHIP ") = 0 Then
-                            Me.mstrMessage = "SHIP " & Me.mstrRoute.PadRight(6) & Me.mstrMessage
+                            'already prefixed
                         Else
                             Me.mstrMessage = "SHIP " & Me.mstrRoute.PadRight(6) & Me.mstrMessage
                         End If
