@@ -1153,7 +1153,7 @@ Public Class ClsDEPOrders
 
     ''' <summary>
     ''' Only whole values from 1 to 99999 pass the range check; outside it the price becomes
-    ''' "00000".
+    ''' "00000". Inside it the price is zero-padded on the left: "125" gives "00125".
     ''' </summary>
     Private Function ValidatePrice(ByRef pstrValue As String, ByVal pintLen As Integer, pstrItem As String) As String
         Try
@@ -1171,6 +1171,7 @@ Public Class ClsDEPOrders
                 TempReturnValue = "00000"
             Else
                 TempReturnValue = intTemp.ToString()
+                TempReturnValue = TempReturnValue.PadLeft(pintLen, "0")
             End If
 
             If TempReturnValue.Length < pintLen Then
