@@ -320,6 +320,8 @@ Public Class ClsDEPDeviceHistory
                     Catch exihist As Exception
 
                     End Try
+                    ' With no history dates there is no date column to fill.
+                    If strhistdate.Trim.Length = 0 Then Continue For
                     For Each drhist As DataRow In mdtHistory.Rows
                         strsql = "Select sum(Qty) from orderlines L join orders O on (O.orderID = L.orderid) where O.custnum =@CustNum and O.EntryDt = @EntryDt and O.status =2 and L.ItemNum =@ItemNum "
                         cmdsql.CommandText = strsql

@@ -250,6 +250,29 @@ Public Class SideScreenTests
     End Sub
 
     <Fact>
+    Public Sub DeviceHistoryWithAFilterLoadsForACustomerWithNoHistory()
+        LoadHostSample()
+        Dim strItems As String = ""
+        Dim w = RunEditor(
+            Sub(frm)
+                ' Customer 100002 has no sent orders; leaving the customer box enables the order's
+                ' buttons, History among them.
+                frm.LoadCustomerDetails("100002")
+                GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.txtCustNo, {EventArgs.Empty})
+                Press(frm.btnShowCat)
+                frm.cboCategories.SelectedIndex = frm.cboCategories.FindString("30:")
+                Press(frm.btnHistory)
+            End Sub,
+            Function(f)
+                Dim h = TryCast(f, FrmDEPDeviceHistory)
+                If h Is Nothing Then Return False
+                strItems = String.Join(",", h.dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ItemNum").Value.ToString).OrderBy(Function(x) x))
+                Return False
+            End Function)
+        Assert.Equal("200301,200302", strItems)
+    End Sub
+
+    <Fact>
     Public Sub ProductSearchKeyedQuantityAddsTheLine()
         LoadHostSample()
         Dim intOrder As Integer
