@@ -101,8 +101,8 @@ Public Class FrmDEPDeviceHistory
             dg.Columns("Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dg.Columns("SSUQOH").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
-            ' Handlers index objDT.Rows directly with e.RowIndex. That only matches while grid
-            ' order matches table order.
+            ' Handlers take the clicked row's DataRow through the grid row, so a sorted grid still
+            ' changes the item clicked.
             dg.Columns("Qty").SortMode = DataGridViewColumnSortMode.NotSortable
 
             Return True
@@ -200,7 +200,7 @@ Public Class FrmDEPDeviceHistory
     Private Function PerformUpdateGridWithAdd1(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
         Try
             Dim objDT As DataTable = CType(dg.DataSource, DataTable)
-            Dim objRow As DataRow = objDT.Rows.Item(pintRow)
+            Dim objRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intQty As Integer = 0
             Dim intNewQty As Integer = 0
 
@@ -245,7 +245,7 @@ Public Class FrmDEPDeviceHistory
     Private Function PerformUpdateGridWithSub1(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
         Try
             Dim objDT As DataTable = CType(dg.DataSource, DataTable)
-            Dim objRow As DataRow = objDT.Rows.Item(pintRow)
+            Dim objRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intQty As Integer = 0
             Dim intNewQty As Integer = 0
             If objRow.Item(pintCol) Is System.DBNull.Value Then
@@ -291,7 +291,7 @@ Public Class FrmDEPDeviceHistory
     Private Function PerformUpdateUnit(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
         Try
             Dim objDT As DataTable = CType(dg.DataSource, DataTable)
-            Dim objRow As DataRow = objDT.Rows.Item(pintRow)
+            Dim objRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intOldQty As Integer = 0
             Dim intQty As Integer = 0
             Dim intnewUnit As Integer = 0

@@ -250,6 +250,27 @@ Public Class SideScreenTests
     End Sub
 
     <Fact>
+    Public Sub DeviceHistoryClickOnASortedGridSetsTheItemClicked()
+        LoadHostSample()
+        SentOrder("200101:1", "200102:5")
+        Dim intOrder As Integer
+        Dim w = RunEditor(
+            Sub(frm)
+                intOrder = ObjSettings.ObjSelOrder.IntOrderID
+                Press(frm.btnHistory)
+            End Sub,
+            Function(f)
+                Dim h = TryCast(f, FrmDEPDeviceHistory)
+                If h Is Nothing Then Return False
+                h.dg.Sort(h.dg.Columns("ItemNum"), System.ComponentModel.ListSortDirection.Descending)
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                Return False
+            End Function)
+        Assert.Equal("1/0", DbQty(intOrder, "200102"))
+        Assert.Equal("", DbQty(intOrder, "200101"))
+    End Sub
+
+    <Fact>
     Public Sub DeviceHistoryWithAFilterLoadsForACustomerWithNoHistory()
         LoadHostSample()
         Dim strItems As String = ""
