@@ -10,6 +10,8 @@ Public Class FrmDEPDeviceHistory
     Dim mintFilterBy As Integer = 0
     Dim mstrFilterBy As String = ""
     Dim mstrError As String = ""
+    ' The unit the Unit column moved each item's order line to; other lines are in the default unit.
+    Dim mdicLineUnit As New Dictionary(Of String, String)
 
     Private Sub FrmDEPDeviceHistory_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
@@ -214,7 +216,7 @@ Public Class FrmDEPDeviceHistory
             If intQty = 0 Then
                 AddItemLine(objRow.Item("ItemNum"), mstrDefaultUnit, intNewQty)
             Else
-                UpdateItemLine(objRow.Item("ItemNum"), mstrDefaultUnit, intNewQty)
+                UpdateItemLine(objRow.Item("ItemNum"), LineUnit(objRow.Item("ItemNum")), intNewQty)
             End If
 
             ' Edits are committed to the table before it is rebound, so rows are not left in a
@@ -267,9 +269,9 @@ Public Class FrmDEPDeviceHistory
             ' Reaching zero removes the order line rather than updating it. That happens when the
             ' stored value is 2, meaning it was 1 before the click.
             If intNewQty = 0 Then
-                DeleteItemLine(objRow.Item("ItemNum"), mstrDefaultUnit)
+                DeleteItemLine(objRow.Item("ItemNum"), LineUnit(objRow.Item("ItemNum")))
             Else
-                UpdateItemLine(objRow.Item("ItemNum"), mstrDefaultUnit, intNewQty)
+                UpdateItemLine(objRow.Item("ItemNum"), LineUnit(objRow.Item("ItemNum")), intNewQty)
             End If
 
             objDT.AcceptChanges()
@@ -470,6 +472,7 @@ Public Class FrmDEPDeviceHistory
             If Not ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(
                 pstrItemNo, CInt(pstrQty), pstrUnit) _
                 Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit(pstrItemNo) = pstrUnit
             If ObjSettings.BlnOrdEntryV2 = True Then
                 frmParent2.RefreshGridNew()
                 frmParent2.UpdatePrices()
@@ -484,6 +487,14 @@ Public Class FrmDEPDeviceHistory
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The unit of the item's order line: the one the Unit column gave it, else the default unit.
+    ''' </summary>
+    Private Function LineUnit(ByVal pstrItemNo As String) As String
+        If mdicLineUnit.ContainsKey(pstrItemNo) Then Return mdicLineUnit(pstrItemNo)
+        Return mstrDefaultUnit
+    End Function
+
     Private Sub DeleteItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String)
         Try
             ' A line is identified by item number and unit together. A different default unit
@@ -491,6 +502,7 @@ Public Class FrmDEPDeviceHistory
             If Not ObjSettings.ObjSelOrder.ObjLines.DeleteItem(
                 pstrItemNo, pstrUnit) _
                 Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit.Remove(pstrItemNo)
             If ObjSettings.BlnOrdEntryV2 = True Then
                 frmParent2.RefreshGridNew()
                 frmParent2.UpdatePrices()

@@ -91,6 +91,11 @@ Public Class SideScreenTests
         GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dg, {New DataGridViewCellEventArgs(dg.Columns(pstrCol).Index, pintRow)})
     End Sub
 
+    ''' <summary>Raises a grid's double-click as a user's double-click on a cell does.</summary>
+    Private Shared Sub DoubleClickCell(dg As DataGridView, pstrCol As String, pintRow As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dg, {New DataGridViewCellEventArgs(dg.Columns(pstrCol).Index, pintRow)})
+    End Sub
+
     ''' <summary>Types a value into a grid cell and leaves it, as a user keys a quantity.</summary>
     Private Shared Sub KeyCell(dg As DataGridView, pstrCol As String, pintRow As Integer, pstrValue As String)
         dg.CurrentCell = dg.Item(pstrCol, pintRow)
@@ -247,6 +252,32 @@ Public Class SideScreenTests
                 Return False
             End Function)
         Assert.Equal("200301,200302", strItems)
+    End Sub
+
+    <Fact>
+    Public Sub DeviceHistoryQtyClicksAfterAUnitChangeSetThatLine()
+        LoadHostSample()
+        SentOrder("200102:5")
+        Dim intOrder As Integer
+        Dim w = RunEditor(
+            Sub(frm)
+                intOrder = ObjSettings.ObjSelOrder.IntOrderID
+                Press(frm.btnHistory)
+            End Sub,
+            Function(f)
+                Dim h = TryCast(f, FrmDEPDeviceHistory)
+                If h Is Nothing Then Return False
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ' A double-click is a click and then the double-click: 4 goes to 5 and then 3.
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                DoubleClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                Return False
+            End Function)
+        Assert.Equal("3/1", DbQty(intOrder, "200102"))
     End Sub
 
     <Fact>
