@@ -7,6 +7,8 @@ Public Class FrmDEPHotList
     Private mobjHotList As ClsDEPHotList
     Private mblnLoading As Boolean = True
     Private mstrDefaultUnit As String = "0"
+    ' The unit the Unit column moved each item's order line to; other lines are in the default unit.
+    Private mdicLineUnit As New Dictionary(Of String, String)
     Private mstrSearchData As String = ""
     Private mstrError As String = ""
     Private mintSelHotListID As Integer = 0
@@ -25,8 +27,8 @@ Public Class FrmDEPHotList
 
             lblCustomer.Text = ObjSettings.ObjSelOrder.ObjCustomer.StrCustomer
             ' Load reads frmParent here, so it must be assigned before the form is shown. The
-            ' unit's index, stored as text, becomes the unit for every line this screen adds,
-            ' updates or deletes.
+            ' unit's index, stored as text, becomes the unit for every line this screen adds, and
+            ' for updates and deletes of lines the Unit column has not moved.
             mstrDefaultUnit = frmParent.cboUnit.SelectedIndex
 
             ' Failures are shown through mstrError in the catch below rather than raised further.
@@ -226,7 +228,7 @@ Public Class FrmDEPHotList
             If intOldQty = 0 Then
                 AddItemLine(dgItems.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
             Else
-                UpdateItemLine(dgItems.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dgItems.Item("ItemNum", pintRow).Value, LineUnit(dgItems.Item("ItemNum", pintRow).Value), intNewQty)
             End If
 
             'Now change Qty/Low/No stock color if needed
@@ -296,9 +298,9 @@ Public Class FrmDEPHotList
             If intNewQty = 0 Then
                 ' DeleteItemLine, unlike UpdateItemLine, does not reload the hot list grid, so the
                 ' grid keeps the quantity written above.
-                DeleteItemLine(dgItems.Item("ItemNum", pintRow).Value, mstrDefaultUnit)
+                DeleteItemLine(dgItems.Item("ItemNum", pintRow).Value, LineUnit(dgItems.Item("ItemNum", pintRow).Value))
             Else
-                UpdateItemLine(dgItems.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dgItems.Item("ItemNum", pintRow).Value, LineUnit(dgItems.Item("ItemNum", pintRow).Value), intNewQty)
             End If
 
             dgItems.Update()
@@ -456,6 +458,7 @@ Public Class FrmDEPHotList
         Try
 
             If Not (ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit(pstrItemNo) = pstrUnit
 
             'Now update the order screen
             frmParent.RefreshGridNew()
@@ -467,10 +470,19 @@ Public Class FrmDEPHotList
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The unit of the item's order line: the one the Unit column gave it, else the default unit.
+    ''' </summary>
+    Private Function LineUnit(pstrItemNo As String) As String
+        If mdicLineUnit.ContainsKey(pstrItemNo) Then Return mdicLineUnit(pstrItemNo)
+        Return mstrDefaultUnit
+    End Function
+
     Private Sub DeleteItemLine(pstrItemNo As String, pstrUnit As String)
         Try
 
             If Not (ObjSettings.ObjSelOrder.ObjLines.DeleteItem(pstrItemNo, pstrUnit)) Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit.Remove(pstrItemNo)
 
             'Now update the order screen
             frmParent.RefreshGridNew()

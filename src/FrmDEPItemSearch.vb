@@ -11,6 +11,8 @@ Public Class FrmDEPItemSearch
     Private mobjItemSearch As ClsDEPItemSearch
 
     Private mstrDefaultUnit As String = "0"
+    ' The unit the Unit column moved each item's order line to; other lines are in the default unit.
+    Private mdicLineUnit As New Dictionary(Of String, String)
     Private mstrFilterBy As String = ""
     ''' <summary>
     ''' Nothing in this form changes the sort column; only the direction follows header clicks.
@@ -34,8 +36,9 @@ Public Class FrmDEPItemSearch
             End If
 
             lblCustomer.Text = ObjSettings.ObjSelOrder.ObjCustomer.StrCustomer
-            ' The parent's unit combo index is kept as text and used as the unit for every add,
-            ' update and delete from this screen. frmParent must be set before the form loads.
+            ' The parent's unit combo index is kept as text and used as the unit for every add from
+            ' this screen, and for updates and deletes of lines the Unit column has not moved.
+            ' frmParent must be set before the form loads.
             mstrDefaultUnit = frmParent.cboUnit.SelectedIndex
             mstrFilterBy = frmParent.mstrFilterBy
             ' The parent's filter text seeds the description box so the grid opens already
@@ -481,7 +484,7 @@ Public Class FrmDEPItemSearch
                 End If
                 AddItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
             Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value), intNewQty)
             End If
 
             dg.Update()
@@ -554,9 +557,9 @@ Public Class FrmDEPItemSearch
             dg.Item("Qty", pintRow).Value = intNewQty
             ' DeleteItemLine does not call LoadGrid, so the row keeps the 0 written above.
             If intNewQty = 0 Then
-                DeleteItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit)
+                DeleteItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value))
             Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value), intNewQty)
             End If
 
             dg.Update()
@@ -723,6 +726,7 @@ Public Class FrmDEPItemSearch
             If Not ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) Then
                 Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             End If
+            mdicLineUnit(pstrItemNo) = pstrUnit
             frmParent.PlaySound("Enter")
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
@@ -732,11 +736,20 @@ Public Class FrmDEPItemSearch
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The unit of the item's order line: the one the Unit column gave it, else the default unit.
+    ''' </summary>
+    Private Function LineUnit(pstrItemNo As String) As String
+        If mdicLineUnit.ContainsKey(pstrItemNo) Then Return mdicLineUnit(pstrItemNo)
+        Return mstrDefaultUnit
+    End Function
+
     Private Sub DeleteItemLine(pstrItemNo As String, pstrUnit As String)
         Try
             If Not ObjSettings.ObjSelOrder.ObjLines.DeleteItem(pstrItemNo, pstrUnit) Then
                 Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
             End If
+            mdicLineUnit.Remove(pstrItemNo)
             frmParent.PlaySound("Deleted")
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()

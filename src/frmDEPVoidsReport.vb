@@ -14,6 +14,8 @@ Public Class FrmDEPVoidsReport
     Private mobjVoids As ClsDEPVoids
 
     Private mstrDefaultUnit As String = "0"
+    ' The unit the Unit column moved each item's order line to; other lines are in the default unit.
+    Private mdicLineUnit As New Dictionary(Of String, String)
 
     Private mstrError As String = ""
     Private mstrSearchData As String = ""
@@ -30,8 +32,8 @@ Public Class FrmDEPVoidsReport
             If mobjVoids Is Nothing Then mobjVoids = New ClsDEPVoids()
             lblCustomer.Text = ObjSettings.ObjSelOrder.ObjCustomer.StrCustomer
 
-            ' Captured once at load as the parent's unit combo index, as text. Every add, update
-            ' and delete uses it, not the row's Unit column.
+            ' Captured once at load as the parent's unit combo index, as text. Every add uses it,
+            ' and so do updates and deletes of lines the Unit column has not moved.
             mstrDefaultUnit = CStr(frmParent.cboUnit.SelectedIndex)
 
             LoadGrid()
@@ -175,7 +177,7 @@ Public Class FrmDEPVoidsReport
             If intQty = 0 Then
                 AddItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
             Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value), intNewQty)
             End If
             dg.Update()
             ' Stock checks against the new quantity. Example: on hand 5 and qty 5 is red; on hand
@@ -233,9 +235,9 @@ Public Class FrmDEPVoidsReport
             intNewQty = intQty - 2
             dg.Item("Qty", pintRow).Value = intNewQty
             If (intNewQty = 0) Then
-                DeleteItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit)
+                DeleteItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value))
             Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, LineUnit(dg.Item("ItemNum", pintRow).Value), intNewQty)
             End If
 
             dg.Update()
@@ -369,6 +371,7 @@ Public Class FrmDEPVoidsReport
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
             If ObjSettings.ObjSelOrder.ObjLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit(pstrItemNo) = pstrUnit
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
         Catch ex As Exception
@@ -376,9 +379,17 @@ Public Class FrmDEPVoidsReport
             StrMessage(mstrError, 1)
         End Try
     End Sub
+    ''' <summary>
+    ''' The unit of the item's order line: the one the Unit column gave it, else the default unit.
+    ''' </summary>
+    Private Function LineUnit(ByVal pstrItemNo As String) As String
+        If mdicLineUnit.ContainsKey(pstrItemNo) Then Return mdicLineUnit(pstrItemNo)
+        Return mstrDefaultUnit
+    End Function
     Private Sub DeleteItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String)
         Try
             If ObjSettings.ObjSelOrder.ObjLines.DeleteItem(pstrItemNo, pstrUnit) = False Then Throw New Exception(ObjSettings.ObjSelOrder.ObjLines.StrError)
+            mdicLineUnit.Remove(pstrItemNo)
             frmParent.RefreshGridNew()
             frmParent.UpdatePrices()
         Catch ex As Exception

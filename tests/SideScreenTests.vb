@@ -175,10 +175,11 @@ Public Class SideScreenTests
                     ClickCell(h.dgItems, "Qty", RowOf(h.dgItems, "ItemNum", "200201"))
                 Next
                 ClickCell(h.dgItems, "Unit", RowOf(h.dgItems, "ItemNum", "200201"))
+                ClickCell(h.dgItems, "Qty", RowOf(h.dgItems, "ItemNum", "200201"))
                 Return False
             End Function)
-        Assert.Equal("3/1", DbQty(intOrder, "200201"))
-        Assert.Equal("200201 3", strShown)
+        Assert.Equal("4/1", DbQty(intOrder, "200201"))
+        Assert.Equal("200201 4", strShown)
     End Sub
 
     <Fact>
@@ -419,10 +420,11 @@ Public Class SideScreenTests
                 ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200101"))
                 ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200101"))
                 ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200101"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200101"))
                 Return False
             End Function)
-        Assert.Equal("2/1", DbQty(intOrder, "200101"))
-        Assert.Equal("200101 2", strShown)
+        Assert.Equal("3/1", DbQty(intOrder, "200101"))
+        Assert.Equal("200101 3", strShown)
         Assert.DoesNotContain("could not be loaded", strMessage)
     End Sub
 
