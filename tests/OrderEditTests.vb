@@ -345,29 +345,10 @@ Public Class OrderEditTests
         frm.Close()
     End Sub
 
-    ' Slip: with Qty Entry checked, Enter on an item of a label batch blanked its fixed 1 and added no line.
+    ' Slips: with Qty Entry checked, Enter on an item of a label batch blanked its fixed 1 and added no
+    ' line; after Labels, a plain order kept the quantity and unit boxes disabled.
     <Fact>
     Public Sub LabelBatchTakesAnItemWithQtyEntryChecked()
-        Dim frm = OpenMain(Sub()
-                               ObjSettings.BlnAllowLabels = True
-                               ObjSettings.BlnQtyEntry = True
-                           End Sub)
-        Drive(Of frmDEPOrderEdit)(AddressOf frm.btnNew.PerformClick,
-            Sub(ed)
-                Assert.True(ed.UpdateCustBox("100001"))
-                ed.cboOrderType.SelectedItem = "2-Labels"
-                ed.txtItemNo.Text = "200101"
-                Raise(ed.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                Assert.Equal("200101/1/1", Lines(ed.dgLines))
-                ed.btnExit.PerformClick()
-            End Sub)
-        ObjSettings.BlnQtyEntry = False
-        frm.Close()
-    End Sub
-
-    ' Slip: after Labels, a plain order kept the quantity and unit boxes disabled.
-    <Fact>
-    Public Sub OrderAfterLabelsTakesQuantitiesAgain()
         Dim frm = OpenMain(Sub()
                                ObjSettings.BlnAllowLabels = True
                                ObjSettings.BlnQtyEntry = True
@@ -379,6 +360,10 @@ Public Class OrderEditTests
                 ed.cboOrderType.SelectedItem = "0-Order"
                 Assert.True(ed.txtQty.Enabled)
                 Assert.True(ed.cboUnit.Enabled)
+                ed.cboOrderType.SelectedItem = "2-Labels"
+                ed.txtItemNo.Text = "200101"
+                Raise(ed.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.Equal("200101/1/1", Lines(ed.dgLines))
                 ed.btnExit.PerformClick()
             End Sub)
         ObjSettings.BlnQtyEntry = False

@@ -200,10 +200,15 @@ Public Class SideScreenTests
                 ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
                 ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
                 ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                ' A double-click is a click and then the double-click: 4 goes to 5 and then 3.
+                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
+                DoubleClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
                 Return False
             End Function)
-        Assert.Equal("2/1", DbQty(intOrder, "200102"))
-        Assert.Equal("200102 2", strShown)
+        Assert.Equal("3/1", DbQty(intOrder, "200102"))
+        Assert.Equal("200102 3", strShown)
     End Sub
 
     <Fact>
@@ -239,9 +244,23 @@ Public Class SideScreenTests
     Public Sub DeviceHistoryKeepsTheOrderScreensSingleFilter()
         LoadHostSample()
         SentOrder("200102:5")
+        Assert.Equal("200301,200302", FilteredHistoryItems())
+        ' Customer 100002 has no sent orders, so there are no date columns to fill.
+        Assert.Equal("200301,200302", FilteredHistoryItems("100002"))
+    End Sub
+
+    ''' <summary>
+    ''' The items device history lists for a new order with the category filter 30 set, for the
+    ''' customer given (typed in and left, which enables History) or else the first one.
+    ''' </summary>
+    Private Shared Function FilteredHistoryItems(Optional pstrCustNo As String = Nothing) As String
         Dim strItems As String = ""
         Dim w = RunEditor(
             Sub(frm)
+                If pstrCustNo IsNot Nothing Then
+                    frm.LoadCustomerDetails(pstrCustNo)
+                    GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.txtCustNo, {EventArgs.Empty})
+                End If
                 Press(frm.btnShowCat)
                 frm.cboCategories.SelectedIndex = frm.cboCategories.FindString("30:")
                 Press(frm.btnHistory)
@@ -252,34 +271,8 @@ Public Class SideScreenTests
                 strItems = String.Join(",", h.dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ItemNum").Value.ToString).OrderBy(Function(x) x))
                 Return False
             End Function)
-        Assert.Equal("200301,200302", strItems)
-    End Sub
-
-    <Fact>
-    Public Sub DeviceHistoryQtyClicksAfterAUnitChangeSetThatLine()
-        LoadHostSample()
-        SentOrder("200102:5")
-        Dim intOrder As Integer
-        Dim w = RunEditor(
-            Sub(frm)
-                intOrder = ObjSettings.ObjSelOrder.IntOrderID
-                Press(frm.btnHistory)
-            End Sub,
-            Function(f)
-                Dim h = TryCast(f, FrmDEPDeviceHistory)
-                If h Is Nothing Then Return False
-                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                ClickCell(h.dg, "Unit", RowOf(h.dg, "ItemNum", "200102"))
-                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                ' A double-click is a click and then the double-click: 4 goes to 5 and then 3.
-                ClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                DoubleClickCell(h.dg, "Qty", RowOf(h.dg, "ItemNum", "200102"))
-                Return False
-            End Function)
-        Assert.Equal("3/1", DbQty(intOrder, "200102"))
-    End Sub
+        Return strItems
+    End Function
 
     <Fact>
     Public Sub DeviceHistoryClickOnASortedGridSetsTheItemClicked()
@@ -300,29 +293,6 @@ Public Class SideScreenTests
             End Function)
         Assert.Equal("1/0", DbQty(intOrder, "200102"))
         Assert.Equal("", DbQty(intOrder, "200101"))
-    End Sub
-
-    <Fact>
-    Public Sub DeviceHistoryWithAFilterLoadsForACustomerWithNoHistory()
-        LoadHostSample()
-        Dim strItems As String = ""
-        Dim w = RunEditor(
-            Sub(frm)
-                ' Customer 100002 has no sent orders; leaving the customer box enables the order's
-                ' buttons, History among them.
-                frm.LoadCustomerDetails("100002")
-                GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.txtCustNo, {EventArgs.Empty})
-                Press(frm.btnShowCat)
-                frm.cboCategories.SelectedIndex = frm.cboCategories.FindString("30:")
-                Press(frm.btnHistory)
-            End Sub,
-            Function(f)
-                Dim h = TryCast(f, FrmDEPDeviceHistory)
-                If h Is Nothing Then Return False
-                strItems = String.Join(",", h.dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ItemNum").Value.ToString).OrderBy(Function(x) x))
-                Return False
-            End Function)
-        Assert.Equal("200301,200302", strItems)
     End Sub
 
     <Fact>
