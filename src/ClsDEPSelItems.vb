@@ -957,13 +957,14 @@ Public Class ClsDEPSelItems
 
 #Region "Price Information"
     ''' <summary>
-    ''' Unit-of-measure rule: units 1 to 4 pick that measure, otherwise the standard selling unit's
-    ''' measure, otherwise "0".
+    ''' Unit-of-measure rule: units 1 to 4 pick that measure of the item on file, otherwise the
+    ''' standard selling unit's measure, otherwise "0". An item not on file gives "0".
     ''' </summary>
     Private Function GetUM(pstrItem As String, pstrUnit As String) As String
 
         Try
-            Dim objItem As New ClsDEPItem()
+            Dim objItem As New ClsSQLItem()
+            If Not objItem.LoadItem(pstrItem.Trim) Then Return "0"
             Select Case Val(pstrUnit)
                 Case 1
                     Return objItem.StrUM1
