@@ -420,10 +420,12 @@ Public Class ClsDEPOrders
                             Me.mstrOrderPieceCnt = "00000"
                             'save this order here
                             strNewFilename = Me.CreateNewOrderFilename()
-                            Me.SaveOrder(strNewFilename, Me.ObjLines)
-                            'clear existing object
+                            If Not Me.SaveOrder(strNewFilename, Me.ObjLines) Then Throw New Exception(Me.mstrError)
+                            'clear existing object; the type goes back to "O", as the header sets it
+                            'only for a route that starts with "CR"
                             Me.ObjLines = Nothing
                             Me.ObjLines = New ClsDEPOrderLines
+                            Me.mstrOrderType = "O"
                             intHDRCountUpper += 1
                             'increment order number
                             intNextOrderNumber += 1
@@ -453,7 +455,7 @@ Public Class ClsDEPOrders
                 Me.mstrOrderPieceCnt = "00000"
                 'save this order here
                 strNewFilename = Me.CreateNewOrderFilename()
-                Me.SaveOrder(strNewFilename, Me.ObjLines)
+                If Not Me.SaveOrder(strNewFilename, Me.ObjLines) Then Throw New Exception(Me.mstrError)
                 'clear existing object
                 Me.ObjLines = Nothing
                 Me.ObjLines = New ClsDEPOrderLines

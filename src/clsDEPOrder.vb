@@ -607,12 +607,12 @@ Public Class ClsDEPOrder
                             ' the name, so 42 appears as "000042".
                             lstrNewFilename = CreateNewOrderFilename()
                             SaveOrder(lstrNewFilename, ObjLines)
-                            ' Fresh lines for the next order. Header fields are not reset, and
-                            ' mstrOrderType only changes when a route starts with "CR" or is
-                            ' missing, so a credit type carries into later orders of the same
-                            ' batch.
+                            ' Fresh lines for the next order. The header sets the type only for a
+                            ' route that starts with "CR", so it goes back to "O" here and a
+                            ' credit type does not carry into later orders of the same batch.
                             ObjLines = Nothing
                             ObjLines = New ClsDEPOrderLines()
+                            mstrOrderType = "O"
 
                             lintCountSaves += 1
                             lintOrderNumber += 1
