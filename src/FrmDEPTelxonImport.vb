@@ -306,11 +306,12 @@ Public Class FrmDEPTelxonImport
                 mclsTelxon.CloseCom(mstrError)
             End If
 
-            ' One file is written and one order saved per header row. mstrError is overwritten for
-            ' each order, so after the loop it holds only the last order's result.
+            ' One file is written and one order saved per header row. An order that fails shows
+            ' its error. mstrError is overwritten for each order, so after the loop it holds only
+            ' the last order's result.
             For i As Integer = 0 To dgOrdHdr.Rows.Count - 1
                 Dim dr As DataGridViewRow = dgOrdHdr.Rows(i)
-                SaveOrder(dr)
+                If Not SaveOrder(dr) Then MsgBox(mstrError)
             Next
             ObjSettings.SaveDACordSettings()
 

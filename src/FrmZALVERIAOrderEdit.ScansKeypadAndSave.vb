@@ -482,15 +482,16 @@ Partial Public Class FrmZALVERIAOrderEdit
 
     ''' <summary>
     ''' Steps run in a fixed order: save, version check, account activation, empty-order check,
-    ''' confirmation, send, then advance StrRCVCode. An exception in the save and version block is
-    ''' only stored in mstrError, and the send still goes on to activation.
+    ''' confirmation, send, then advance StrRCVCode. A failed save, whose error PerformSave shows,
+    ''' ends the send. An exception in the version check is only stored in mstrError, and the send
+    ''' still goes on to activation.
     ''' </summary>
     Private Sub BtnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSend.Click
         '9/3/13  make new calrodor x device to wait 60 days to expire, noting 2.14.x will build until 2.15.x is available
         Try
 
             Try
-                PerformSave()
+                If PerformSave() = False Then Exit Sub
                 '9/23/13 ckean up expire logc
                 If DateAdd(DateInterval.Day, 60, DateToExpire) < Today() Then
                     'OLD Calrodor express

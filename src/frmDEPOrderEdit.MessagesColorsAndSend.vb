@@ -250,10 +250,11 @@ Partial Public Class frmDEPOrderEdit
 
     Private Sub BtnSend_Click(sender As System.Object, e As System.EventArgs) Handles btnSend.Click
         Try
-            ' The version check has its own Try, so an error there is only stored in mstrError and
-            ' the send still goes ahead.
+            ' A failed save, whose error PerformSave shows, ends the send. The version check has
+            ' its own Try, so an error there is only stored in mstrError and the send still goes
+            ' ahead.
             Try
-                Call PerformSave()
+                If Not PerformSave() Then Exit Sub
 
                 ' If the version expired more than 60 days ago, sending is blocked unless
                 ' TestDeviceCnnForSend returns True. Within those 60 days a warning is shown, but

@@ -283,6 +283,23 @@ Public Class DeviceTests
         Assert.Equal({"100004 12 1/6 2 SECOND 200103:6", "100003 12 2/6 1 RUSH 200201:4,200302:2"},
                      lstGrids(2).Except(lstGrids(1)).Select(Function(s) s.Substring(s.IndexOf(" ") + 1)))
         Assert.Empty(lstGrids(1).Except(lstGrids(2)))
+        ' An export folder that cannot be made (its parent is a file): the user is told.
+        Dim strExport As String = ObjSettings.StrLocalExportPath
+        File.WriteAllText(strDump, "#S12C100001R1MLOST&I200101Q1&!")
+        Try
+            Using w As New DialogWatcher(ActOn(Of FrmDEPTelxonImport)(Sub(f)
+                                                                          f.TabControl1.SelectedTab = f.TabPage2
+                                                                          f.OK_Button.PerformClick()
+                                                                      End Sub))
+                Dim frm = OpenMain()
+                ObjSettings.StrLocalExportPath = strDump & gstrPathSep & "export"
+                frm.btnTelxon.PerformClick()
+                frm.Close()
+            End Using
+        Finally
+            ObjSettings.StrLocalExportPath = strExport
+        End Try
+        Assert.Contains(mlstMessages, Function(s) s.Contains(strDump))
     End Sub
 
     <Fact>

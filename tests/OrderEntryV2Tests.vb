@@ -342,17 +342,22 @@ Public Class OrderEntryV2Tests
     End Sub
 
     ''' <summary>
-    ''' The header's PO, message and route are what the order keeps after the editor saves it.
+    ''' The header's PO, message and route are what the order keeps after the editor saves it. A
+    ''' save that fails (an order number that is not a number) ends a send there, with its error.
     ''' </summary>
     <Fact>
     Public Sub HeaderEntriesOutliveTheSave()
         Dim frm As frmDEPmain = OpenMain()
         Dim intOrderID As Integer = 0
-        Edit(frm.btnNew, Sub(ed)
+        Dim lstSeen As List(Of String) = Edit(frm.btnNew, Sub(ed)
                               Assert.True(ed.UpdateCustBox("100003"))
                               intOrderID = ObjSettings.ObjSelOrder.IntOrderID
                               ed.BtnHeader.PerformClick()
                               EnterData(ed, "200201")
+                              ed.TxtRemoteOrderNo.Text = "X1"
+                              ed.BtnSend.PerformClick()
+                              Assert.Contains("X1", ed.LblMessage.Text)
+                              ed.TxtRemoteOrderNo.Text = intOrderID.ToString
                               ed.BtnExit.PerformClick()
                           End Sub,
               Function(f)
@@ -366,6 +371,7 @@ Public Class OrderEntryV2Tests
               End Function)
         Dim dr As DataRow = Query("select Route, PONum, Message, status from ORDERS where OrderID = " & intOrderID).Rows(0)
         Assert.Equal({"R12", "PO-4471", "Deliver after 2pm", "1"}, {dr(0), dr(1), dr(2), dr(3).ToString})
+        Assert.Empty(lstSeen)
         frm.Close()
     End Sub
 
